@@ -1,0 +1,1022 @@
+Imports System.Threading
+Imports System.IO
+Imports System.Management
+Imports System.Net
+Imports System.Text
+Partial Public Class FormGame
+    Dim offset As Point                    ' 窗体定位
+    Dim MousePressPoint As Point           ' 鼠标位置
+
+    Public Shared srcBitmap As Bitmap  '滚动图片
+    Public Shared LrcGch As String '歌词刷新
+    Public Shared mX As Integer   '记坐标
+    Public Shared arrowX As Integer '方向键
+    Public Shared arrowY As Integer '方向键
+
+    Public Shared trbc As Double  '图片透明
+    Public Shared yxjf As Single   '词句积分
+    Public Shared wordY As Single '词句值
+    Private x0 As Integer   '移动
+    Private xi As Integer   '移动
+    Private y0 As Integer    '移动
+    Private yi As Integer   '移动
+    Private dx As Integer  '记坐标
+    Private dy As Integer  '记坐标
+    Public Shared xMove As Single   '位移
+    Public Shared yMove As Single      '位移
+    Public Shared Ai As Single   '位移加速度
+    Public Shared clickJs As Short       '单击判断
+    Public Shared upText As String '成语接龙提示文字
+    Public Shared yxjb As String '游戏级别
+    Public Shared startTime As DateTime
+    Public Shared cymfBqs As Integer  '词句魔方遮盖项数
+    Public Shared wztpY As Integer '文字图片 y坐标
+    Public Shared wztpW As Integer  '文字图片 宽度
+
+    Private Const BC As Short = 50   '默认每人操作时间（毫秒）
+    Public Const HBWH As Short = 1200 '图片拉宽或压缩的宽度点
+    Private mfR As Short = 50    '每次操作时间（毫秒）
+    Public Shared jlMj(,) As String '词句魔方记录密码 0 前半句密码，1 后半句密码，2 整句在数据库位置
+    Public Shared ylWz(,) As Short  '0 长宽，1 频率 ，2 随机顺序数字 ，3 剩余值 
+    Public Shared dcwz(,) As String '内容对错，0 前半文字，1 后半文字
+    Private sxwz As String   '刷新文字
+    Public Shared ylCjb As New ArrayList  '词句组合表
+    Private cjRecod As Boolean  '成就记录
+    Public Shared ylYN As Boolean   '用联判断
+    Private eCancel As Boolean = True '防止弹出新窗口
+    Public Shared zjcsSelect As Integer '主角出生处
+    Public Shared fsfjFW As Point  '放烟花 射火箭 范围
+    Private sdValue As Single  '声道值
+    Private zfValue As Single  '幅值
+    Private jsdValue As Single
+    Private sdTime As Double
+    ''' <summary>
+    ''' One shared speech voice for every instance.
+    ''' </summary>
+    Public Shared MyVoice2 As New SpeechLib.SpVoice()
+    Public Shared currentContext As BufferedGraphicsContext
+    Public Shared myBuffer As BufferedGraphics
+    Public Shared displayObj As Object
+
+    Private Delegate Sub getPlayTime() '获取播放时间
+
+    Public Sub New()
+        InitializeComponent()
+        AddHandler Me.MouseMove, AddressOf FormGame_MouseMove
+        AddHandler Me.MouseDown, AddressOf FormGame_MouseDown
+    End Sub
+
+    ''' <summary>
+    ''' Every close request is cancelled, so this shared window is never closed this way. The other
+    ''' Closing handler still runs and stops the image search.
+    ''' </summary>
+    Friend Sub Telvivik_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+        e.Cancel = True
+    End Sub
+    ''' <summary>
+    ''' In 对联词展 or 全屏词展 mode, a click brings back the main window and gives this one a normal
+    ''' border; any error is ignored.
+    ''' </summary>
+    Private Sub FormGame_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Click
+        Try
+            If UBound(FormNet.treePath) >= 1 Then
+                If FormNet.treePath(1) = "对联词展" Then
+                    MeNet.Show()
+                    MeNet.WindowState = FormWindowState.Normal
+                    MeGame.WindowState = FormWindowState.Normal
+                    MeGame.FormBorderStyle = Windows.Forms.FormBorderStyle.FixedSingle
+                    Exit Sub
+                End If
+            End If
+            If CxFs = "全屏词展" Then
+                MeNet.Show()
+                MeNet.WindowState = FormWindowState.Normal
+                MeGame.WindowState = FormWindowState.Normal
+                MeGame.FormBorderStyle = Windows.Forms.FormBorderStyle.FixedSingle
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+    ''' <summary>
+    ''' Pressing the same arrow again raises Ai by one. A new direction resets it to 4 and zeroes
+    ''' the other axis, so movement is always along one axis: Right three times gives Ai 4, 5, 6.
+    ''' </summary>
+    Private Sub FormGame_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+        If e.KeyCode = Keys.Right Then
+            If arrowX = 1 Then
+                Ai = Ai + 1
+            Else
+                Ai = 4
+            End If
+            arrowX = 1
+            arrowY = 0
+        ElseIf e.KeyCode = Keys.Left Then
+            If arrowX = -1 Then
+                Ai = Ai + 1
+            Else
+                Ai = 4
+            End If
+            arrowX = -1
+            arrowY = 0
+        ElseIf e.KeyCode = Keys.Up Then
+            If arrowY = -1 Then
+                Ai = Ai + 1
+            Else
+                Ai = 4
+            End If
+            arrowY = -1
+            arrowX = 0
+        ElseIf e.KeyCode = Keys.Down Then
+            If arrowY = 1 Then
+                Ai = Ai + 1
+            Else
+                Ai = 4
+            End If
+            arrowY = 1
+            arrowX = 0
+        End If
+
+    End Sub
+    Private Sub FormGame_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If SCREEN_W = 1024 And SCREEN_H = 768 Then
+            Me.Size = New Size(730, 580)
+        ElseIf SCREEN_W = 1280 And SCREEN_H = 1024 Then
+            Me.Size = New Size(850, 680)
+        ElseIf SCREEN_W = 1440 And SCREEN_H = 900 Then
+            Me.Size = New Size(1000, 680)
+        Else
+            Me.Size = New Size(900, 680)
+        End If
+        With Me
+            .ContextMenuStrip1.Enabled = True
+            .rnuJlzm.Enabled = False
+            ' This overrides the height picked above, so only the width depends on screen size.
+            ' For example, a main window 700 px tall gives 560.
+            .Height = (4 * MeNet.Height) / 5
+            .Location = New Point(MeNet.Left + MeNet.Width, MeNet.Top)
+        End With
+        zfValue = 60    '音量
+        jsdValue = 2.5 '变化速度
+        sdTime = 0
+        ' Start value only; the first arrow key zeroes one of the two axes.
+        arrowX = 1
+        arrowY = 1
+        currentContext = BufferedGraphicsManager.Current
+        ' The buffer covers the display area at load time and draws to a Graphics made once here.
+        ' displayObj lets the drawing thread reach this form.
+        myBuffer = currentContext.Allocate(Me.CreateGraphics(), Me.DisplayRectangle)
+        displayObj = Me
+        BackLockYN = False
+        Dim thID As New Thread(New ThreadStart(AddressOf ShowDmt))
+        ' As a background thread it does not keep the process alive after the main window ends.
+        thID.IsBackground = True
+        thID.Start()
+    End Sub
+    Friend Sub FormGame_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+        SeekImgRun = False
+    End Sub
+    Private Sub rnuCjzm_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles rnuCjzm.Click
+        Dim myWallpaper As String '原路径
+        Dim FilePath As String = Nothing '文件路径
+        If CxFs = "英语" Then
+            FilePath = DirPath & "data\scbEng.txt"
+        Else
+            FilePath = DirPath & "data\scb.txt"
+        End If
+        If Not File.Exists(FilePath) Then
+            Dim fs As New FileStream(FilePath, FileMode.Create)
+            fs.Close()
+        End If
+        Dim mCol As New Collection
+        Dim lineStr As String
+        Dim sw As StreamWriter
+        Try
+            TextLockYN = True  '锁住文字
+            Dim cymc As String = Word.cm
+            TextLockYN = False
+            Dim msr As New StreamReader(FilePath, System.Text.Encoding.GetEncoding("gb2312"))
+            Do
+                lineStr = msr.ReadLine
+                If lineStr = Nothing Then Exit Do
+                ' A phrase already in the list is not added again and nothing is drawn.
+                If Trim(lineStr) = cymc Then
+                    MeNet.RichTextBox1.Text = "词目雷同！"
+                    msr.Close()
+                    mCol.Clear()
+                    Exit Sub
+                End If
+                If lineStr <> "" Then mCol.Add(lineStr)
+            Loop
+            msr.Close()
+        Catch ex As Exception
+            MeNet.RichTextBox1.Text = "读文件失败！"
+            Exit Sub
+        End Try
+        mCol.Add(Word.cm) '追加记录
+        ' The whole list is rewritten in order, with the new phrase last.
+        sw = New StreamWriter(FilePath, False, System.Text.Encoding.Default)
+        Dim j As Integer
+        For j = 1 To mCol.Count
+            sw.WriteLine(mCol.Item(j))
+        Next
+        sw.Close()
+        ' The file keeps every entry, but only the newest nine are drawn. With 12 entries the
+        ' three oldest are removed, leaving nine columns labelled 0 to 8.
+        If mCol.Count >= 10 Then
+            For j = 1 To mCol.Count - 9
+                mCol.Remove(1)
+            Next
+        End If
+        Dim myReg As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser '路径
+        myReg = myReg.OpenSubKey("Control Panel\Desktop\", True)
+        myWallpaper = Nothing
+        If Not myReg Is Nothing Then
+            myWallpaper = myReg.GetValue("Wallpaper", "nothing")
+        End If
+        myReg.Close()
+        If myWallpaper = "nothing" Then
+            Beep()
+            MeNet.RichTextBox1.Text = "请先设置好桌面背景图!"
+            Exit Sub
+        End If
+        Dim BackImg As New Bitmap(SCREEN_W, SCREEN_H, Imaging.PixelFormat.Format24bppRgb)
+        Dim WordImg As Bitmap = Nothing
+        Dim newWp As String = myWallpaper
+        Dim backPath As String = Nothing
+        Try
+            ' Each run writes to the other of two names so the "_bak" file stays the untouched
+            ' original. For example, from C:\a.bmp it backs up to C:\a_bak.bmp and writes
+            ' C:\a_word.bmp; the next run reads a_bak.bmp and writes C:\a.bmp again.
+            If InStr(myWallpaper, "_word") > 0 Then '有字背景图存在
+                backPath = Mid(myWallpaper, 1, InStr(myWallpaper, "_word") - 1) & "_bak" & Microsoft.VisualBasic.Right(myWallpaper, 4)
+                If File.Exists(backPath) Then  '有原图是底照
+                    WordImg = New Bitmap(backPath)
+                Else
+                    Beep()
+                    MeNet.RichTextBox1.Text = "设置出错!"
+                    Exit Sub
+                End If
+                newWp = Replace(myWallpaper, "_word", "")  '新路径
+            Else
+                ' The name is cut at the first dot anywhere in the path, and the last four
+                ' characters are kept as the extension. So "x.bmp" keeps ".bmp", and a dot in a
+                ' folder name cuts there. The backup and output names are only built when that dot
+                ' sits after the second character.
+                Dim j0 As Integer = InStr(myWallpaper, ".") - 1
+                If j0 > 1 Then
+                    backPath = Mid(myWallpaper, 1, InStr(myWallpaper, ".") - 1) & "_bak" & Microsoft.VisualBasic.Right(myWallpaper, 4)
+                End If
+                If Not File.Exists(backPath) Then  '以前无原图
+                    If File.Exists(myWallpaper) Then
+                        WordImg = New Bitmap(myWallpaper)
+                        WordImg.Save(backPath)
+                    End If
+                Else
+                    If File.Exists(backPath) Then
+                        WordImg = New Bitmap(backPath)
+                    End If
+                End If
+                If j0 > 1 Then
+                    newWp = Mid(myWallpaper, 1, InStr(myWallpaper, ".") - 1) & "_word" & Microsoft.VisualBasic.Right(myWallpaper, 4)  '新路径
+                End If
+            End If
+
+        Catch ex As Exception
+            Beep()
+            MeNet.RichTextBox1.Text = "操作失败!"
+            Exit Sub
+        End Try
+
+        Dim format1 As New StringFormat
+        format1.FormatFlags = StringFormatFlags.DirectionVertical
+
+        Dim ConfigFile As String = DirPath & "data\config.xml"
+        Dim s2 As String = ReadXml(ConfigFile, "文字颜色", "title") '色彩
+        Dim clrYrgb As Color = ColorStringToColor(s2, False)
+        Dim fnt1 As New Font("宋体", 12, FontStyle.Bold)
+        Dim brushN As New SolidBrush(clrYrgb)
+        Dim myG As Graphics = Graphics.FromImage(BackImg)
+        myG.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
+        myG.DrawImage(WordImg, 0, 0, SCREEN_W, SCREEN_H)
+        For j = 1 To mCol.Count
+            ' Columns run leftward from the right screen edge, 20 px apart (12 pt font plus 8).
+            ' Entry 1 starts at SCREEN_W-20 and entry 2 at SCREEN_W-40. The index sits at the top
+            ' and the vertical text starts 20 px down.
+            myG.DrawString((j - 1).ToString, fnt1, brushN, SCREEN_W - (fnt1.Size + 8) * j, 0)
+            myG.DrawString(mCol.Item(j), fnt1, brushN, SCREEN_W - (fnt1.Size + 8) * j, fnt1.Size + 8, format1)
+        Next
+        Try
+            BackImg.Save(newWp, Imaging.ImageFormat.Bmp)
+        Catch ex As Exception
+            Beep()
+            MeNet.RichTextBox1.Text = "保存失败!"
+            Exit Sub
+        End Try
+        Try
+            ' Action 20 sets the desktop wallpaper, and flag 3 writes it to the user profile and
+            ' broadcasts the change so the desktop redraws at once.
+            SystemParametersInfo(20, 0, newWp, 3)
+        Catch ex2 As Exception
+            MeNet.RichTextBox1.Text = "保存失败!"
+        End Try
+        WordImg.Dispose()
+        myG.Dispose()
+        mCol.Clear()
+        BackImg.Dispose()
+        fnt1.Dispose()
+        brushN.Dispose()
+        format1.Dispose()
+    End Sub
+    Private Sub rnuCjjlzm_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles rnuCjjlzm.Click
+        If srcBitmap Is Nothing Then Exit Sub
+        Dim myReg As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser '路径
+        myReg = myReg.OpenSubKey("Control Panel\Desktop\", True)
+        Dim myWallpaper As String = Nothing '当前图片地址
+        If Not myReg Is Nothing Then
+            myWallpaper = myReg.GetValue("Wallpaper", "nothing")
+        End If
+        myReg.Close()
+        If myWallpaper = "nothing" Then
+            Beep()
+            MeNet.RichTextBox1.Text = "请先设置好桌面背景图!"
+            Exit Sub
+        End If
+        Dim BackImg As New Bitmap(SCREEN_W, SCREEN_H, Imaging.PixelFormat.Format24bppRgb)
+
+        Dim WordImg As Bitmap = Nothing
+        Dim newWp As String = myWallpaper
+        Dim backPath As String = Nothing
+        Try
+            If InStr(myWallpaper, "_word") > 0 Then '有字背景图存在
+                backPath = Mid(myWallpaper, 1, InStr(myWallpaper, "_word") - 1) & "_bak" & Microsoft.VisualBasic.Right(myWallpaper, 4)
+                If File.Exists(backPath) Then  '有原图是底照
+                    WordImg = New Bitmap(backPath)
+                Else
+                    Beep()
+                    MeNet.RichTextBox1.Text = "设置出错!"
+                    Exit Sub
+                End If
+                newWp = Replace(myWallpaper, "_word", "")  '新路径
+            Else
+                Dim j0 As Integer = InStr(myWallpaper, ".") - 1
+                If j0 > 1 Then
+                    backPath = Mid(myWallpaper, 1, InStr(myWallpaper, ".") - 1) & "_bak" & Microsoft.VisualBasic.Right(myWallpaper, 4)
+                End If
+                If Not File.Exists(backPath) Then  '以前无原图
+                    If File.Exists(myWallpaper) Then
+                        WordImg = New Bitmap(myWallpaper)
+                        WordImg.Save(backPath)
+                    End If
+                Else
+                    If File.Exists(backPath) Then
+                        WordImg = New Bitmap(backPath)
+                    End If
+                End If
+                If j0 > 1 Then
+                    newWp = Mid(myWallpaper, 1, InStr(myWallpaper, ".") - 1) & "_word" & Microsoft.VisualBasic.Right(myWallpaper, 4)  '新路径
+                End If
+            End If
+        Catch ex As Exception
+            Beep()
+            MeNet.RichTextBox1.Text = "操作失败!"
+            Exit Sub
+        End Try
+        Dim myG As Graphics = Graphics.FromImage(BackImg)
+        myG.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
+        myG.DrawImage(WordImg, 0, 0, SCREEN_W, SCREEN_H)
+        Dim deltaX As Integer
+        Dim deltaY As Integer
+        ' The press point plus the drag offset is scaled from form to screen pixels, then the
+        ' image is centred there. With a 1920 px screen, a 960 px form, X=100 and xi=50, the
+        ' centre lands at 300.
+        deltaX = SCREEN_W / Me.Width * (MousePressPoint.X + xi) - PictureTextImg.Width / 2
+        deltaY = SCREEN_H / Me.Height * (MousePressPoint.Y + yi) - PictureTextImg.Height / 2
+        myG.DrawImageUnscaled(PictureTextImg, deltaX, deltaY)
+        Try
+            BackImg.Save(newWp, Imaging.ImageFormat.Bmp)
+        Catch ex As Exception
+            Beep()
+            MeNet.RichTextBox1.Text = "保存失败!"
+            Exit Sub
+        End Try
+
+        Try
+            SystemParametersInfo(20, 0, newWp, 3)
+        Catch ex2 As Exception
+            MeNet.RichTextBox1.Text = "保存失败!"
+        End Try
+        WordImg.Dispose()
+        myG.Dispose()
+        BackImg.Dispose()
+    End Sub
+
+    Public Shared Sub GetGroupMj() '获取词句群密码
+        Dim hzck As String = "hzck"
+        Dim MdbFile As String = DirPath & "data\" & hzck & ".mdb"
+        Dim dhf As String = "，"
+        Dim sqlSelect As String = Nothing
+        If MeNet.mnuTCBox.Text = "句子类型" Then MeNet.mnuTCBox.Text = "任意句"
+        Select Case MeNet.mnuTCBox.Text
+            Case "八字句"
+                ' The length counts the comma between the halves, so an eight-character sentence
+                ' has len(CM)=9; 11 and 15 follow the same rule.
+                sqlSelect = "select CM,ID from " & hzck & " where(CX='句' and len(CM)=9 )"
+            Case "10字句"
+                sqlSelect = "select CM,ID from " & hzck & " where(CX='句' and len(CM)=11 )"
+            Case "14字句"
+                sqlSelect = "select CM,ID from " & hzck & " where(CX='句' and len(CM)=15 )"
+            Case "任意句"
+                sqlSelect = "select CM,ID from " & hzck & " where(CX='句' and len(CM)>=7 )"
+        End Select
+        Dim YN As Boolean = DataSeek(MdbFile, hzck, sqlSelect)
+        MeNet.ProgressBar1.Value = 30 '进度30%
+        If Not YN Then
+            MsgBox("数据库损坏，请重新启动或安装！", MsgBoxStyle.Information, "友情提示")
+            End
+        End If
+        Dim iStr As Short = MdbTable.Rows.Count   '记录条数
+        Dim j As Integer
+        If iStr = 0 Then
+            MsgBox("没有查到任何数据！", MsgBoxStyle.Information, "友情提示")
+        Else
+            Dim mCol As New Collection '组合表去重
+            MeNet.ProgressBar1.Value = 35  '进度35%
+            Randomize()
+            For j = 0 To 9
+                Dim dhfYn As Boolean = True
+                Dim ind As Integer
+                Dim dhfPos As Short '逗号位置
+                Dim jz1, jz2, jz3 As String
+                ' Rows are redrawn until the first character after the comma has not been used
+                ' yet. This makes the ten second halves start with different characters. Rows with
+                ' no full-width or ASCII comma are skipped.
+                Do Until dhfYn = False
+                    ind = Int(Rnd() * (iStr - 1)) '随机位置
+                    MdbRow = MdbTable.Rows.Item(ind)
+                    Word.cm = MdbRow.Item(0)
+                    dhfPos = InStr(Word.cm, dhf)
+                    If dhfPos = 0 Then dhfPos = InStr(Word.cm, ",")
+                    If dhfPos > 0 Then
+                        jz1 = Mid(Word.cm, 1, dhfPos - 1)
+                        jz3 = Mid(Word.cm, dhfPos + 1)
+                        jz2 = Mid(jz3, 1, 1)
+                        If Not mCol.Contains(jz2) Then
+                            mCol.Add(jz2, jz2)
+                            ' The halves are stored only encoded (mode 2, YSMM), with the row ID
+                            ' in column 2. jlMj and ylWz must already have at least ten rows.
+                            jlMj(j, 0) = DcJmJmZf(jz1, 2, YSMM)  '加密密码
+                            jlMj(j, 1) = DcJmJmZf(jz3, 2, YSMM)  '加密密码
+                            jlMj(j, 2) = MdbRow.Item(1)
+                            dhfYn = False
+                        End If
+                    End If
+                Loop
+                If MeNet.ProgressBar1.Value < 90 Then
+                    MeNet.ProgressBar1.Value += 6 '最大值90%
+                End If
+            Next
+            mCol.Clear() '清组合表
+        End If
+        Dim ylJg() As Short
+        ' Each slot gets a position from a random order of 0 to 9, and its remaining value is
+        ' reset to 100.
+        Dim ylCo As Boolean = GetSjs(0, 9, ylJg)   '获得次序随机数
+        For j = 0 To 9
+            ylWz(j, 2) = ylJg(j)     '字次序
+            ylWz(j, 3) = 100
+        Next
+        MeNet.ProgressBar1.Value = 100
+        MdbTable.Dispose()
+        MdbRow.Delete()
+        MeNet.ProgressBar1.Value = 0
+    End Sub
+    ''' <summary>
+    ''' The ByRef argument hides the shared yxjf and is replaced by a level from 1 to 9; 20 points
+    ''' make one level. For example, 75 gives 高中生 and 4, and anything above 160 gives 大师 and 9.
+    ''' </summary>
+    Friend Sub CjpdYxjb(ByRef yxjf As Integer) '判断词句游戏级别
+        Select Case yxjf
+            Case 0 To 20
+                yxjb = "幼儿园"
+                yxjf = 1
+            Case 21 To 40
+                yxjb = "小学生"
+                yxjf = 2
+            Case 41 To 60
+                yxjb = "初中生"
+                yxjf = 3
+            Case 61 To 80
+                yxjb = "高中生"
+                yxjf = 4
+            Case 81 To 100
+                yxjb = "大学生"
+                yxjf = 5
+            Case 101 To 120
+                yxjb = "硕士"
+                yxjf = 6
+            Case 121 To 140
+                yxjb = "博士"
+                yxjf = 7
+            Case 141 To 160
+                yxjb = "专家"
+                yxjf = 8
+            Case Else
+                yxjb = "大师"
+                yxjf = 9
+        End Select
+    End Sub
+    Private Sub RMenu2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles rnuBjzm.Click
+
+        If SeekImgRun Then
+            MeNet.RichTextBox1.Text = "图片还在搜索中！"
+            Exit Sub
+        End If
+        Dim myReg As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser '路径
+        myReg = myReg.OpenSubKey("Control Panel\Desktop\", True)
+        Dim myWallpaper As String = Nothing '原路径
+        If Not myReg Is Nothing Then
+            myWallpaper = myReg.GetValue("Wallpaper", "nothing")
+        End If
+        myReg.Close()
+        Dim myImage As New Bitmap(SCREEN_W, SCREEN_H, Imaging.PixelFormat.Format24bppRgb)
+        Dim filePath As String = DirPath & "tempImg\" & CStr(Word.ID) & ".jpg"
+        Try
+            ' A cached image for the current word ID is used first; otherwise the live background
+            ' is copied while BackLockYN holds it, with SjBackImg as the last resort.
+            If File.Exists(filePath) Then
+                myImage = New Bitmap(filePath)
+            Else
+                BackLockYN = True  '锁住背景图
+                Dim tempImg As Bitmap = CType(BackImg.Clone, Bitmap)
+                BackLockYN = False
+                myImage = New Bitmap(tempImg)    '背景图
+                tempImg.Dispose()
+            End If
+
+        Catch ex As Exception
+            Try
+                myImage = New Bitmap(SjBackImg)
+            Catch ex2 As Exception
+            End Try
+        End Try
+        Dim j1 As Integer = InStr(myWallpaper, ".") - 1
+        Dim myWallpaper_Bak As String = Nothing '重新编为原始桌面背景图
+        If j1 > 1 Then
+            myWallpaper_Bak = Mid(myWallpaper, 1, InStr(myWallpaper, ".") - 1) & "_bak" & Microsoft.VisualBasic.Right(myWallpaper, 4)
+        End If
+        ' The backup is replaced only if one already exists. Later "write on desktop" runs then
+        ' draw over this new picture instead of the old original.
+        If File.Exists(myWallpaper_Bak) Then
+            Try
+                myImage.Save(myWallpaper_Bak)
+            Catch ex As Exception
+            End Try
+        End If
+        Try
+            ' This writes over the current wallpaper file itself, as BMP, whatever its extension.
+            myImage.Save(myWallpaper, Imaging.ImageFormat.Bmp)
+            SystemParametersInfo(20, 0, myWallpaper, 3)
+        Catch ex As Exception
+            Beep()
+            MeNet.RichTextBox1.Text = "设置失败！"
+        End Try
+        myImage.Dispose()
+    End Sub
+
+    Private Sub rnuScbjt_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles rnuScbjt.Click  '收藏背景图
+        ' Not offered in 成语接龙 mode; the file is named after the current phrase.
+        If CxFs = "成语接龙" Then Exit Sub
+        Dim StystemPath As String = DirPath & "myImage" '路径
+        Try
+            If Not Directory.Exists(StystemPath) Then '文件目录不存在，则创建
+                Directory.CreateDirectory(StystemPath)
+            End If
+            SyncLock Word.cm
+                StystemPath = StystemPath & "\" & Word.cm & ".jpg"
+                If Word.cm = Nothing OrElse Word.cm = "" Then
+                    Exit Sub  '标签字符串为空则不做处理
+                End If
+            End SyncLock
+            ' Overwriting needs confirmation, and the background is cloned under BackLockYN so the
+            ' drawing thread does not change it mid-save.
+            If File.Exists(StystemPath) Then  '文件已存在
+                Dim yn As MsgBoxResult = MsgBox("文件已存在，是否覆盖？", MsgBoxStyle.YesNo, "友情提示")
+                If yn = MsgBoxResult.Yes Then
+                    File.Delete(StystemPath)
+                    BackLockYN = True  '锁住背景图
+                    Dim imgFg As Bitmap = CType(BackImg.Clone, Bitmap)
+                    imgFg.Save(StystemPath, Imaging.ImageFormat.Jpeg)
+                    Beep()
+                    BackLockYN = False
+                    imgFg.Dispose()
+                Else
+                    Exit Sub
+                End If
+            Else
+                BackLockYN = True  '锁住背景图
+                Dim imgFg As Bitmap = CType(BackImg.Clone, Bitmap)
+                imgFg.Save(StystemPath, Imaging.ImageFormat.Jpeg)
+                Beep()
+                BackLockYN = False
+                imgFg.Dispose()
+            End If
+            MsgBox("图片已保存在： " & StystemPath, MsgBoxStyle.Information, "提示")
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub rnuSccj_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles rnuSccj.Click
+        Dim ConfigFile As String = Nothing   '文件路径
+        If CxFs = "英语" Then
+            ConfigFile = DirPath & "data\scbEng.txt"
+        Else
+            ConfigFile = DirPath & "data\scb.txt"
+        End If
+        Dim myWallpaper As String '原路径
+        If Not File.Exists(ConfigFile) Then
+            Dim fs As New FileStream(ConfigFile, FileMode.Create)
+            fs.Close()
+        End If
+        Dim mCol As New Collection
+        Dim lineStr As String
+        Dim sw As StreamWriter
+        Try
+            TextLockYN = True  '锁住文字
+            Dim cymc As String = Word.cm
+            TextLockYN = False
+            Dim msr As New StreamReader(ConfigFile, System.Text.Encoding.GetEncoding("gb2312"))
+            Do
+                lineStr = msr.ReadLine
+                If lineStr = Nothing Then Exit Do
+                If Trim(lineStr) = cymc Then
+                    MeNet.RichTextBox1.Text = "词目雷同！"
+                    msr.Close()
+                    mCol.Clear()
+                    Exit Sub
+                End If
+                If lineStr <> "" Then mCol.Add(lineStr)
+            Loop
+            msr.Close()
+        Catch ex As Exception
+            MeNet.RichTextBox1.Text = "读文件失败！"
+            Exit Sub
+        End Try
+        mCol.Add(Word.cm) '追加记录
+        sw = New StreamWriter(ConfigFile, False, System.Text.Encoding.Default)
+        Dim j As Integer
+        For j = 1 To mCol.Count
+            sw.WriteLine(mCol.Item(j))
+        Next
+        sw.Close()
+        ' Writes the saved-phrase list and the XML after the text file is rewritten.
+        SavePzwj()  '保存txt 和 XML 
+        ' In English mode only the list file is updated; the desktop is left alone.
+        If CxFs = "英语" Then Exit Sub
+        If mCol.Count >= 10 Then
+            For j = 1 To mCol.Count - 9
+                mCol.Remove(1)
+            Next
+        End If
+        Dim myReg As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser '路径
+        myReg = myReg.OpenSubKey("Control Panel\Desktop\", True)
+        myWallpaper = Nothing
+        If Not myReg Is Nothing Then
+            myWallpaper = myReg.GetValue("Wallpaper", "nothing")
+        End If
+        myReg.Close()
+        If myWallpaper = "nothing" Then
+            Beep()
+            MeNet.RichTextBox1.Text = "请先设置好桌面背景图!"
+            Exit Sub
+        End If
+        Dim BackImg As New Bitmap(SCREEN_W, SCREEN_H, Imaging.PixelFormat.Format24bppRgb)
+        Dim WordImg As Bitmap = Nothing
+        Dim newWp As String = myWallpaper
+        Dim backPath As String = Nothing
+        Try
+            If InStr(myWallpaper, "_word") > 0 Then '有字背景图存在
+                backPath = Mid(myWallpaper, 1, InStr(myWallpaper, "_word") - 1) & "_bak" & Microsoft.VisualBasic.Right(myWallpaper, 4)
+                If File.Exists(backPath) Then  '有原图是底照
+                    WordImg = New Bitmap(backPath)
+                Else
+                    Beep()
+                    MeNet.RichTextBox1.Text = "设置出错!"
+                    Exit Sub
+                End If
+                newWp = Replace(myWallpaper, "_word", "")  '新路径
+            Else
+                Dim j0 As Integer = InStr(myWallpaper, ".") - 1
+                If j0 > 1 Then
+                    backPath = Mid(myWallpaper, 1, InStr(myWallpaper, ".") - 1) & "_bak" & Microsoft.VisualBasic.Right(myWallpaper, 4)
+                End If
+                If Not File.Exists(backPath) Then  '以前无原图
+                    If File.Exists(myWallpaper) Then
+                        WordImg = New Bitmap(myWallpaper)
+                        WordImg.Save(backPath)
+                    End If
+                Else
+                    If File.Exists(backPath) Then
+                        WordImg = New Bitmap(backPath)
+                    End If
+                End If
+                If j0 > 1 Then
+                    newWp = Mid(myWallpaper, 1, InStr(myWallpaper, ".") - 1) & "_word" & Microsoft.VisualBasic.Right(myWallpaper, 4)  '新路径
+                End If
+            End If
+
+        Catch ex As Exception
+            Beep()
+            MeNet.RichTextBox1.Text = "操作失败!"
+            Exit Sub
+        End Try
+
+        Dim format1 As New StringFormat
+        format1.FormatFlags = StringFormatFlags.DirectionVertical
+
+        Dim s2 As String = ReadXml(DirPath & "data\config.xml", "文字颜色", "title") '色彩
+        Dim clrYrgb As Color = ColorStringToColor(s2, False)
+        Dim fnt1 As New Font("宋体", 12, FontStyle.Bold)
+        Dim brushN As New SolidBrush(clrYrgb)
+        Dim myG As Graphics = Graphics.FromImage(BackImg)
+        myG.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
+        myG.DrawImage(WordImg, 0, 0, SCREEN_W, SCREEN_H)
+        For j = 1 To mCol.Count
+            myG.DrawString((j - 1).ToString, fnt1, brushN, SCREEN_W - (fnt1.Size + 8) * j, 0)
+            myG.DrawString(mCol.Item(j), fnt1, brushN, SCREEN_W - (fnt1.Size + 8) * j, fnt1.Size + 8, format1)
+        Next
+        Try
+            BackImg.Save(newWp, Imaging.ImageFormat.Bmp)
+        Catch ex As Exception
+            Beep()
+            MeNet.RichTextBox1.Text = "保存失败!"
+            Exit Sub
+        End Try
+        Try
+            SystemParametersInfo(20, 0, newWp, 3)
+        Catch ex2 As Exception
+            MeNet.RichTextBox1.Text = "保存失败!"
+        End Try
+        WordImg.Dispose()
+        myG.Dispose()
+        mCol.Clear()
+        BackImg.Dispose()
+        fnt1.Dispose()
+        brushN.Dispose()
+        format1.Dispose()
+    End Sub
+
+    Private Sub GetSongTime()
+        Dim currentPos As Single = MyPlayer.controls.currentPosition
+        Dim sumD As Integer = MyPlayer.currentMedia.duration
+        ' The played fraction is scaled to the splitter width minus one. At 30 s of a 120 s song
+        ' on a 401 px splitter, the bar is 100 px.
+        cymfBqs = currentPos / sumD * (MeNet.Splitter1.Width - 1)  '遮照大小
+        If yyPy Then
+            ' Balance follows 60*sin(2.5*t), with t growing 0.005 per call. It swings between -60
+            ' and +60, and a full cycle takes about 503 calls.
+            sdTime += 0.005
+            sdValue = zfValue * Math.Sin(jsdValue * sdTime)
+            MyPlayer.settings.balance = sdValue '声道变化，获得立体声效果
+        End If
+
+        Dim g As Graphics = MeNet.Splitter1.CreateGraphics
+        g.FillRectangle(Brushes.OrangeRed, New Rectangle(0, 1, cymfBqs, 2))
+        g.Dispose()
+        If CInt(currentPos) = 1 Then  '记得空格键乱跳
+            clickJs = 1
+        End If
+        If LrcHx Is Nothing Then Exit Sub
+        ' The text after ">" in a lyric line is what is shown. LrcBj marks a line as shown, and
+        ' LrcGch changes only when the current line differs, so repeated calls within one line do
+        ' nothing.
+        Dim i As Integer = FindTimePoint(currentPos, LrcHx, i)
+        If i > -1 Then
+            Dim LrcM As String = LrcGc(i)
+            LrcM = Mid(LrcM, InStr(LrcM, ">") + 1)
+            Dim LrcN As String
+            If i + 1 < LrcGc.Length - 1 Then
+                LrcN = LrcGc(i + 1)
+                LrcN = Mid(LrcN, InStr(LrcN, ">") + 1)
+            Else
+                LrcN = "The End"
+            End If
+            If LrcBj(i) = "0" Then LrcBj(i) = "1"
+            If LrcM = LrcGch Then Exit Sub
+            LrcGch = LrcM
+        End If
+    End Sub
+
+    Private Sub FormGame_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
+        ' Ending a drag in these modes keeps the moved offset, so the next drag starts from there.
+        If CxFs = "成语接龙" Then
+            xi = dx
+            yi = dy
+            Exit Sub
+        End If
+        If CxFs = "音乐词展" Then
+            xi = dx
+            yi = dy
+        End If
+
+        ' Tiles are held in slots 0 to 15, row by row on a 4 by 4 grid, and column 1 holds each
+        ' tile's order number. A row or column counts as solved when its four numbers rise by
+        ' exactly one, such as 8, 9, 10, 11.
+        If Me.Text = "五词魔方" AndAlso PartLockYN Then  '五词魔方单击滑动
+            Dim h1, h2, h3, h4 As String
+            Dim hzSf As Boolean
+            Dim cymf As String = ""
+            '行
+            If WordInfor(0, 1) + 1 = WordInfor(1, 1) AndAlso WordInfor(1, 1) + 1 = WordInfor(2, 1) AndAlso WordInfor(2, 1) + 1 = WordInfor(3, 1) Then
+                ' WordInfor(16, r) is set once a line is solved, so the sound plays only the first
+                ' time row r or column r lines up, not on every click.
+                If WordInfor(16, 0) = 0 Then
+                    WordInfor(16, 0) = 1
+                    PlaySx2("鸟叫", False)
+                End If
+            ElseIf WordInfor(0, 1) + 1 = WordInfor(4, 1) AndAlso WordInfor(4, 1) + 1 = WordInfor(8, 1) AndAlso WordInfor(8, 1) + 1 = WordInfor(12, 1) Then
+                If WordInfor(16, 0) = 0 Then
+                    WordInfor(16, 0) = 1
+                    PlaySx2("鸟叫", False)
+                End If
+            End If
+            If WordInfor(4, 1) + 1 = WordInfor(5, 1) AndAlso WordInfor(5, 1) + 1 = WordInfor(6, 1) AndAlso WordInfor(6, 1) + 1 = WordInfor(7, 1) Then
+                If WordInfor(16, 1) = 0 Then
+                    WordInfor(16, 1) = 1
+                    PlaySx2("鸟叫", False)
+                End If
+            ElseIf WordInfor(1, 1) + 1 = WordInfor(5, 1) AndAlso WordInfor(5, 1) + 1 = WordInfor(9, 1) AndAlso WordInfor(9, 1) + 1 = WordInfor(13, 1) Then
+                If WordInfor(16, 1) = 0 Then
+                    WordInfor(16, 1) = 1
+                    PlaySx2("鸟叫", False)
+                End If
+            End If
+            If WordInfor(8, 1) + 1 = WordInfor(9, 1) AndAlso WordInfor(9, 1) + 1 = WordInfor(10, 1) AndAlso WordInfor(10, 1) + 1 = WordInfor(11, 1) Then
+                If WordInfor(16, 2) = 0 Then
+                    WordInfor(16, 2) = 1
+                    PlaySx2("鸟叫", False)
+                End If
+            ElseIf WordInfor(2, 1) + 1 = WordInfor(6, 1) AndAlso WordInfor(6, 1) + 1 = WordInfor(10, 1) AndAlso WordInfor(10, 1) + 1 = WordInfor(14, 1) Then
+                If WordInfor(16, 2) = 0 Then
+                    WordInfor(16, 2) = 1
+                    PlaySx2("鸟叫", False)
+                End If
+            End If
+            If WordInfor(12, 1) + 1 = WordInfor(13, 1) AndAlso WordInfor(13, 1) + 1 = WordInfor(14, 1) AndAlso WordInfor(14, 1) + 1 = WordInfor(15, 1) Then
+                If WordInfor(16, 3) = 0 Then
+                    WordInfor(16, 3) = 1
+                    PlaySx2("鸟叫", False)
+                End If
+            ElseIf WordInfor(3, 1) + 1 = WordInfor(7, 1) AndAlso WordInfor(7, 1) + 1 = WordInfor(11, 1) AndAlso WordInfor(11, 1) + 1 = WordInfor(15, 1) Then
+                If WordInfor(16, 3) = 0 Then
+                    WordInfor(16, 3) = 1
+                    PlaySx2("鸟叫", False)
+                End If
+            End If
+            ' Only a fully row-ordered grid (or, failing that, a fully column-ordered one) is
+            ' checked as an answer. Character fy0 is taken from each of the four lines to form a
+            ' four-character word.
+            If WordInfor(0, 1) + 1 = WordInfor(1, 1) AndAlso WordInfor(1, 1) + 1 = WordInfor(2, 1) AndAlso WordInfor(2, 1) + 1 = WordInfor(3, 1) AndAlso WordInfor(4, 1) + 1 = WordInfor(5, 1) AndAlso WordInfor(5, 1) + 1 = WordInfor(6, 1) AndAlso WordInfor(6, 1) + 1 = WordInfor(7, 1) AndAlso WordInfor(8, 1) + 1 = WordInfor(9, 1) AndAlso WordInfor(9, 1) + 1 = WordInfor(10, 1) AndAlso WordInfor(10, 1) + 1 = WordInfor(11, 1) AndAlso WordInfor(12, 1) + 1 = WordInfor(13, 1) AndAlso WordInfor(13, 1) + 1 = WordInfor(14, 1) AndAlso WordInfor(14, 1) + 1 = WordInfor(15, 1) Then
+                h1 = WordInfor(0, 0) & WordInfor(1, 0) & WordInfor(2, 0) & WordInfor(3, 0)
+                h2 = WordInfor(4, 0) & WordInfor(5, 0) & WordInfor(6, 0) & WordInfor(7, 0)
+                h3 = WordInfor(8, 0) & WordInfor(9, 0) & WordInfor(10, 0) & WordInfor(11, 0)
+                h4 = WordInfor(12, 0) & WordInfor(13, 0) & WordInfor(14, 0) & WordInfor(15, 0)
+                cymf = Mid(h1, fy0, 1) & Mid(h2, fy0, 1) & Mid(h3, fy0, 1) & Mid(h4, fy0, 1)
+                hzSf = True
+            End If
+            '列
+            If Not hzSf AndAlso WordInfor(0, 1) + 1 = WordInfor(4, 1) AndAlso WordInfor(4, 1) + 1 = WordInfor(8, 1) AndAlso WordInfor(8, 1) + 1 = WordInfor(12, 1) AndAlso WordInfor(1, 1) + 1 = WordInfor(5, 1) AndAlso WordInfor(5, 1) + 1 = WordInfor(9, 1) AndAlso WordInfor(9, 1) + 1 = WordInfor(13, 1) AndAlso WordInfor(2, 1) + 1 = WordInfor(6, 1) AndAlso WordInfor(6, 1) + 1 = WordInfor(10, 1) AndAlso WordInfor(10, 1) + 1 = WordInfor(14, 1) AndAlso WordInfor(3, 1) + 1 = WordInfor(7, 1) AndAlso WordInfor(7, 1) + 1 = WordInfor(11, 1) AndAlso WordInfor(11, 1) + 1 = WordInfor(15, 1) Then
+                h1 = WordInfor(0, 0) & WordInfor(4, 0) & WordInfor(8, 0) & WordInfor(12, 0)
+                h2 = WordInfor(1, 0) & WordInfor(5, 0) & WordInfor(9, 0) & WordInfor(13, 0)
+                h3 = WordInfor(2, 0) & WordInfor(6, 0) & WordInfor(10, 0) & WordInfor(14, 0)
+                h4 = WordInfor(3, 0) & WordInfor(7, 0) & WordInfor(11, 0) & WordInfor(15, 0)
+                cymf = Mid(h1, fy0, 1) & Mid(h2, fy0, 1) & Mid(h3, fy0, 1) & Mid(h4, fy0, 1)
+                hzSf = True
+            End If
+            If hzSf Then
+                hzSf = False
+                ' The word is encoded in mode 1 with YSMM before comparison, because only the
+                ' first four characters of each Szcy entry are held in that form.
+                cymf = DcJmJmZf(cymf, 1, YSMM)
+                For i0 As Int32 = 0 To UBound(Szcy)
+                    Dim cy As String = Szcy(i0)
+                    If Mid(cy, 1, 4) = cymf Then
+                        hzSf = True
+                        Exit For
+                    End If
+                Next
+                ' On a match the music stops and the flower effect runs, and when online a fetched
+                ' tune plays. PartLockYN is then released and SeekImgRun is cleared.
+                If hzSf Then
+                    MyPlayer.URL = Nothing
+                    PartLockYN = True
+                    PartName = PartWay.flower
+                    Dim hbImg As New DownPartImg
+                    hbImg.h0 = Me.DisplayRectangle.Height
+                    hbImg.w0 = Me.DisplayRectangle.Width
+
+                    hbImg.flowerWay = 0
+                    hbImg.GetFlowerArr()
+                    If NetLinkYN Then
+                        Dim infor As String = getMusicFile()
+                        PlaySx(infor)
+                    End If
+                    PartLockYN = False
+                    SeekImgRun = False
+                End If
+            End If
+        End If
+    End Sub
+
+    Private Sub rnuSsYp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles rnuSsYp.Click
+        ' A score already downloaded is shown again without a new request.
+        If Not (srcBitmap Is Nothing) Then '滚动图片
+            ZjLockYN = False
+            rnuGbYp.Enabled = True
+            rnuSsYp.Enabled = False
+            Exit Sub
+        End If
+        ' The network check runs once; a positive result is kept in NetLinkYN.
+        If NetLinkYN = False Then
+            NetLinkYN = NetLinked()
+            If NetLinkYN = False Then
+                MeNet.RichTextBox1.Text = "网络不通无法找！"
+                rnuGbYp.Enabled = False
+                Exit Sub
+            End If
+        End If
+        Application.DoEvents()
+        MeGame.Cursor = New Cursor(DhGb)
+        Dim picPath As String
+        Dim cmStr As String = CType(MeNet.DataGridView1.CurrentCell.Value, String)
+        picPath = DirPath & "tempImg\" & cmStr & ".jpg"
+        Dim gifUrl As String = "http://www.scores.example/AutoMv/yp/" & cmStr & ".gif"
+        Dim gifImg As Bitmap   '教材图
+        Try
+            Dim cmImgReq As HttpWebRequest = CType(WebRequest.Create(gifUrl), HttpWebRequest)
+            ' The request gives up after 3000 ms and reports failure in the status box.
+            cmImgReq.Timeout = 3000
+            Dim cmImgRpn As HttpWebResponse = CType(cmImgReq.GetResponse, HttpWebResponse)
+            Dim receiveStream As System.IO.Stream = cmImgRpn.GetResponseStream()
+            gifImg = New Bitmap(receiveStream)
+            cmImgReq.Abort()
+            cmImgRpn.Close()
+            receiveStream.Dispose()
+        Catch ex As Exception
+            MeNet.RichTextBox1.Text = "找乐谱失败！"
+            rnuGbYp.Enabled = False
+            Exit Sub
+        End Try
+        gifImg = CType(DrawTransImage2(gifImg, 200), Bitmap)
+        ' ZjLockYN is held while the scroll position and the score image are replaced, so the
+        ' drawing thread does not read a half-set score. mX starts at the image width.
+        ZjLockYN = True
+        xMove = 0
+        yMove = 0
+        mX = gifImg.Width
+        srcBitmap = CType(gifImg.Clone, Bitmap)  '乐谱背景图片
+        ZjLockYN = False
+        rnuGbYp.Enabled = True
+        rnuSsYp.Enabled = False
+        gifImg.Dispose()
+        Me.Cursor = Cursors.Arrow
+    End Sub
+
+    Private Sub rnuGbYp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles rnuGbYp.Click
+        ' Only in 音乐词展 does closing hide the score. srcBitmap is kept, so reopening skips the
+        ' download.
+        If CxFs = "音乐词展" Then
+            ZjLockYN = True
+        End If
+        rnuGbYp.Enabled = False
+        rnuSsYp.Enabled = True
+    End Sub
+
+    Private Sub BackgroundWorker1_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs)
+        MeGame.Text = e.ProgressPercentage.ToString()  '进度
+    End Sub
+
+    Private Sub WebBrowser1_DocumentCompleted(ByVal sender As System.Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs)
+    End Sub
+
+    Private Sub gameweb_click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    End Sub
+
+    Private Sub WebBrowser1_NewWindow(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+        ' Only the first new-window request is cancelled.
+        If eCancel Then
+            e.Cancel = True '防止弹出新窗口
+            eCancel = False
+        End If
+    End Sub
+    ''' <summary>
+    ''' Returns to the default background: clears the web path and restores BackImg0 while the
+    ''' background is locked.
+    ''' </summary>
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        BackLockYN = True  '锁住背景图
+        BackDhzs = 1
+        BackImgWebPath = Nothing
+        BackImg = BackImg0
+        BackLockYN = False
+    End Sub
+End Class

@@ -1,0 +1,679 @@
+Imports System.Security.Cryptography
+Imports System.Text
+Imports System.IO.Ports
+Imports System.IO
+Imports System.Data.OleDb
+Imports System.Data
+Imports ICSharpCode.SharpZipLib.Zip
+Imports ICSharpCode.SharpZipLib.Checksums
+Imports System.Web.UI
+Imports SHDocVw
+Imports mshtml
+Imports ICSharpCode
+Imports System.Data.SqlClient
+Imports System.Runtime.InteropServices
+Imports WMPLib
+
+
+Partial Public Class FormNet
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Acts only in "音乐词展" mode; each player state sets its own MjpdNo code (1, 2, 3, 6, 8, 9, 10).
+    ''' </summary>
+    Private Sub MPlayer_PlayStateChange(ByVal sender As Object, ByVal e As WMPLib.WMPPlayState)
+        If CxFs = "音乐词展" Then
+            If MyPlayer.playState = WMPPlayState.wmppsPlaying Then
+                '正在播放 
+                MjpdNo = 3
+                TextLockYN = True
+                ' The media's Author attribute is stored in Word.py while TextLockYN is raised,
+                ' and it is lowered right after.
+                Word.py = MyPlayer.currentMedia.getItemInfo("Author")
+                TextLockYN = False
+                BackLockYN = False
+                mnuPlay.Text = "停止播放"
+            ElseIf MyPlayer.playState = WMPPlayState.wmppsPaused Then
+                '暂停播放
+                MjpdNo = 2
+            ElseIf MyPlayer.playState = WMPPlayState.wmppsStopped Then
+                '停止播放 
+                MjpdNo = 1
+                mnuPlay.Text = "开始播放"
+                mnuStop.Enabled = False
+                mnuPlay.Image = My.Resources.play
+            ElseIf MyPlayer.playState = WMPPlayState.wmppsBuffering Then
+                '正在缓冲    
+                MjpdNo = 6
+                mnuPlay.Text = "正在缓冲..."
+            ElseIf MyPlayer.playState = WMPPlayState.wmppsMediaEnded Then
+                '播放媒体结束
+                MjpdNo = 8
+                czYN = False
+                mnuPlay.Image = My.Resources.play
+                mnuStop.Enabled = False
+            ElseIf MyPlayer.playState = WMPPlayState.wmppsTransitioning Then
+                '准备
+                MjpdNo = 9
+            ElseIf MyPlayer.playState = WMPPlayState.wmppsReady Then
+                MjpdNo = 10
+            End If
+        End If
+    End Sub
+
+    Private Sub TreeView1_BeforeSelect(sender As Object, e As System.Windows.Forms.TreeViewCancelEventArgs) Handles TreeView1.BeforeSelect
+        Try
+            ' SelectedNode is Nothing before the first selection; the resulting error is
+            ' swallowed. Otherwise the previously selected node is collapsed before the new one is
+            ' selected.
+            TreeView1.SelectedNode.Collapse()
+        Catch ex As Exception
+        End Try
+    End Sub
+    Private Sub TreeView1_MouseEnter(sender As Object, e As System.EventArgs) Handles TreeView1.MouseEnter
+    End Sub
+
+    Private Sub TreeView1_MouseLeave(sender As Object, e As System.EventArgs) Handles TreeView1.MouseLeave
+    End Sub
+    Private Sub DataGridView1_SizeChanged(sender As Object, e As System.EventArgs) Handles DataGridView1.SizeChanged
+        ' Ignored until blnStart is set.
+        If Not blnStart Then Exit Sub
+        ' Only the first column is resized, to the grid width minus 10; 400 gives 390.
+        If DataGridView1.RowCount > 0 Then MeNet.DataGridView1.Columns(0).Width = DataGridView1.Width - 10
+    End Sub
+
+    Private Sub mnuYjxtpz_Click(sender As System.Object, e As System.EventArgs) Handles mnuYjxtpz.Click
+        Dim NewForm As Form = New FormSet()
+
+        NewForm.ShowDialog()
+
+    End Sub
+
+    Private Sub WebBrowser1_ProgressChanged(sender As Object, e As WebBrowserProgressChangedEventArgs)
+        Try
+            If e.CurrentProgress >= 0 And e.MaximumProgress > 0 Then
+                ' Scales the page progress to the bar range; 30 of 120 with Maximum 100 gives 25.
+                ' A Value above Maximum raises an error, which the Catch swallows.
+                ProgressBar1.Value = CInt(e.CurrentProgress / e.MaximumProgress * MeNet.ProgressBar1.Maximum)
+
+            Else
+                MeNet.ProgressBar1.Value = 0
+                MeNet.ProgressBar1.Visible = False
+            End If
+        Catch ex As Exception
+        End Try
+
+    End Sub
+
+    Private Sub mnuSave_Click(sender As System.Object, e As System.EventArgs) Handles mnuSave.Click
+        Dim n As Integer = MeNet.DataGridView1.RowCount - 1
+        If n < 5 Then
+            RichTextBox1.Text = "词句数目过少！"
+            Exit Sub
+        End If
+        Dim Keys As New ArrayList
+        Dim Lens As New ArrayList
+        Dim str As New System.Text.StringBuilder()
+        Dim i, j As Integer, temp As String
+        ' Indices 0 to 100 are read, so at most 101 rows are used; fewer than 6 rows are rejected
+        ' above.
+        If n > 100 Then n = 100
+
+        For i = 0 To n
+            temp = MeNet.DataGridView1.Rows.Item(i).Cells(0).Value
+            ' In VB a String compared with Nothing is also True for "", so this test already stops
+            ' at a blank cell.
+            If temp = Nothing Then
+                Exit For '连续输入
+            ElseIf temp = "" Then
+                Exit For '跳行输入
+            End If
+            Keys.Add(temp)
+            '数据按行读取比较让人知道数据的组成顺序，
+            '其中第一字符个数在前面，第二字符个数在后面，第三个在前，第四个在后，...。
+            Lens.Add(Len(temp))
+        Next
+
+        Dim arrKeys(Keys.Count - 1) As String
+        Dim array_len(Lens.Count - 1) As Integer
+
+        '将两个可变长的数组转换为两个固定长度的数组，方便排序
+        For j = 0 To Keys.Count - 1
+            arrKeys(j) = Keys.Item(j)
+            array_len(j) = Lens.Item(j)
+        Next
+        '排序
+        Array.Sort(array_len, arrKeys)
+        Try
+            '保存文件
+            Dim fname, MyStr As String
+            fname = DirPath + "data\temp.txt"
+            Dim SW As New System.IO.StreamWriter(fname, False, System.Text.Encoding.Default)
+            SW.WriteLine("免费版本中转存数目受限制！" + vbCrLf)
+            ' Phrases are written two per line, shortest first. With an odd count the last,
+            ' longest phrase is not written; 7 phrases give the pairs (0,1), (2,3) and (4,5).
+            For j = 0 To Keys.Count - 2 Step 2
+                MyStr = arrKeys(j) + Space(4) + arrKeys(j + 1)
+                SW.WriteLine(MyStr) '第二数据项
+            Next
+            SW.Close()
+            Keys.Clear()
+            Lens.Clear()
+            arrKeys = Nothing
+            array_len = Nothing
+
+            System.Diagnostics.Process.Start(fname)
+        Catch ex As Exception
+
+
+        End Try
+    End Sub
+
+    Private Sub mnuFj_Click(sender As System.Object, e As System.EventArgs) Handles mnuFj.Click
+        If CxFs = "英语" Then
+            Dim NewForm As Form = New FormMain()
+            NewForm.Text = "英语单词分解"
+            NewForm.Show()
+        End If
+    End Sub
+    Private Sub FormNet_SizeChanged(sender As Object, e As System.EventArgs) Handles Me.SizeChanged
+        If CxFs = "词展" AndAlso Me.WindowState = FormWindowState.Normal Then
+            If czYN Then czYN = False
+        End If
+    End Sub
+
+    Private Sub mnuScbPj_Click(sender As System.Object, e As System.EventArgs) Handles mnuScbPj.Click
+        Dim PjF As String
+        If CxFs = "英语" Then
+            PjF = DirPath + "data\scbEng.txt"
+        Else
+            PjF = DirPath + "data\scb.txt"
+        End If
+
+        If File.Exists(PjF) Then
+            System.Diagnostics.Process.Start(PjF)
+        Else
+            RichTextBox1.Text = "文件受损！"
+        End If
+
+    End Sub
+
+    Private Sub FLPJ_Click(sender As System.Object, e As System.EventArgs) Handles mnuPj.Click
+        If CxFs = "英语" Then Exit Sub
+        If Not pjMs Then
+            pjMs = True
+            ' An open FormPj is reused rather than created again; the panel is placed against the
+            ' right edge of MeNet.
+            If Application.OpenForms.Item("FormPj") Is Nothing Then
+                MePj = New FormPj()
+            End If
+            MePj.Show()
+            MePj.Left = MeNet.Left + MeNet.Width
+            MePj.Top = Me.Top
+        Else
+            MePj.Hide()
+            pjMs = False
+        End If
+
+    End Sub
+
+    Private Sub 查同ToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles 查同ToolStripMenuItem.Click
+        Dim fExc, fYcd As String
+        fExc = "d:\EXC.txt"
+        Dim arrExc As String()
+        arrExc = Nothing
+        Dim jg As Boolean
+        jg = ReadFileToArray(fExc, arrExc)
+        Array.Sort(arrExc)
+
+        fYcd = "d:\YCD.txt"
+        Dim arrYcd As String()
+        arrYcd = Nothing
+        jg = ReadFileToArray(fYcd, arrYcd)
+
+        Dim MyJG As Integer
+        Dim temp As String
+        For i = 0 To arrYcd.Length - 1
+            temp = arrYcd(i)
+            ' Separators are tried by kind in this fixed order, not by position: "甲；乙，丙" is cut at
+            ' "，" and gives "甲；乙".
+            MyJG = InStr(temp, "，")
+            If MyJG = 0 Then
+                MyJG = InStr(temp, "？")
+                If MyJG = 0 Then
+                    MyJG = InStr(temp, "-")
+                    If MyJG = 0 Then
+                        MyJG = InStr(temp, "—")
+                        If MyJG = 0 Then
+                            MyJG = InStr(temp, "；")
+                        End If
+                    End If
+                End If
+            End If
+
+            If MyJG > 0 Then
+                temp = Mid$(temp, 1, MyJG - 1)
+            End If
+            MyJG = -1
+            For k = 0 To arrExc.Length - 1
+                ' This is a substring search. When a line starts with a separator, temp is empty
+                ' and InStr returns 1, so that line is marked as soon as arrExc has any entry.
+                MyJG = InStr(arrExc(k), temp)
+                If MyJG > 0 Then
+                    ' A leading "N" marks YCD lines whose key appears inside some EXC line.
+                    arrYcd(i) = "N" + arrYcd(i)
+                    Exit For
+                End If
+            Next
+            ' The title bar shows the current index as progress.
+            Me.Text = i
+
+        Next
+
+        Dim fnew As String
+        fnew = "d:\YES.txt"
+
+        Dim SW As New System.IO.StreamWriter(fnew, False, System.Text.Encoding.Default)
+        For i = 0 To arrYcd.Length - 1
+
+            SW.WriteLine(arrYcd(i))
+        Next
+        SW.Close()
+        arrExc = Nothing
+        MsgBox("ok")
+
+
+    End Sub
+
+    Private Sub 从网页上自动取拼音ToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles 从网页上自动取拼音ToolStripMenuItem.Click
+        Dim fExc As String
+        fExc = "d:\YCD.txt"
+        Dim arrExc As String()
+        arrExc = Nothing
+        Dim jg As Boolean
+        jg = ReadFileToArray(fExc, arrExc)
+        If Not jg Then Exit Sub
+        Dim arrYcd(arrExc.Length - 1) As String
+
+        Const CLSID_ShellWindows As String = _
+      "9BA05972-F6A8-11CF-A442-00A0C90A8F39"
+
+        Dim shellWins As ShellWindows = Activator.CreateInstance( _
+         Type.GetTypeFromCLSID( _
+         New Guid(CLSID_ShellWindows)))
+
+        Dim loc As Integer
+        Dim temp, temp1, temp2 As String
+        ' pys and cys are aligned character for character (24 each), so a tone vowel maps to the
+        ' plain letter at the same index and tone-marked ü becomes v: "hǎo" gives "hao", "nǚ"
+        ' gives "nv".
+        Dim pys As String = "āáǎàīíǐìēéěèūúǔùōóǒòǖǘǚǜ"
+        Dim cys As String = "aaaaiiiieeeeuuuuoooovvvv"
+
+        For j = 0 To arrExc.Length - 1
+            temp = Trim(arrExc(j))
+            temp1 = Nothing
+            ' Only the text after the last space is kept, so "你好 nǐhǎo" gives "nihao", but "nǐ
+            ' hǎo" gives just "hao".
+            loc = InStrRev(temp, " ")
+            If loc > 0 Then '带汉字和拼音
+                temp1 = Mid$(temp, loc + 1)
+            Else
+                temp1 = temp
+            End If
+            temp = Nothing
+            For i = 0 To temp1.Length - 1
+                temp2 = temp1.Chars(i)
+                ' InStr is 1-based, hence loc - 1 when indexing cys. Uppercase tone letters are
+                ' not in the table and pass through unchanged.
+                loc = InStr(pys, temp2)
+                If loc > 0 Then
+                    temp += cys.Chars(loc - 1)
+                Else
+                    temp += temp1.Chars(i)
+                End If
+            Next
+            arrYcd(j) = temp
+
+            Me.Text = j
+        Next
+
+        Dim fnew As String
+        fnew = "d:\YES.txt"
+
+        Dim SW As New System.IO.StreamWriter(fnew, False, System.Text.Encoding.Default)
+        For i = 0 To arrYcd.Length - 1
+
+            SW.WriteLine(arrYcd(i))
+
+        Next
+        SW.Close()
+        arrExc = Nothing
+        MsgBox("ok")
+
+
+    End Sub
+
+    Private Sub ToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem1.Click
+        Dim str As String = Trim(RichTextBox1.Text)
+        If str = Nothing Then Exit Sub
+        ' The result is appended after the original text rather than replacing it; a blank box
+        ' does nothing.
+        str += "加密结果：" + DcJmJmZf(str, "1", YSMM)
+        RichTextBox1.Text = str
+    End Sub
+    Private Sub DataGridView1_CellContentClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
+
+    End Sub
+
+    Private Sub DataGridView1_CellEndEdit(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellEndEdit
+
+    End Sub
+
+    Private Sub DataGridView1_CellValueChanged(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellValueChanged
+        ' Only the first cell of row 0 decides whether the browser is shown, whichever cell
+        ' changed.
+        Dim str As String = DataGridView1.Rows(0).Cells(0).Value
+        If str = Nothing Then
+            WebBrowser1.Visible = True
+            mnuPj.Enabled = False
+        Else
+            WebBrowser1.Visible = False
+            Try
+                ' treePath may not be filled yet; the error is swallowed and mnuPj keeps its
+                ' state.
+                If treePath(0) <> "娱乐" Then
+                    mnuPj.Enabled = True
+                End If
+            Catch ex As Exception
+            End Try
+
+        End If
+    End Sub
+
+    Private Sub mnuTCBox_MouseUp(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles mnuTCBox.MouseUp
+        If Not blnStart Then Exit Sub
+        Dim str As String = sender.text
+        If str = "原库" Then
+
+        ElseIf str = "新库" Then
+
+            ' WordInfor holds 11 columns per record (0 to 10 are read below), so Length / 11 is
+            ' the record count; 660 elements give 60 records, which still counts as too few.
+            Dim n As Integer = CInt(WordInfor.Length / 11)
+            If n <= 60 Then '库2: “不够60条不能保存到新库，转到原库！”
+                RichTextBox1.Text = "词目数少无需到新库中搜索！"
+                sender.text = "原库"
+
+            Else
+                ' While FormGame.ylYN is set, the box reverts to "原库" instead of rebuilding.
+                If Not FormGame.ylYN Then
+                    mnuGxjg_Click(sender, e)
+                    mnuTCBox.Text = "新库"
+                Else
+                    sender.text = "原库"
+                End If
+
+            End If
+
+        End If
+        If CxFs = "词句考场" Then
+            ' In this mode only index 0 may stay selected.
+            If mnuTCBox.SelectedIndex > 0 Then
+                mnuTCBox.SelectedIndex = 0
+                RichTextBox1.Text = "暂不提供！"
+            End If
+
+        End If
+    End Sub
+    Private Sub mnuGxjg_Click(sender As Object, e As System.EventArgs) Handles mnuGxjg.Click
+        ModSub.PlaySx2("tick", True)
+
+        MeNet.Cursor = New Cursor(DhGb)
+        MeNet.ProgressBar1.Value = 10
+        Dim n As Integer
+        Dim ChineseStr, EnglishStr, JpStr, DhCtStr, StrtimeS As String
+        Dim wid, sx, cjds As Integer
+        Dim YwStr, WxxYs, WnStr, ChxStr As String
+        Dim tablename, pathandname, cstring, SqlStr As String
+        Dim mycmd As OleDbDataAdapter
+        Dim mydc As OleDbCommand
+        If CxFs = "英语" Then
+            '修正词库中记录
+            Dim StrArray() As String = Nothing '
+            Dim StrLeft As String
+            StrLeft = DataGridView1.CurrentCell.Value
+            SeekXsdc(StrLeft, StrArray)
+            If StrArray IsNot Nothing Then
+                Dim mUpper, i As Integer
+                Dim BackStr As String = Nothing
+                mUpper = UBound(StrArray)
+
+                ' Results are copied only when there are at least two entries; a single match
+                ' leaves CyjlStr unchanged.
+                If mUpper >= 1 Then
+
+                    For i = 0 To mUpper
+                        BackStr += StrArray(i) + vbCrLf
+                    Next
+                End If
+
+
+                ProgressBar1.Value = 100
+
+
+                If BackStr <> Nothing Then
+                    TextLockYN = True
+                    CyjlStr = BackStr
+                    TextLockYN = False
+                End If
+
+            Else
+                RichTextBox1.Text = "没找到相似词！"
+            End If
+            ProgressBar1.Value = 0
+            Me.Cursor = Cursors.Arrow
+            MeNet.ProgressBar1.Visible = False
+            Exit Sub
+        End If
+
+
+
+        Dim cxd As String
+
+        Dim ckset As New DataSet
+        mydc = Nothing
+        cxd = DirPath & "data\hzck.db"
+        Dim JmTemp As String
+        If File.Exists(cxd) Then
+            Dim JeCg As Boolean
+            ' The "out" pass is expected to leave its output at hzckme.db, which is the file
+            ' checked and renamed next.
+            JeCg = JmjmFile(cxd, YSMM, "out") '解密打开
+            JmTemp = DirPath & "data\hzckme.db"
+            MeNet.ProgressBar1.Value = 20
+            If Not JeCg Then
+                MeNet.RichTextBox1.Text = "更新结果库失败！"
+                If File.Exists(JmTemp) Then
+                    File.Delete(JmTemp)
+                End If
+                Exit Sub
+            End If
+            '更名操作
+            Dim myname1 As String
+            myname1 = DirPath & "data\hzck.mdb"
+            Try
+                ' Rename raises an error when the target already exists, so any leftover hzck.mdb
+                ' is removed first.
+                If File.Exists(myname1) Then
+                    File.Delete(myname1)
+                End If
+                If File.Exists(JmTemp) Then
+                    Rename(JmTemp, myname1)
+                End If
+            Catch ex As Exception
+                MeNet.RichTextBox1.Text = "词库文件损坏！"
+                Try
+                    If File.Exists(JmTemp) Then
+                        File.Delete(JmTemp)
+                    End If
+                    If File.Exists(myname1) Then
+                        File.Delete(JmTemp)
+                    End If
+                Catch ax As Exception
+
+                End Try
+
+                Exit Sub
+            End Try
+        Else
+            MeNet.RichTextBox1.Text = "词库文件损坏！"
+            Exit Sub
+        End If
+        MeNet.ProgressBar1.Value = 20
+        tablename = "cxjg"
+
+        pathandname = DirPath & "data\hzck.mdb"
+
+        cstring = "Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:Database Password = "
+        cstring += "YOUR_DB_PASSWORD" + ";Data Source = " + pathandname
+
+        Dim myconn As New OleDbConnection(cstring)
+
+        ' Clearing cxjg first means the table holds only the records inserted below. A failed
+        ' delete is swallowed and the inserts still run.
+        SqlStr = "delete from " + tablename + " "
+        Try
+            myconn.Open()
+            mycmd = New OleDbDataAdapter(SqlStr, myconn)
+            mydc = New OleDbCommand(SqlStr, myconn)
+            mydc.ExecuteNonQuery()
+            myconn.Close()
+        Catch ex As Exception
+
+            myconn.Close()
+        End Try
+        MeNet.ProgressBar1.Value = 30
+
+        n = CInt(WordInfor.Length / 11)
+        myconn.Open()
+        Dim sjckYn As Boolean = True
+        For sx = 0 To n - 1
+            wid = WordInfor(sx, 0)
+            YwStr = WordInfor(sx, 1)
+            WxxYs = WordInfor(sx, 2)
+            JpStr = WordInfor(sx, 3)
+            EnglishStr = WordInfor(sx, 4)
+            WnStr = WordInfor(sx, 5)
+            ChxStr = WordInfor(sx, 6)
+            ChineseStr = WordInfor(sx, 7)
+            DhCtStr = WordInfor(sx, 8)
+            ' An empty column 9 defaults cjds to 3; otherwise the text is converted to Integer.
+            If WordInfor(sx, 9) = "" Then
+                cjds = 3
+            Else
+                cjds = WordInfor(sx, 9) '影响程序地方（按钮4...7）（ 2 + 2 ..）新顺序恢复？
+            End If
+
+            StrtimeS = WordInfor(sx, 10)
+
+            '修改之处 9-13，19-23的19-20行,24增加20-21行，对应表中的数据（给浮动窗体地屏幕设置的
+            SqlStr = "insert into " + tablename + "  "
+            ' The eleven placeholders are positional because OLE DB ignores parameter names, so
+            ' the value order in the array below must match the column order of table cxjg.
+            SqlStr += "values (?,?,?,?,?,?,?,?,?,?,?)"
+
+            Try
+
+                mydc = New OleDbCommand(SqlStr, myconn)
+                For Each FieldValue As String In New String() {CStr(wid), YwStr, WxxYs, JpStr, EnglishStr, WnStr, ChxStr, ChineseStr, DhCtStr, CStr(cjds), StrtimeS}
+                    ' A Nothing field is sent as "" so no parameter is null.
+                    mydc.Parameters.AddWithValue("?", If(FieldValue, ""))
+                Next
+                mydc.ExecuteNonQuery()
+
+
+            Catch ex As Exception
+
+                myconn.Close()
+                ' The first failing row stops the loop; since sjckYn is then False, nothing is
+                ' re-encrypted and hzck.mdb is deleted below, so hzck.db keeps its old content.
+                sjckYn = False
+                MeNet.RichTextBox1.Text = "更新失败！"
+                Exit For
+
+            End Try
+
+        Next
+        myconn.Close()
+        MeNet.ProgressBar1.Value = 60
+        If sjckYn Then
+            If File.Exists(pathandname) Then
+                Try
+                    Dim mydstr As String = DirPath & "data\hzckmi.mdb"
+                    If File.Exists(mydstr) Then
+                        File.Delete(mydstr)
+                    End If
+
+                    Dim jg As Boolean
+
+                    ' Judging by the rename below, the "in" pass writes its output to hzckmi.mdb,
+                    ' which is why a stale copy is deleted first.
+                    jg = JmjmFile(pathandname, YSMM, "in") '加密原库
+
+                    If jg Then
+                        JmTemp = DirPath & "data\hzck-bak.db"
+                        Dim myold As String = DirPath & "data\hzck.db"
+                        ' The backup is made only on the first successful run; later runs keep
+                        ' that first copy and simply delete hzck.db.
+                        If Not File.Exists(JmTemp) Then
+                            Rename(myold, JmTemp) '保留原库
+                        End If
+                        File.Delete(myold)
+                        pathandname = DirPath & "data\hzckmi.mdb"
+                        Rename(pathandname, myold)
+                        File.Delete(pathandname)
+
+                        RichTextBox1.Text = "更新成功！"
+                    Else
+                        RichTextBox1.Text = "更新失败！"
+                    End If
+
+
+                Catch ex As Exception
+
+                End Try
+            End If
+        Else
+            RichTextBox1.Text = "更新失败！"
+        End If
+        ' Reached after both success and failure, so the decrypted hzck.mdb does not remain after
+        ' this point.
+        pathandname = DirPath & "data\hzck.mdb"
+        If File.Exists(pathandname) Then
+            File.Delete(pathandname)
+        End If
+        MeNet.ProgressBar1.Value = 100
+
+        Me.Cursor = Cursors.Arrow
+        Try
+            ckset.Dispose()
+            ckset.Dispose()
+            mydc.Dispose()
+            myconn.Dispose()
+        Catch ex As Exception
+
+        End Try
+
+        ' hzck.gif is removed from the Internet cache folder on every run that reaches here.
+        ChineseStr = System.Environment.GetFolderPath(Environment.SpecialFolder.InternetCache) + "\"
+        pathandname = ChineseStr + "hzck.gif"
+        If File.Exists(pathandname) Then
+            File.Delete(pathandname)
+        End If
+
+        MeNet.ProgressBar1.Value = 0
+        MeNet.ProgressBar1.Visible = False
+    End Sub
+    
+End Class
