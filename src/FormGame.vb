@@ -1019,4 +1019,17 @@ Partial Public Class FormGame
         BackImg = BackImg0
         BackLockYN = False
     End Sub
+    '绘图线程：逐层画背景、前景、文字、粒子、滚动层（见多媒体问题）
+    Private Sub ShowDmt()
+    End Sub
+
+    Private Sub FormGame_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+    End Sub
+
+    Private Sub FormGame_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs)
+    End Sub
+
+    '把成语接龙画成滚动图片（见多媒体问题）
+    Public Shared Sub DrawCyjl()
+    End Sub
 End Class

@@ -42,10 +42,8 @@ Partial Public Class FormNet
         audoChinaOk = zwyysc()
 
         drives = DriveInfo.GetDrives '列出所有的驱动器，drives[i].Name是名称
-        ' This keeps DirPath up to and including its first backslash, e.g. "D:\", the same form
-        ' DriveInfo.Name uses. If DirPath has no backslash, InStr gives 0, Mid returns "" and no
-        ' drive matches.
-        yfjb = Mid(DirPath, 1, InStr(DirPath, "\"))  '查找程序所在盘符
+        ' The root of DirPath, e.g. "D:\" (or "/"), is the same form DriveInfo.Name uses.
+        yfjb = Path.GetPathRoot(DirPath)  '查找程序所在盘符
         For j = 0 To UBound(drives)
             If drives(j).Name = yfjb Then
                 freeSpace = drives(j).TotalFreeSpace     '取盘大小
@@ -96,7 +94,7 @@ Partial Public Class FormNet
             End If
         End If
 
-        Me.Text = "清词丽句 V " & NetBbh
+        Me.Text = "清词丽句 V " & BdBbh
         If DmtmsYN = "DMT" And NetLinkYN Then
             Dim mythdsj As New Thread(AddressOf GetSjBackImgName)
             mythdsj.Start()
