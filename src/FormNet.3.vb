@@ -25,17 +25,15 @@ Partial Public Class FormNet
             Me.Size = New Size(275, SCREEN_H - 40)
         End If
 
-        If NetLinkYN Then
-            '查记录数体现本地数据库是否进行了更新
-            strData = DirPath & "data\hzck.mdb"
-            strSql = "select ID from hzck"
-            Dim strOK As Boolean = DataSeek(strData, "hzck", strSql)
-            If strOK Then
-                '动态数据库中记录数------------------------------------
-                recodNum = MdbTable.Rows.Count  '动态汉字库中表的记录数
-                MdbTable.Dispose()
-                MdbRow.Delete()
-            End If
+        '查记录数体现本地数据库是否进行了更新
+        strData = DirPath & "data\hzck.mdb"
+        strSql = "select ID from hzck"
+        Dim strOK As Boolean = DataSeek(strData, "hzck", strSql)
+        If strOK Then
+            '动态数据库中记录数------------------------------------
+            recodNum = MdbTable.Rows.Count  '动态汉字库中表的记录数
+            MdbTable.Dispose()
+            MdbRow.Delete()
         End If
 
         curePage = 1
@@ -173,7 +171,7 @@ Partial Public Class FormNet
                 yfjb = ReadXml(strPicName, "背景图来源", "title")
                 ' A value matching none of the cases leaves BackImgType unchanged.
                 Select Case yfjb
-                    Case " 照片图片目录"
+                    Case "照片图片目录"
                         BackImgType = BackImgSelectType.照片图片目录
                     Case "软件收藏"
                         BackImgType = BackImgSelectType.软件收藏
@@ -389,7 +387,7 @@ Partial Public Class FormNet
 
     End Sub
 
-    Private Sub mnuTextBox_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub mnuTextBox_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles RichTextBox1.KeyUp
         Dim strTemp As String
 
         strTemp = Microsoft.VisualBasic.Strings.Right(Trim(RichTextBox1.Text), 1)
@@ -406,7 +404,7 @@ Partial Public Class FormNet
         End If
     End Sub
 
-    Private Sub mnuTextBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTextBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RichTextBox1.TextChanged
         If blnStart = False Then   '窗体初始化完毕
             Exit Sub
         End If

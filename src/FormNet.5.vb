@@ -338,10 +338,9 @@ Partial Public Class FormNet
             Dim ii As Integer
             kk = DataGridView1.CurrentCell.RowIndex
             ii = DataGridView1.CurrentCell.ColumnIndex
-            ' The grid shows two entries per row, so entry = row * 2 + column. For example, row 3,
-            ' column 1 is entry 7. Column 8 holds ZF and column 9 holds JB.
-            Dim zf As String = WordInfor(kk * 2 + ii, 8)
-            Dim jb As Integer = WordInfor(kk * 2 + ii, 9)
+            ' The grid shows one entry per row. Column 8 holds ZF and column 9 holds JB.
+            Dim zf As String = WordInfor(kk, 8)
+            Dim jb As Integer = WordInfor(kk, 9)
             If zf <> Nothing Then
                 Dim zfSql As String = zf.Replace("'", "''")
                 ' Antonyms are looked up at the mirrored level 6 - JB (1 with 5, 2 with 4, 3 with
@@ -409,7 +408,7 @@ Partial Public Class FormNet
             ' Here the space comes before the word, unlike the antonym query, so the word must
             ' follow a space inside JY.
             sltsql = "select * from jycb where (instr(JY,' " & s0.Replace("'", "''") & "') > 0)"
-            blnYeah = DataSeek(DirPath & "data\" & "yyjf.mdb", "fycb", sltsql)
+            blnYeah = DataSeek(DirPath & "data\" & "yyjf.mdb", "jycb", sltsql)
 
             If blnYeah = True Then
                 tableMax = MdbTable.Rows.Count
@@ -440,8 +439,8 @@ Partial Public Class FormNet
             Dim ii As Integer
             kk = DataGridView1.CurrentCell.RowIndex
             ii = DataGridView1.CurrentCell.ColumnIndex
-            Dim zf As String = WordInfor(kk * 2 + ii, 8)
-            Dim jb As Integer = WordInfor(kk * 2 + ii, 9)
+            Dim zf As String = WordInfor(kk, 8)
+            Dim jb As Integer = WordInfor(kk, 9)
 
             If zf <> Nothing Then
                 Dim zfSql As String = zf.Replace("'", "''")

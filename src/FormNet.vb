@@ -99,6 +99,7 @@ Partial Public Class FormNet
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        myWeb0 = WebBrowser1
     End Sub
 
     'Form 重写 Dispose，以清理组件列表。

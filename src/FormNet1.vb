@@ -89,7 +89,7 @@ Partial Public Class FormNet
 
     End Sub
 
-    Private Sub WebBrowser1_ProgressChanged(sender As Object, e As WebBrowserProgressChangedEventArgs)
+    Private Sub WebBrowser1_ProgressChanged(sender As Object, e As WebBrowserProgressChangedEventArgs) Handles WebBrowser1.ProgressChanged
         Try
             If e.CurrentProgress >= 0 And e.MaximumProgress > 0 Then
                 ' Scales the page progress to the bar range; 30 of 120 with Maximum 100 gives 25.
@@ -518,7 +518,7 @@ Partial Public Class FormNet
                         File.Delete(JmTemp)
                     End If
                     If File.Exists(myname1) Then
-                        File.Delete(JmTemp)
+                        File.Delete(myname1)
                     End If
                 Catch ax As Exception
 
@@ -676,4 +676,179 @@ Partial Public Class FormNet
         MeNet.ProgressBar1.Visible = False
     End Sub
     
+    '回车键开始搜索，回车不进入输入框
+    Private Sub RichTextBox1_KeyDown(sender As Object, e As KeyEventArgs) Handles RichTextBox1.KeyDown
+        If e.KeyCode = Keys.Enter Then e.SuppressKeyPress = True
+    End Sub
+
+    Private gjdSz() As TreeNode   '进入音码字母表前的根结点
+
+    '树状视图：定查询方式，添加子结点，在结点上查询或提示输入
+    Private Sub TreeView1_AfterSelect(sender As Object, e As TreeViewEventArgs) Handles TreeView1.AfterSelect
+        Dim tn As TreeNode = e.Node
+        If gjdSz IsNot Nothing Then  '音码字母表
+            If tn.Text = "返回" Then
+                TreeView1.Nodes.Clear()
+                TreeView1.Nodes.AddRange(gjdSz)
+                gjdSz = Nothing
+            Else
+                GetHyck("", tn.Text)
+            End If
+            Exit Sub
+        End If
+        treePath = tn.FullPath.Split("\"c)
+        CxFs = treePath(0)
+        Dim zjd As String = Nothing  '子结点
+        Select Case tn.FullPath
+            Case "记录号" : zjd = "第一页,上一页,下一页,最后一页,指定页"
+            Case "词目" : zjd = "任意个字,第一个字,第二个字,第三个字,第四个字,最后一字,包含某字,第一二字,第一三字,第一四字,第二三字,第二四字,第三四字"
+            Case "字数" : zjd = "1字,2字,3字,4字,5字,6字,7字,8字,9字,10字,11字以上"
+            Case "句子" : zjd = "4字,5字,6字,7字,8字,9字,10字,11字,12字,13字,14字,15字,16字,17字以上"
+            Case "叠字" : zjd = "AA,ABB,AAB,ABA,ABC,AABC,ABAC,ABCA,ABBC,ABCB,ABCC,AABB"
+            Case "词性" : zjd = "名词,动词,形容,其它,句子"
+            Case "词性\名词" : zjd = "人物,动物,植物,器物,景物,时间,空间,人性,人生,人文,情感,事物,社会"
+            Case "词性\动词" : zjd = "动作,行为,存在,变化,心理,意愿,趋向,判断,使令"
+            Case "词性\形容" : zjd = "形状,性质,状态,量值"
+            Case "词性\其它" : zjd = "数词,量词,代词,叹词,连词"
+            Case "词性\句子" : zjd = "风光,意志,事业,哲理,情感,战争,时光,生活,爱心,励志"
+            Case "结构" : zjd = "主谓,并列,偏正,动宾,补充,其它"
+            Case "趣味" : zjd = "动物类,植物类,数字类,人体类"
+            Case "趣味\动物类" : zjd = "走兽类,飞禽类,昆虫类,爬游类"
+            Case "趣味\植物类" : zjd = "树木,花草,根叶果"
+            Case "趣味\数字类" : zjd = "零无半少空倍多,一单只孤独,二两三四五,六七八九十,百千万亿多"
+            Case "趣味\人体类" : zjd = "头部,四肢,躯体"
+            Case "英语" : zjd = "词缀,词汇,句子,收藏本"
+            Case "英语\词缀" : zjd = "前缀,后缀,词根"
+            Case "英语\词汇" : zjd = "词意,级别"
+            Case "英语\词汇\级别" : zjd = "小学英语,初中英语,高中英语,高考英语,新概念英语,自考英语,大学英语四级,大学英语六级,GRE英语,MBA英语,托福英语,雅思英语,研究生考试英语,职称英语,大学英语词组,全部"
+            Case "英语\词汇\级别\小学英语" : zjd = "小学一年级,小学二年级,小学三年级,小学四年级,小学五年级,小学六年级"
+            Case "英语\词汇\级别\新概念英语" : zjd = "新概念英语第一册,新概念英语第二册,新概念英语第三册,新概念英语第四册"
+            Case "英语\词汇\级别\职称英语" : zjd = "职称英语A类,职称英语B类,职称英语C类"
+            Case "英语\句子" : zjd = "英语短句"
+        End Select
+        If zjd IsNot Nothing Then
+            fill_treeleaf(zjd.Split(","c), 1)
+            tn.Expand()
+        End If
+        Select Case CxFs
+            Case "结果库总"
+                GetSeekData(DirPath & "data\hzck.mdb", "cxjg", "select * from cxjg")
+            Case "记录号"
+                If tn.Level = 0 Then SrTs("可在此输入记录号搜索！") Else GetHyck(tn.Parent.Text, tn.Text)
+            Case "字数", "句子", "叠字", "结构", "词性"
+                If tn.Level > 0 Then GetHyck(tn.Parent.Text, tn.Text)
+            Case "趣味"
+                If tn.Level = 2 Then GetHyck(tn.Parent.Text, tn.Text)
+            Case "词目"
+                If tn.Level > 0 Then SrTs("请输入要查的字！")
+            Case "词义"
+                SrTs("请输入要查的词义！")
+            Case "音码"
+                ReDim gjdSz(TreeView1.Nodes.Count - 1)
+                TreeView1.Nodes.CopyTo(gjdSz, 0)
+                LoadPyList()
+                TreeView1.Nodes.Add("返回")
+            Case "收藏本"
+                ScbLoad(DirPath & "data\scb.txt")
+            Case "英语"
+                If tn.FullPath = "英语\收藏本" Then
+                    ScbLoad(DirPath & "data\scbEng.txt")
+                ElseIf tn.Level > 1 AndAlso tn.Nodes.Count = 0 Then
+                    SrTs("请输入要查的英语！")
+                End If
+            Case "分类"
+                GetHyck("", tn.Text)
+            Case "音韵", "相对"
+                RichTextBox1.Text = "还在建设中，敬请期待！"
+        End Select
+    End Sub
+
+    '提示输入，搜索可用
+    Private Sub SrTs(ByVal ts As String)
+        RichTextBox1.Text = ts
+        mnuSeek.Enabled = True
+        RichTextBox1.Focus()
+    End Sub
+
+    '收藏本文件读入表格
+    Private Sub ScbLoad(ByVal scbPath As String)
+        Dim scb() As String = Nothing
+        If Not ReadFileToArray(scbPath, scb) Then
+            RichTextBox1.Text = "文件受损！"
+            Exit Sub
+        End If
+        Dim cmlb As New List(Of String)
+        For Each s As String In scb
+            If Trim(s) <> "" Then cmlb.Add(Trim(s))
+        Next
+        If cmlb.Count = 0 Then
+            RichTextBox1.Text = "收藏本中还没有词句！"
+            Exit Sub
+        End If
+        ReDim WordInfor(cmlb.Count - 1, 0)
+        For i As Integer = 0 To cmlb.Count - 1
+            WordInfor(i, 0) = cmlb(i)
+        Next
+        DrawSpaceGrid(Math.Max(cmlb.Count, 30) - 1, False)
+        WriteChToGrid(0, cmlb.Count, "scb")
+        RichTextBox1.Text = "查到记录数：" & cmlb.Count
+    End Sub
+
+    '表格：单击词句，取出词目信息，文本模式下显示解释
+    Private Sub DataGridView1_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellClick
+        Dim hh As Integer = e.RowIndex
+        If hh < 0 OrElse WordInfor Is Nothing OrElse DataGridView1.Rows(hh).Cells(0).Value Is Nothing Then Exit Sub
+        If hh > UBound(WordInfor) OrElse treePath Is Nothing OrElse treePath(0) = "娱乐" Then Exit Sub
+        Dim zd(10) As String  '当前词的各列
+        Dim lk As Integer = UBound(WordInfor, 2)
+        For i As Integer = 0 To lk
+            zd(i) = WordInfor(hh, i)
+        Next
+        If lk = 0 Then  '收藏本：到词库中查
+            Dim cm As String = zd(0)
+            If CxFs = "英语" Then
+                If DataSeek(DirPath & "data\zhck.mdb", "zhck", "select CM,YB,CY,FJ,FJY from zhck where (CM = ?)", cm) Then lk = 4
+            ElseIf DataSeek(DirPath & "data\hzck.mdb", "hzck", "select * from hzck where (CM = ?)", DcJmJmZf(cm, 1, YSMM)) Then
+                lk = 10
+            End If
+            For i As Integer = 0 To lk
+                zd(i) = If(lk = 0, cm, MdbRow(i).ToString)
+            Next
+        End If
+        Dim strJs As String   '解释
+        TextLockYN = True
+        If CxFs = "英语" Then
+            Word.ID = 0
+            Word.cm = zd(0)
+            Word.py = If(lk = 4, zd(1), "")
+            Word.cy = If(lk = 4, DcJmJmZf(zd(2), 2, YSMM), zd(1))
+            Word.zj = ""
+            FormTitle = If(zd(3) <> "", zd(3) & "：" & zd(4), "")
+            strJs = Word.cm & "  " & Word.py & vbCrLf & Word.cy & If(FormTitle <> "", vbCrLf & "【单词分解】" & FormTitle, "")
+        ElseIf lk = 10 Then
+            Word.ID = Val(zd(0))
+            Word.py = zd(1)
+            Word.cm = DcJmJmZf(zd(2), 2, YSMM)
+            Word.cy = zd(3)
+            Word.zj = zd(10)
+            strJs = Word.cm & vbCrLf & "【拼音】" & Word.py & vbCrLf & "【释义】" & Word.cy & If(Word.zj <> "", vbCrLf & "【例句】" & Word.zj, "")
+        Else
+            TextLockYN = False
+            RichTextBox1.Text = "库中可能无此数据！"
+            Exit Sub
+        End If
+        Word.size = GetWordSize(Word.cm, New Font("宋体", 12))
+        TextLockYN = False
+        Dim pzwj As String = DirPath & "image\" & If(CxFs = "英语", Word.cm, Word.ID) & ".tif"
+        mnuWljs.Enabled = True
+        mnuCydg.Enabled = True
+        mnuDele.Enabled = File.Exists(pzwj)
+        mnuFj.Enabled = (CxFs = "英语")
+        mnuFyc.Enabled = (DmtmsYN = "DMT")
+        mnuJyc.Enabled = (DmtmsYN = "DMT")
+        mnuCqbj.Enabled = (DmtmsYN = "DMT")
+        If DmtmsYN <> "DMT" Then
+            RichTextBox1.Text = strJs
+        End If
+    End Sub
 End Class

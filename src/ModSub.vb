@@ -8,9 +8,9 @@ Module ModSub
 
     ''' <summary>
     ''' 查询词典库，结果放入 MdbTable（每次新表），MdbRow 为首行。有结果才返回 True。
-    ''' 库文件不在而有加密的同名 .db 时，先解密出临时库，读完删除。
+    ''' 库文件不在而有加密的同名 .db 时，先解密出临时库，读完删除。csz 为 SQL 中 ? 的值。
     ''' </summary>
-    Friend Function DataSeek(ByVal mdbPath As String, ByVal tableName As String, ByVal strSql As String) As Boolean
+    Friend Function DataSeek(ByVal mdbPath As String, ByVal tableName As String, ByVal strSql As String, ByVal ParamArray csz() As Object) As Boolean
         MdbTable = New DataTable
         If strSql = Nothing Then Return False
         SyncLock sjkSuo
@@ -25,7 +25,11 @@ Module ModSub
                 Dim ds As New DataSet
                 Using myconn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:Database Password = YOUR_DB_PASSWORD;Data Source = " & mdbPath)
                     myconn.Open()
-                    Using mycmd As New OleDbDataAdapter(strSql, myconn)
+                    Dim mydc As New OleDbCommand(strSql, myconn)
+                    For Each cs As Object In csz
+                        mydc.Parameters.AddWithValue("?", cs)
+                    Next
+                    Using mycmd As New OleDbDataAdapter(mydc)
                         mycmd.Fill(ds, tableName)
                     End Using
                     myconn.Close()
@@ -43,8 +47,8 @@ Module ModSub
     End Function
 
     ''' <summary>查询结果的第一列读入数组</summary>
-    Friend Function GetArrData(ByRef arrStr() As String, ByVal mdbPath As String, ByVal tableName As String, ByVal strSql As String) As Boolean
-        If Not DataSeek(mdbPath, tableName, strSql) Then Return False
+    Friend Function GetArrData(ByRef arrStr() As String, ByVal mdbPath As String, ByVal tableName As String, ByVal strSql As String, ByVal ParamArray csz() As Object) As Boolean
+        If Not DataSeek(mdbPath, tableName, strSql, csz) Then Return False
         ReDim arrStr(MdbTable.Rows.Count - 1)
         For i As Integer = 0 To MdbTable.Rows.Count - 1
             arrStr(i) = MdbTable.Rows(i)(0).ToString
@@ -115,7 +119,9 @@ Module ModSub
     Friend Sub GetSjBackImgName()
     End Sub
 
-    ''' <summary>查找相似英语单词（见查询问题）</summary>
+    ''' <summary>查找相似英语单词：词库中前四个字母相同的单词</summary>
     Friend Sub SeekXsdc(ByVal strWord As String, ByRef arrStr() As String)
+        If strWord = Nothing Then Exit Sub
+        GetArrData(arrStr, DirPath & "data\zhck.mdb", "zhck", "select CM from zhck where (CM like ?)", Left(strWord, 4) & "%")
     End Sub
 End Module

@@ -1134,12 +1134,7 @@ NextArty2:
 
         arrCount = result.Count
         ReDim WordInfor(arrCount - 1, 10)
-        ' Two entries per grid row, rounded up: 7 results need 4 rows.
-        If arrCount Mod 2 = 0 Then
-            seekResult = arrCount \ 2
-        Else
-            seekResult = arrCount \ 2 + 1
-        End If
+        seekResult = arrCount
         DrawSpaceGrid(seekResult - 1, False)
         Sub_Main.MeNet.ProgressBar1.Value = 90
 
@@ -1202,14 +1197,14 @@ NextArty2:
                 seekStr = "select * from " & seekTable & " where (YM like '" & Replace(cxKey, "'", "''") & "%')"
                 '------------记录号------------------
             Case "记录号" '=============记录号两处有关（取循环数范围，查询数据）
-                ' Pages hold 32 IDs. arrCount is the last page number: 100 records give 100 \ 32 =
-                ' 3, while 96 records, an exact multiple, give 96 \ 32 - 1 = 2.
+                ' Pages hold 32 IDs, page p the IDs (p-1)*32+1 to p*32. arrCount is the last page
+                ' number: 100 records give 4, 96 records give 3.
                 findOption = 32
                 ranNum = Recodnum Mod findOption
                 If ranNum = 0 Then
-                    arrCount = Recodnum \ findOption - 1
-                Else
                     arrCount = Recodnum \ findOption
+                Else
+                    arrCount = Recodnum \ findOption + 1
                 End If
                 Select Case cxKey
                     Case "第一页"
@@ -1219,16 +1214,16 @@ NextArty2:
                         ' When the page cannot move, seekStr stays Nothing and no query runs.
                         If curePage > 1 Then
                             curePage -= 1
-                            seekStr = ("select * from " & seekTable) & " where (ID >= " & curePage * findOption & " and ID<=" & (curePage + 1) * findOption & ")"
+                            seekStr = ("select * from " & seekTable) & " where (ID > " & (curePage - 1) * findOption & " and ID<=" & curePage * findOption & ")"
                         End If
                     Case "下一页"
                         If curePage < arrCount Then
                             curePage += 1
-                            seekStr = ("select * from " & seekTable) & " where (ID >= " & curePage * findOption & " and ID<=" & (curePage + 1) * findOption & ")"
+                            seekStr = ("select * from " & seekTable) & " where (ID > " & (curePage - 1) * findOption & " and ID<=" & curePage * findOption & ")"
                         End If
                     Case "最后一页"
                         curePage = arrCount
-                        seekStr = ("select * from " & seekTable) & " where (ID >= " & curePage * findOption & ")"
+                        seekStr = ("select * from " & seekTable) & " where (ID > " & (curePage - 1) * findOption & ")"
                     Case "指定页"
                         ' Non-numeric input throws on conversion and falls back to page 1.
                         Try
@@ -1245,7 +1240,7 @@ NextArty2:
                         If Val(curePage) < 1 OrElse Val(curePage) > arrCount Then
                             curePage = 1
                         End If
-                        seekStr = ("select * from " & seekTable) & " where (ID >= " & curePage * findOption & " and ID<=" & (curePage + 1) * findOption & ")"
+                        seekStr = ("select * from " & seekTable) & " where (ID > " & (curePage - 1) * findOption & " and ID<=" & curePage * findOption & ")"
                 End Select
                 '------------字数------------------
             Case "字数"
@@ -1415,12 +1410,8 @@ NextArty2:
                     End If
                 End If
             End If
-            ' Two results per grid row, rounded up, never fewer than 30 rows.
-            If arrCount Mod 2 = 0 Then
-                arrRow = arrCount \ 2
-            Else
-                arrRow = arrCount \ 2 + 1
-            End If
+            ' One result per grid row, never fewer than 30 rows.
+            arrRow = arrCount
             If arrRow < 30 Then
                 arrRow = 30
             End If

@@ -88,6 +88,10 @@ Namespace Global.System.Data.OleDb
             Adapter = New SqliteDataAdapter(OleDbConnection.JetSql(sql), connection.Conn)
         End Sub
 
+        Public Sub New(ByVal selectCommand As OleDbCommand)
+            Adapter = New SqliteDataAdapter(selectCommand.Cmd)
+        End Sub
+
         Public Function Fill(ByVal ds As DataSet, ByVal srcTable As String) As Integer
             Return Adapter.Fill(ds, srcTable)
         End Function
