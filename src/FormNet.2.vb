@@ -73,7 +73,7 @@ Partial Public Class FormNet
             If MyPlayer.playState = WMPLib.WMPPlayState.wmppsBuffering Then
 
                 MeNet.mnuPlay.Image = My.Resources.play
-            ElseIf MyPlayer.playState = WMPLib.WMPPlayState.wmppsBuffering Then
+            ElseIf MyPlayer.playState = WMPLib.WMPPlayState.wmppsStopped Then
 
                 MeNet.mnuPlay.Image = My.Resources.play
             End If
