@@ -538,7 +538,7 @@ Module ModImg
         '*********抓网页图片**********
         Dim bt As Bitmap
         Dim imgOK As Boolean
-        If Not SjBackImgLb Is Nothing AndAlso imgOK Then
+        If Not SjBackImgLb Is Nothing AndAlso NetLinkYN Then
             Dim n As Int32 = SjBackImgLb.Count - 1
             Randomize()
             Dim no As Int32 = Int(Rnd() * n)
@@ -554,6 +554,7 @@ Module ModImg
                 ch.Abort()
                 ss.Close()
                 bt.Dispose()
+                imgOK = True
             Catch ex As Exception
                 imgOK = False
             End Try

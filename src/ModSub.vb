@@ -100,7 +100,10 @@ Module ModSub
 
     ''' <summary>随机取网上音乐文件（见站点问题）</summary>
     Friend Function getMusicFile() As String
-        Return Nothing
+        Dim yy() As String = Nothing
+        If Not NetFileReadToArray("http://www.musicdata.example/AutoMv/data/器乐.txt", yy) Then Return Nothing
+        Randomize()
+        Return "http://www.media-host.example/AutoMv/music/" & Trim(yy(Int(Rnd() * yy.Length)))
     End Function
 
     ''' <summary>迷你式、最简式显示（见多媒体问题）</summary>
@@ -113,6 +116,11 @@ Module ModSub
 
     ''' <summary>读本站背景图名到 SjBackImgLb（见站点问题）</summary>
     Friend Sub GetSjBackImgName()
+        Dim mc() As String = Nothing
+        If NetFileReadToArray("http://www.imgsource.example/telvivik/BackImg.txt", mc) Then
+            SjBackImgLb.Clear()
+            SjBackImgLb.AddRange(mc)
+        End If
     End Sub
 
     ''' <summary>查找相似英语单词（见查询问题）</summary>
