@@ -256,7 +256,7 @@ Partial Public Class FormNet
             xxx = "http://dict.baidu.com/s?wd=" + stmp
 
             ' If the browser cannot be started, the error is swallowed and nothing is shown.
-            Dim objIE = CreateObject("INTERNETEXPLORER.APPLICATION\")
+            Dim objIE = CreateObject("INTERNETEXPLORER.APPLICATION")
             objIE.Navigate(xxx)
             objIE.Visible = True '显示IE窗口
         Catch ex As Exception
