@@ -102,9 +102,12 @@ Module ModSub
         End Try
     End Sub
 
-    ''' <summary>随机取网上音乐文件（见站点问题）</summary>
+    ''' <summary>随机取网上音乐文件</summary>
     Friend Function getMusicFile() As String
-        Return Nothing
+        Dim yy() As String = Nothing
+        If Not NetFileReadToArray("http://www.musicdata.example/AutoMv/data/器乐.txt", yy) Then Return Nothing
+        Randomize()
+        Return "http://www.media-host.example/AutoMv/music/" & Trim(yy(Int(Rnd() * yy.Length)))
     End Function
 
     ''' <summary>迷你式、最简式显示（见多媒体问题）</summary>
@@ -115,8 +118,13 @@ Module ModSub
     Friend Sub SavePzwj()
     End Sub
 
-    ''' <summary>读本站背景图名到 SjBackImgLb（见站点问题）</summary>
+    ''' <summary>读本站背景图名到 SjBackImgLb</summary>
     Friend Sub GetSjBackImgName()
+        Dim mc() As String = Nothing
+        If NetFileReadToArray("http://www.imgsource.example/telvivik/BackImg.txt", mc) Then
+            SjBackImgLb.Clear()
+            SjBackImgLb.AddRange(mc)
+        End If
     End Sub
 
     ''' <summary>查找相似英语单词：词库中前四个字母相同的单词</summary>
