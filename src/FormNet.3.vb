@@ -423,16 +423,15 @@ Partial Public Class FormNet
 
         If DmtmsYN <> "DMT" Then      '树状数目自动下杠
             If InStr(strTemp, "查到记录数：") > 0 Then  '判断是否需要自动下杠
-                ' Mid from position 7 skips the six-character prefix "查到记录数：". For "查到记录数：30" the
-                ' height becomes PanelRight.Height - (1 + 30/2) * 20, that is 320 pixels less.
-                ' Above 60 records myWeb0 is hidden.
+                ' Mid from position 7 skips the six-character prefix "查到记录数：". The browser keeps
+                ' the panel below the result rows, one result a row. Above 60 records myWeb0 is hidden.
                 int_record = Val(Mid(strTemp, 7))
                 If myWeb0 IsNot Nothing Then
                     If int_record > 60 Then  '2页后停止自动下杠
                         myWeb0.Visible = False
                     Else
                         myWeb0.Visible = True
-                        myWeb0.Height = PanelRight.Height - (1 + int_record / 2) * 20
+                        myWeb0.Height = Math.Max(0, PanelRight.Height - (1 + int_record) * DataGridView1.RowTemplate.Height)
                     End If
                 End If
                 '假如每行高15.38像素，(300-200)/15.38=7行则常现;每行高20.38像素，(300-200)/20.38=5行则常现

@@ -789,9 +789,9 @@ Partial Public Class FormNet
         For i As Integer = 0 To cmlb.Count - 1
             WordInfor(i, 0) = cmlb(i)
         Next
+        RichTextBox1.Text = "查到记录数：" & cmlb.Count
         DrawSpaceGrid(Math.Max(cmlb.Count, 30) - 1, False)
         WriteChToGrid(0, cmlb.Count, "scb")
-        RichTextBox1.Text = "查到记录数：" & cmlb.Count
     End Sub
 
     '表格：单击词句，取出词目信息，文本模式下显示解释

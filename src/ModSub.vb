@@ -60,6 +60,7 @@ Module ModSub
     ''' <summary>表格置为一列空行 0..lastRow；blnBt 为真时显示列标题</summary>
     Friend Sub DrawSpaceGrid(ByVal lastRow As Integer, ByVal blnBt As Boolean)
         With MeNet.DataGridView1
+            .AllowUserToAddRows = False
             .Rows.Clear()
             .ColumnCount = 1
             .Columns(0).Width = .Width - 10

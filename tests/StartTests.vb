@@ -12,6 +12,43 @@ Public Module Qd
         QdMs = DmtmsYN
         started = True
     End Sub
+
+    '按路径依次选中树结点，如 "字数\2字"
+    Public Sub Xz(ByVal lj As String)
+        Dim jds As TreeNodeCollection = MeNet.TreeView1.Nodes
+        For Each m As String In lj.Split("\"c)
+            Dim tn As TreeNode = Nothing
+            For Each t As TreeNode In jds
+                If t.Text = m Then tn = t
+            Next
+            MeNet.TreeView1.SelectedNode = tn
+            Application.DoEvents()
+            jds = tn.Nodes
+        Next
+    End Sub
+
+    '在输入框输入后按搜索
+    Public Sub Ss(ByVal s As String)
+        MeNet.RichTextBox1.Text = s
+        MeNet.mnuSeek.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    '表格中的词句
+    Public Function Jg() As List(Of String)
+        Dim l As New List(Of String)
+        For Each r As DataGridViewRow In MeNet.DataGridView1.Rows
+            If CStr(r.Cells(0).Value) <> "" Then l.Add(r.Cells(0).Value)
+        Next
+        Return l
+    End Function
+
+    '单击表格第 n 行
+    Public Sub Dj(ByVal n As Integer)
+        MeNet.DataGridView1.CurrentCell = MeNet.DataGridView1.Rows(n).Cells(0)
+        Dim m As Reflection.MethodInfo = GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        m.Invoke(MeNet.DataGridView1, New Object() {New DataGridViewCellEventArgs(0, n)})
+    End Sub
 End Module
 
 Public Class StartTests
