@@ -31,4 +31,14 @@ Public Class ClsZip
             Return False
         End Try
     End Function
+    ''' <summary>把 strZip 解压到目录 strDir</summary>
+    Public Shared Function UnZipFile(ByVal strZip As String, ByVal strDir As String) As Boolean
+        Try
+            Dim fz As New FastZip
+            fz.ExtractZip(strZip.Replace("\", "/"), strDir.Replace("\", "/"), "")
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
 End Class

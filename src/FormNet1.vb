@@ -849,6 +849,16 @@ Partial Public Class FormNet
         mnuCqbj.Enabled = (DmtmsYN = "DMT")
         If DmtmsYN <> "DMT" Then
             RichTextBox1.Text = strJs
+            Exit Sub
         End If
+        For Each xm As ToolStripItem In MeGame.ContextMenuStrip1.Items
+            xm.Enabled = (xm IsNot MeGame.rnuGbYp AndAlso xm IsNot MeGame.rnuCjjlzm)
+        Next
+        If ReadPzwj() Then Exit Sub
+        If AutoPartYN Then
+            If CxFs = "英语" Then GetYwPart() Else GetZwPart()
+        End If
+        If AutoMusicYN Then PlaySx(getMusicFile())
+        If AutoSeekYN Then mnuSgSt.PerformClick()
     End Sub
 End Class

@@ -208,13 +208,13 @@ Module ModImg
             Dim s As String = Mid(BackImgBdPath, InStrRev(BackImgBdPath, ".") + 1).ToLower
             Select Case s
                 Case "jpg"
-                    img1.Save(BackImgBdPath, System.Drawing.Imaging.ImageFormat.Jpeg)
+                    img1.Save(BackImgBdPath.Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Jpeg)
                 Case "jpeg"
-                    img1.Save(BackImgBdPath, System.Drawing.Imaging.ImageFormat.Jpeg)
+                    img1.Save(BackImgBdPath.Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Jpeg)
                 Case "gif"
-                    img1.Save(BackImgBdPath, System.Drawing.Imaging.ImageFormat.Gif)
+                    img1.Save(BackImgBdPath.Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Gif)
                 Case "png"
-                    img1.Save(BackImgBdPath, System.Drawing.Imaging.ImageFormat.Png)
+                    img1.Save(BackImgBdPath.Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Png)
             End Select
             ms1.Close()
             sz = Nothing
@@ -238,7 +238,7 @@ Module ModImg
             Dim img1 As Image = New Bitmap(ms1)
             '图片写到硬盘中
             If ForeDhzs > 1 Then
-                img1.Save(ForeImgBdPath, System.Drawing.Imaging.ImageFormat.Gif)
+                img1.Save(ForeImgBdPath.Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Gif)
             End If
             ms1.Close()
             getForeImgForXml = img1

@@ -1,6 +1,7 @@
 Option Strict Off
 
 Imports System.IO
+Imports System.Xml
 Imports System.Data.OleDb
 
 Module ModSub
@@ -115,8 +116,9 @@ Module ModSub
     Friend Sub GetWbfs(ByVal strFs As String)
     End Sub
 
-    ''' <summary>保存当前词句的媒体配置（见手工配置媒体问题）</summary>
+    ''' <summary>保存当前词句的媒体配置 image\名.tif</summary>
     Friend Sub SavePzwj()
+        imgToXml()
     End Sub
 
     ''' <summary>读本站背景图名到 SjBackImgLb</summary>
@@ -133,4 +135,71 @@ Module ModSub
         If strWord = Nothing Then Exit Sub
         GetArrData(arrStr, DirPath & "data\zhck.mdb", "zhck", "select CM from zhck where (CM like ?)", Left(strWord, 4) & "%")
     End Sub
+    ''' <summary>
+    ''' 读当前词句的媒体配置 image\名.tif（imgToXml 所存）：背景、前景、参数、粒子、音乐与文字。无配置返回 False。
+    ''' </summary>
+    Friend Function ReadPzwj() As Boolean
+        Dim mc As String = If(CxFs = "英语", Word.cm.Replace("+", "").Replace("(", "").Replace(")", ""), CStr(Word.ID))
+        Dim xmlFile As String = DirPath & "image\" & mc & ".xml"
+        If Not ClsZip.UnZipFile(DirPath & "image\" & mc & ".tif", DirPath & "image\") Then Return False
+        Try
+            Dim xd As New XmlDocument
+            xd.Load(xmlFile)
+            Dim tp() As String = xd.SelectSingleNode("/pic/imginfor").InnerText.Split("|"c)
+            Dim wz() As String = xd.SelectSingleNode("/pic/cminfor").InnerText.Split("|"c)
+            BackLockYN = True
+            BackImgBdPath = DirPath & "tempImg\" & mc & "." & tp(0)
+            BackImg = getBackImgForXml(xmlFile)
+            BackDhzs = Val(tp(1))
+            BackMoveWay = Val(tp(2))
+            FormGame.trbc = 0
+            BackLockYN = False
+            ForeLockYN = True
+            ForeDhzs = Val(tp(4))
+            If tp(3) <> "" Then
+                ForeImgBdPath = DirPath & "tempImg\" & mc & "q." & tp(3)
+                ForeImg = getForeImgForXml(xmlFile)
+                ForeImg0 = ForeImg
+                fx = Val(tp(5).Split(","c)(0)) : fy = Val(tp(5).Split(","c)(1))
+                fw = Val(tp(6).Split(","c)(0)) : fh = Val(tp(6).Split(","c)(1))
+                ForeMoveWay = Val(tp(7))
+                ForeLockYN = False
+            End If
+            PartLockYN = True
+            PartName = Val(tp(8))
+            Dim w As Single = MeGame.DisplayRectangle.Width, h As Single = MeGame.DisplayRectangle.Height
+            Select Case PartName
+                Case PartWay.flower : Call New DownPartImg With {.w0 = w, .h0 = h}.GetFlowerArr()
+                Case PartWay.leaf : Call New DownPartImg With {.w0 = w, .h0 = h}.GetLeafArr()
+                Case PartWay.snow : GetSnowArr(w, h)
+                Case PartWay.rain : GetRainArr(w, h)
+                Case PartWay.lover : GetHeartArr(w, h)
+                Case PartWay.ball : GetBallArr(w, h)
+                Case PartWay.fire : GetFireArr(w, h)
+                Case PartWay.circle : GetHxBallArr(w, h)
+            End Select
+            PartLockYN = (PartName = PartWay.粒子)
+            If tp(9) <> "" Then PlaySx(tp(9))
+            TextLockYN = True
+            Word.userName = tp(10)
+            If CxFs = "英语" Then
+                '英语：cm|FormTitle|py|cy|zj|CyjlStr|x,y|Hxdm，py 中可含"|"
+                Dim n As Integer = wz.Length - 8
+                Word.cm = wz(0) : FormTitle = wz(1)
+                Word.py = String.Join("|", wz, 2, n + 1)
+                Word.cy = wz(n + 3) : Word.zj = wz(n + 4) : CyjlStr = wz(n + 5)
+                FormGame.fsfjFW = New Point(Val(wz(n + 6).Split(","c)(0)), Val(wz(n + 6).Split(","c)(1)))
+                Hxdm = wz(n + 7)
+            Else
+                Word.py = wz(0) : Word.cm = wz(1) : Word.cy = wz(2)
+            End If
+            TextLockYN = False
+            Return True
+        Catch ex As Exception
+            TextLockYN = False : BackLockYN = False
+            Return False
+        Finally
+            File.Delete(xmlFile)
+        End Try
+    End Function
 End Module

@@ -136,6 +136,8 @@ Module Sub_Main
     Friend Sub Cshh()
         Control.CheckForIllegalCrossThreadCalls = False
         DirPath = Path.GetDirectoryName(GetType(Sub_Main).Assembly.Location) & "\"
+        Directory.CreateDirectory(DirPath & "image")   '媒体配置与下载图片目录
+        Directory.CreateDirectory(DirPath & "tempImg")
         SCREEN_W = Screen.PrimaryScreen.Bounds.Width
         SCREEN_H = Screen.PrimaryScreen.Bounds.Height
         Dim cfg As String = DirPath & "data\config.xml"
