@@ -80,8 +80,8 @@ Partial Public Class FormNet
         End If
     End Sub
 
-    Private Sub FormNet_MinimumSizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MinimumSizeChanged
-        If MeNet.WindowState = FormWindowState.Minimized Then
+    Private Sub FormNet_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+        If pjMs AndAlso MeNet.WindowState = FormWindowState.Minimized Then
             MePj.WindowState = FormWindowState.Minimized
         End If
     End Sub

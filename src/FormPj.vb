@@ -148,7 +148,7 @@ Public Class FormPj
     '保存
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim ny, ye, nr, ri, fn As String
-        Dim d As Date
+        Dim d As Date = Today
         ye = d.Year.ToString
         ny = d.Month.ToString
         ri = d.Day.ToString
@@ -1047,7 +1047,7 @@ Public Class FormPj
         ' Upload is offered only when RegYN is set; otherwise the user gets a beep and a notice.
         If RegYN Then
             Dim url As String
-            url = DirPath & "data\" & "yhpj" & Jqm & ".txt"
+            url = DirPath & "data\" & "yhpj" & "-" & Jqm & "-" & Format(Today, "yyyy-M-d") & ".txt"
             If File.Exists(url) Then
                 Dim FY As New IO.FileInfo(url)
                 ' A file of 10 bytes or less is taken as having no entries yet. Above that size
