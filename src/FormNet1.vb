@@ -208,6 +208,7 @@ Partial Public Class FormNet
                 MePj = New FormPj()
             End If
             MePj.Show()
+            MePj.GetPjxx()
             MePj.Left = MeNet.Left + MeNet.Width
             MePj.Top = Me.Top
         Else

@@ -1040,8 +1040,30 @@ Public Class FormPj
     Private Sub FormPj_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
     End Sub
+    '据当前词条（Word 及 WordInfor 中同 ID 行）填写拼音、词目、词义和各类目，类目标签带前缀后方可点击
+    Friend Sub GetPjxx()
+        Label10.Text = Word.py
+        Label1.Text = Word.cm
+        TextBox1.Text = Word.cy
+        Dim fl() As String = {"", "", "", ""} 'CX,JG,ZF,JB
+        Try
+            For i As Integer = 0 To UBound(WordInfor)
+                If WordInfor(i, 0) = CStr(Word.ID) Then fl = New String() {WordInfor(i, 6), WordInfor(i, 7), WordInfor(i, 8), WordInfor(i, 9)}
+            Next
+        Catch ex As Exception
+        End Try
+        Label3.Text = "词性:" & fl(0)
+        Label4.Text = "结构:" & fl(1)
+        Label5.Text = "分类:"
+        Label6.Text = "频度:"
+        Label7.Text = "词类:"
+        Label8.Text = "正反:" & fl(2)
+        Label9.Text = "级别:" & fl(3)
+        TreeView1.Nodes.Clear()
+        backColorSet()
+    End Sub
     Friend Sub FormPj_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-
+        pjMs = False '关闭后由词条编辑菜单重建
     End Sub
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         ' Upload is offered only when RegYN is set; otherwise the user gets a beep and a notice.
