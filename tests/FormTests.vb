@@ -1,0 +1,41 @@
+Imports System.Text
+
+Public Class FormTests
+    Public Sub New()
+        Start()
+    End Sub
+
+    <Fact>
+    Public Sub PjShowsCurrentWordAndSaveAppendsLineToTodaysFile()
+        CxFs = "词目"
+        WordInfor = New String(,) {{"3", "gāo xìng", "x", "愉快而兴奋。", "glad", "gx", "形容", "偏正", "hh", "4", ""}}
+        Word.ID = 3 : Word.py = "gāo xìng" : Word.cm = "高兴" : Word.cy = "愉快而兴奋。"
+        MeNet.mnuPj.Enabled = True
+        MeNet.mnuPj.PerformClick()
+        Assert.True(pjMs)
+        Assert.Equal("词性:形容", MePj.Label3.Text)
+        Assert.Equal("级别:4", MePj.Label9.Text)
+        Dim fn As String = DirPath & "data\yhpj-" & Jqm & "-" & Today.Year & "-" & Today.Month & "-" & Today.Day & ".txt"
+        File.Delete(fn)
+        MePj.Button1.PerformClick()
+        Assert.Equal("gāo xìng+高兴+愉快而兴奋。+形容+偏正+++hh+4+", File.ReadAllText(fn, Encoding.Default).TrimEnd())
+        MePj.Close()
+        Assert.False(pjMs)
+    End Sub
+
+    <Fact>
+    Public Sub RegShowsMachineCodeAndUploadRefusesUnregistered()
+        RegCheck()
+        Assert.False(RegYN)
+        Dim f As New FormMain
+        f.Text = "用户注册"
+        f.Show()
+        Assert.Contains(Jqm, f.TextBox1.Text)
+        f.Close()
+        f = New FormMain
+        f.Text = "词条编辑上传"
+        f.Show()
+        Assert.Equal("因故不能上传!", MeNet.RichTextBox1.Text)
+        Assert.True(f.IsDisposed)
+    End Sub
+End Class
