@@ -32,10 +32,12 @@ Public Class FormTests
         f.Show()
         Assert.Contains(Jqm, f.TextBox1.Text)
         f.Close()
+        Dim xx As String = MeNet.RichTextBox1.Text
         f = New FormMain
         f.Text = "词条编辑上传"
         f.Show()
         Assert.Equal("因故不能上传!", MeNet.RichTextBox1.Text)
         Assert.True(f.IsDisposed)
+        MeNet.RichTextBox1.Text = xx '启动测试还要读启动时的消息
     End Sub
 End Class
