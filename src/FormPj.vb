@@ -1059,8 +1059,6 @@ Public Class FormPj
         Label7.Text = "词类:"
         Label8.Text = "正反:" & fl(2)
         Label9.Text = "级别:" & fl(3)
-        TreeView1.Nodes.Clear()
-        backColorSet()
     End Sub
     Friend Sub FormPj_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         pjMs = False '关闭后由词条编辑菜单重建
