@@ -6,6 +6,19 @@ Public Class FormTests
     End Sub
 
     <Fact>
+    Public Sub FjSplitsWordIntoPrefixRootSuffixWithMeanings()
+        Word.cm = "unhappiness"
+        Dim f As New FormMain
+        f.Text = "英语单词分解"
+        f.Show()
+        Dim s As String = f.TextBox1.Text
+        f.Close()
+        Assert.StartsWith("unhappiness = un + happi + ness", s)
+        Assert.Contains("前缀：un  " & FormNet.yyqzcy(Array.IndexOf(FormNet.yyqzcm, "un")), s)
+        Assert.Contains("后缀：ness  " & FormNet.yyhzcy(Array.IndexOf(FormNet.yyhzcm, "ness")), s)
+    End Sub
+
+    <Fact>
     Public Sub PjShowsCurrentWordAndSaveAppendsLineToTodaysFile()
         CxFs = "词目"
         WordInfor = New String(,) {{"3", "gāo xìng", "x", "愉快而兴奋。", "glad", "gx", "形容", "偏正", "hh", "4", ""}}
