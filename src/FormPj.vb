@@ -148,7 +148,7 @@ Public Class FormPj
     '保存
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim ny, ye, nr, ri, fn As String
-        Dim d As Date
+        Dim d As Date = Today
         ye = d.Year.ToString
         ny = d.Month.ToString
         ri = d.Day.ToString
@@ -1040,14 +1040,34 @@ Public Class FormPj
     Private Sub FormPj_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
     End Sub
+    '据当前词条（Word 及 WordInfor 中同 ID 行）填写拼音、词目、词义和各类目，类目标签带前缀后方可点击
+    Friend Sub GetPjxx()
+        Label10.Text = Word.py
+        Label1.Text = Word.cm
+        TextBox1.Text = Word.cy
+        Dim fl() As String = {"", "", "", ""} 'CX,JG,ZF,JB
+        Try
+            For i As Integer = 0 To UBound(WordInfor)
+                If WordInfor(i, 0) = CStr(Word.ID) Then fl = New String() {WordInfor(i, 6), WordInfor(i, 7), WordInfor(i, 8), WordInfor(i, 9)}
+            Next
+        Catch ex As Exception
+        End Try
+        Label3.Text = "词性:" & fl(0)
+        Label4.Text = "结构:" & fl(1)
+        Label5.Text = "分类:"
+        Label6.Text = "频度:"
+        Label7.Text = "词类:"
+        Label8.Text = "正反:" & fl(2)
+        Label9.Text = "级别:" & fl(3)
+    End Sub
     Friend Sub FormPj_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-
+        pjMs = False '关闭后由词条编辑菜单重建
     End Sub
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         ' Upload is offered only when RegYN is set; otherwise the user gets a beep and a notice.
         If RegYN Then
             Dim url As String
-            url = DirPath & "data\" & "yhpj" & Jqm & ".txt"
+            url = DirPath & "data\" & "yhpj" & "-" & Jqm & "-" & Format(Today, "yyyy-M-d") & ".txt"
             If File.Exists(url) Then
                 Dim FY As New IO.FileInfo(url)
                 ' A file of 10 bytes or less is taken as having no entries yet. Above that size
