@@ -140,13 +140,7 @@ Module ModFunction
     End Function
 
     Friend Function NodeHaveXml(ByVal strFile As String, ByVal strNode As String) As Boolean
-        Try
-            Dim xd As New XmlDocument
-            xd.Load(strFile)
-            Return xd.DocumentElement(strNode) IsNot Nothing
-        Catch ex As Exception
-            Return False
-        End Try
+        Return ReadXml(strFile, strNode, "title") IsNot Nothing
     End Function
 
     ''' <summary>增加节点 &lt;strNode title="strValue"/&gt;</summary>
