@@ -725,6 +725,7 @@ Partial Public Class FormNet
             Case "英语\词汇\级别\新概念英语" : zjd = "新概念英语第一册,新概念英语第二册,新概念英语第三册,新概念英语第四册"
             Case "英语\词汇\级别\职称英语" : zjd = "职称英语A类,职称英语B类,职称英语C类"
             Case "英语\句子" : zjd = "英语短句"
+            Case "词展" : zjd = "词展,音乐词展,全屏词展,对联词展"
         End Select
         If zjd IsNot Nothing Then
             fill_treeleaf(zjd.Split(","c), 1)
@@ -760,6 +761,8 @@ Partial Public Class FormNet
                 GetHyck("", tn.Text)
             Case "音韵", "相对"
                 RichTextBox1.Text = "还在建设中，敬请期待！"
+            Case "词展"
+                If tn.Level = 1 Then Czkq(tn.Text)
         End Select
     End Sub
 
