@@ -132,7 +132,7 @@ Public Class FormLrc
 
         If CxFs = "词展" Then   '这种方法，是在词展模式下，移动鼠标到词展上，鼠标会变成小手轴
             Dim showSize As SizeF = GetWordSize(showText, New Font("幼圆", 40, FontStyle.Regular, GraphicsUnit.Pixel))
-            Dim rt As New Rectangle((SCREEN_W - Me.Width) / 2, SCREEN_H - showSize.Height - 3 * 5, showSize.Width, showSize.Height)
+            Dim rt As New Rectangle((SCREEN_W - showSize.Width) / 2, SCREEN_H - showSize.Height - 3 * 5, showSize.Width, showSize.Height)
             If rt.Contains(e.X + Me.Left, e.Y + Me.Top) Then
                 Me.Cursor = Cursors.Hand
             End If
@@ -183,7 +183,7 @@ Public Class FormLrc
                 If showText = Nothing Then
                     Timer1.Enabled = False
                     MsgBox("查找失败！", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "提示")
-                    Me.Close()
+                    czYN = False : Timer1_Tick(sender, e)  '照常还原窗体后关闭
                     Exit Sub
                 End If
                 If AutoYycz = "zw" Then
