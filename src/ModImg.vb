@@ -1820,7 +1820,7 @@ getimgnew:
                 Dim fileinf = New FileInfo(wjsj)
                 ' Downloads of 500 bytes or less count as failed.
                 If fileinf.Length > 500 Then
-                    ForeImg = Image.FromFile(wjsj)
+                    ForeImg = GetImgForArray(wjsj)
                     ForeImg.MakeTransparent()
                     Try
                         Dim d0 As New Imaging.FrameDimension(ForeImg.FrameDimensionsList(0))
@@ -2607,7 +2607,7 @@ getimgnew:
             If Cznr = "dc" Then    '   单词朗读只获取第一个词性和解释
                 Word.cm = czNr
             Else
-                Word.cm = Mid(czNr, 1, InStr(czNr, vbLf) - 1)
+                Word.cm = Mid(czNr, 1, InStr(czNr & vbCr, vbCr) - 1)  '第一行（无行则全部）
             End If
         End If
         BackImgWebPath = Nothing
@@ -2694,8 +2694,8 @@ getimgnew:
     End Sub
     ''' <summary>
     ''' Picks a random row from hyzj and decodes its first column with DcJmJmZf into Word.cy.
-    ''' Word.cm and Word.py start from fixed values. If a needed picture file is missing, Word.cm is
-    ''' set to Nothing and the method returns early.
+    ''' Word.cm, the chosen word, is the banner; Word.py is set to the banner style. If a needed
+    ''' picture file is missing, Word.cm is set to Nothing and the method returns early.
     ''' </summary>
     Friend Sub GetDlczWP()
         Dim ujzyj$
@@ -2706,7 +2706,6 @@ getimgnew:
         Dim ggg As Boolean = DataSeek(ujzyj, biao, sjj)
 
         Dim cs As String = "no"    ' 是否进行数据库测试
-        Word.cm = "无毒不丈夫"
         Word.py = "喜庆"
 
         Dim maxNo As Int16
@@ -2766,7 +2765,7 @@ getimgnew:
             Word.cm = Nothing   '  在判断背景图片时，判断Word.cm为nothing不进行二行图片赋值
             Exit Sub
         End If
-        SjBackImg = New Bitmap(zjtxs)
+        SjBackImg = GetImgForArray(zjtxs)
         Dim sjzi() As String
         Dim czNr$ = Nothing
         sjzi = Word.cy.Split("；")
@@ -2801,7 +2800,7 @@ getimgnew:
         twz1 = Int(Word.size.Width) + 100
         twz2 = Int(Word.size.Height) + 50
         myImg1_a = New Bitmap(twz1, twz2)
-        myImg1_a_temp = New Bitmap(gif)    '    取第一行单词显示框
+        myImg1_a_temp = GetImgForArray(gif)    '    取第一行单词显示框
         Dim grp As Graphics = Graphics.FromImage(myImg1_a)
         grp.DrawImage(myImg1_a_temp, 0, 0, twz1, twz2)
         grp.DrawString(Word.cm, New Font("黑体", 30), wzBrush, 10 + (myImg1_a.Width - Word.size.Width) / 2, 25)
@@ -2833,7 +2832,7 @@ getimgnew:
             Else
                 fw = hzSize.Width * 3 + 10
             End If
-            myImg1_a_temp = New Bitmap(gif)    '  以上为重判定前景宽高 
+            myImg1_a_temp = GetImgForArray(gif)    '  以上为重判定前景宽高 
             twz1 = CInt(fw) - 5  '    为了宽高美观
             ' The scroll height is the screen height minus half the background height.
             twz2 = SCREEN_H - CInt(SjBackImg.Height / 2)
