@@ -368,8 +368,8 @@ Public Class FormSet
     '显示模式 -- 最简
     Private Sub RadioZjms_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioZjms.CheckedChanged
         ' This handler has no formShow guard, so it runs when Load checks RadioZjms. It also runs
-        ' with Checked False when RadioZjms loses its check to another mode, which turns player
-        ' autostart back on. The three menu items are disabled in both cases.
+        ' with Checked False when RadioZjms loses its check to another mode, which sets player
+        ' autostart back to AutoMusicYN. The three menu items are disabled in both cases.
         If sender.checked Then
             MyPlayer.settings.autoStart() = False
             MeNet.Panel_up.Height = panelHd.maxH
@@ -379,7 +379,7 @@ Public Class FormSet
             MeNet.RichTextBox1.Text = ""
             MeGame.Hide()
         Else
-            MyPlayer.settings.autoStart() = True
+            MyPlayer.settings.autoStart() = AutoMusicYN
         End If
         MeNet.mnuTCBox.Enabled = False
         MeNet.mnuWljs.Enabled = False
@@ -457,7 +457,7 @@ Public Class FormSet
         TextLockYN = True : BackMoveWay = BackMoveWayLb.原地不动
         MyPlayer.URL = Nothing : MeNet.Panel_up.Height = panelHd.midH
         ' Clone gives BackImg its own bitmap, and BackImg0 then refers to that same bitmap.
-        MeGame.rnuScbjt.Enabled = True : BackImg = CType(SjBackImg.Clone, Bitmap)
+        BackImg = CType(SjBackImg.Clone, Bitmap)
         BackImg0 = BackImg : ForeLockYN = True : PartLockYN = True
         DmtmsYN = "DMT"
         bolOk = ModifyXml(DirPath & "data\config.xml", "是否多媒体", "title", DmtmsYN)
@@ -476,7 +476,7 @@ Public Class FormSet
         Try
             ' The caption is set on the current MeGame, which is then replaced by a new FormGame
             ' placed just right of MeNet.
-            MeGame.Text = "多媒体窗口" : MeGame = New FormGame : MeGame.Show()
+            MeGame.Text = "多媒体窗口" : MeGame = New FormGame : MeGame.Show() : MeGame.rnuScbjt.Enabled = True
             MeNet.Left = 0 : MeGame.Left = MeNet.Width
         Catch ex As Exception
         End Try

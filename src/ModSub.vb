@@ -105,6 +105,9 @@ Module ModSub
 
     ''' <summary>迷你式、最简式显示（见多媒体问题）</summary>
     Friend Sub GetWbfs(ByVal strFs As String)
+        DmtmsYN = strFs
+        ModifyXml(DirPath & "data\config.xml", "是否多媒体", "title", strFs)
+        MeNet.mnuCqbj.Enabled = False  '手工配置媒体只用于多媒体
     End Sub
 
     ''' <summary>保存当前词句的媒体配置（见手工配置媒体问题）</summary>
