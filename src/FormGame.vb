@@ -1019,17 +1019,250 @@ Partial Public Class FormGame
         BackImg = BackImg0
         BackLockYN = False
     End Sub
-    '绘图线程：逐层画背景、前景、文字、粒子、滚动层（见多媒体问题）
+    Private w, h As Integer  '画面宽高
+    Private js As Integer  '帧计数
+    Private bjImg As Bitmap, bjWay As BackMoveWayLb  '正在过渡的背景与方式，变了就重新过渡
+    Private ysWz As Color = Color.White  '文字颜色
+    Private zjTp As Bitmap = My.Resources.v2ant  '主角图
+
+    '绘图线程：每 mfR 毫秒画一帧，播放时刷新进度；本窗体不再是 MeGame 或已释放时结束
     Private Sub ShowDmt()
+        Do While MeGame Is Me AndAlso Not Me.IsDisposed
+            Try
+                If Me.Visible Then
+                    DrawDmt(myBuffer.Graphics)
+                    myBuffer.Render()
+                End If
+                If MyPlayer.playState = WMPLib.WMPPlayState.wmppsPlaying AndAlso MyPlayer.currentMedia.duration > 0 Then
+                    Me.Invoke(New getPlayTime(AddressOf GetSongTime))
+                End If
+            Catch ex As Exception
+            End Try
+            Thread.Sleep(mfR)
+        Loop
     End Sub
 
+    '画一帧：背景、前景、文字、粒子、滚动层、魔方，锁为真的层不画；一层出错不误他层
+    Friend Sub DrawDmt(ByVal g As Graphics)
+        js += 1
+        w = Me.DisplayRectangle.Width : h = Me.DisplayRectangle.Height
+        g.Clear(Color.Black)
+        For Each ceng As Action(Of Graphics) In New Action(Of Graphics)() {AddressOf DrawBj, AddressOf DrawQj, AddressOf DrawWz, AddressOf DrawLz, AddressOf DrawZj, AddressOf DrawMf}
+            g.ResetTransform() : g.ResetClip()
+            Try
+                ceng(g)
+            Catch ex As Exception
+            End Try
+        Next
+    End Sub
+
+    '背景：按 BackMoveWay 过渡，trbc 由 0 增到 1 即为整图；动画图逐帧
+    Private Sub DrawBj(ByVal g As Graphics)
+        If BackLockYN OrElse BackImg Is Nothing Then Exit Sub
+        Dim img As Bitmap = BackImg
+        If img IsNot bjImg OrElse BackMoveWay <> bjWay Then
+            bjImg = img : bjWay = BackMoveWay : trbc = 0
+        End If
+        If BackDhzs > 1 Then img.SelectActiveFrame(Imaging.FrameDimension.Time, (js \ 2) Mod BackDhzs)
+        trbc = Math.Min(1, trbc + 0.04)
+        Dim p As Single = trbc, q As Single = 1 - p, sx As Integer = img.Width \ 2
+        Dim ia As Imaging.ImageAttributes = Nothing
+        Select Case If(p >= 1, BackMoveWayLb.原地不动, bjWay)
+            Case BackMoveWayLb.自左向右 : g.TranslateTransform(-q * w, 0)
+            Case BackMoveWayLb.自右向左 : g.TranslateTransform(q * w, 0)
+            Case BackMoveWayLb.自上向下 : g.TranslateTransform(0, -q * h)
+            Case BackMoveWayLb.自下向上 : g.TranslateTransform(0, q * h)
+            Case BackMoveWayLb.缓入 : g.TranslateTransform(q * q * w, 0)
+            Case BackMoveWayLb.缓降 : g.TranslateTransform(0, -q * q * h)
+            Case BackMoveWayLb.圆形展开
+                Dim r As Single = p * Math.Sqrt(w * w + h * h) / 2
+                Dim lj As New Drawing2D.GraphicsPath
+                lj.AddEllipse(New RectangleF(w / 2 - r, h / 2 - r, 2 * r, 2 * r))
+                g.SetClip(lj)
+            Case BackMoveWayLb.方形展开 : g.SetClip(New RectangleF(q * w / 2, q * h / 2, p * w, p * h))
+            Case BackMoveWayLb.左右展开 : g.SetClip(New RectangleF(q * w / 2, 0, p * w, h))
+            Case BackMoveWayLb.上下展开 : g.SetClip(New RectangleF(0, q * h / 2, w, p * h))
+            Case BackMoveWayLb.上下翻转 '倒像压扁再立起
+                g.TranslateTransform(0, h / 2) : g.ScaleTransform(1, 2 * p - 1) : g.TranslateTransform(0, -h / 2)
+            Case BackMoveWayLb.开门
+                g.TranslateTransform(w / 2, 0) : g.ScaleTransform(p, 1) : g.TranslateTransform(-w / 2, 0)
+            Case BackMoveWayLb.站立 : g.TranslateTransform(0, q * h) : g.ScaleTransform(1, p)
+            Case BackMoveWayLb.淡入
+                ia = New Imaging.ImageAttributes
+                ia.SetColorMatrix(New Imaging.ColorMatrix With {.Matrix33 = p})
+            Case BackMoveWayLb.左右对接 '左半自左、右半自右合拢
+                g.DrawImage(img, New RectangleF(-q * w / 2, 0, w / 2, h), New RectangleF(0, 0, sx, img.Height), GraphicsUnit.Pixel)
+                g.DrawImage(img, New RectangleF(w / 2 + q * w / 2, 0, w / 2, h), New RectangleF(sx, 0, img.Width - sx, img.Height), GraphicsUnit.Pixel)
+                Exit Sub
+        End Select
+        g.DrawImage(img, New Rectangle(0, 0, w, h), 0, 0, img.Width, img.Height, GraphicsUnit.Pixel, ia)
+    End Sub
+
+    '前景：在 fx,fy 处画 fw×fh；自右向左时左移，出左边后从右边再来
+    Private Sub DrawQj(ByVal g As Graphics)
+        If ForeLockYN OrElse ForeImg Is Nothing Then Exit Sub
+        If ForeDhzs > 1 Then ForeImg.SelectActiveFrame(Imaging.FrameDimension.Time, (js \ 2) Mod ForeDhzs)
+        If ForeMoveWay = BackMoveWayLb.自右向左 Then
+            fx -= 3
+            If fx + fw < 0 Then fx = w
+        End If
+        g.DrawImage(ForeImg, fx, fy, fw, fh)
+    End Sub
+
+    '文字：拼音、词目、词义、词展（英语另加同根词），颜色取配置"文字颜色"
+    Private Sub DrawWz(ByVal g As Graphics)
+        If TextLockYN Then Exit Sub
+        If js Mod 20 = 1 Then ysWz = ColorStringToColor(ReadXml(DirPath & "data\config.xml", "文字颜色", "title"), False)
+        Dim zx As New StringFormat With {.Alignment = StringAlignment.Center}
+        g.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
+        Using br As New SolidBrush(ysWz), f1 As New Font("宋体", 30, FontStyle.Bold), f2 As New Font("宋体", 14), f3 As New Font("宋体", 20, FontStyle.Bold)
+            If CxFs <> "成语接龙" Then
+                g.DrawString(Word.py, f2, br, New RectangleF(0, 10, w, 30), zx)
+                g.DrawString(Word.cm, f1, br, New RectangleF(0, 40, w, 60), zx)
+                g.DrawString(Word.cy, f2, br, New RectangleF(20, 110, w - 40, If(Word.cyheight > 0, Word.cyheight, h \ 3)))
+                g.DrawString(Word.zj, f3, br, New RectangleF(20, h - h \ 4, w - 40, h \ 4), zx)
+            End If
+            If CxFs = "英语" Then g.DrawString(CyjlStr, f2, br, New RectangleF(20, 120 + h \ 3, w - 40, h \ 3))
+        End Using
+    End Sub
+
+    '粒子：按 PartName 移动后画出，带 txt 的（成语接龙）画成字
+    Private Sub DrawLz(ByVal g As Graphics)
+        If PartLockYN OrElse PartImgSz Is Nothing Then Exit Sub
+        Dim sz() As PartImg = PartImgSz
+        MoveLz(sz, w, h)
+        Using f As New Font("宋体", 20, FontStyle.Bold), br As New SolidBrush(ysWz)
+            For i As Integer = 0 To UBound(sz)
+                If sz(i).txt <> Nothing Then
+                    g.DrawString(sz(i).txt, f, br, sz(i).x, sz(i).y)
+                Else
+                    g.DrawImage(If(sz(i).img, sz(0).img), sz(i).x, sz(i).y) '焰花只有 0 号有图
+                End If
+            Next
+        End Using
+    End Sub
+
+    '粒子移动：雨直落；雪、花、叶摆动（dltL 至 dltR）下落，心、泡摆动上升；飞球横飞；
+    '焰花从 0 号的发射点（dltL,dltR）以 0 号的 vy 为速迸发；出窗口的从对边重来
+    Friend Shared Sub MoveLz(ByVal sz() As PartImg, ByVal w As Single, ByVal h As Single)
+        Dim n As Integer = UBound(sz)
+        For i As Integer = 0 To n
+            With sz(i)
+                .x += .vx : .y += .vy
+                Select Case If(sz(0).txt <> Nothing, PartWay.粒子, PartName)
+                    Case PartWay.rain
+                        If .y > h Then .y = -50 : .x = Rnd() * w
+                    Case PartWay.snow, PartWay.flower, PartWay.leaf, PartWay.lover, PartWay.ball
+                        If (.x > .dltR AndAlso .vx > 0) OrElse (.x < .dltL AndAlso .vx < 0) Then .vx = -.vx
+                        If .y > h AndAlso .vy > 0 Then .y = -40
+                        If .y < -200 AndAlso .vy < 0 Then .y = h
+                    Case PartWay.circle
+                        If .x > w Then .x = -40 : .y = Rnd() * h
+                    Case PartWay.fire
+                        If i = 0 Then
+                            .x = .dltL : .y = .dltR
+                        ElseIf (.vx = 0 AndAlso .vy = 0) OrElse Math.Abs(.x - sz(0).dltL) + Math.Abs(.y - sz(0).dltR) > h / 3 OrElse .y > h Then
+                            Dim a As Double = 2 * Math.PI * i / n
+                            .x = sz(0).dltL : .y = sz(0).dltR
+                            .vx = sz(0).vy * Math.Cos(a) : .vy = sz(0).vy * Math.Sin(a)
+                        Else
+                            .vy += 0.3
+                        End If
+                    Case Else
+                        If .x < -40 Then .x = w
+                        If .x > w Then .x = -40
+                        If .y < -40 Then .y = h
+                        If .y > h Then .y = -40
+                End Select
+            End With
+        Next
+    End Sub
+
+    '滚动层：srcBitmap 随 mX 左移，可拖动（dx,dy）；成语接龙主角按 Ai 沿方向键走，出边从对边进
+    Private Sub DrawZj(ByVal g As Graphics)
+        If ZjLockYN Then Exit Sub
+        Dim bmp As Bitmap = srcBitmap
+        If bmp IsNot Nothing Then
+            mX -= 1
+            If mX + bmp.Width < 0 Then mX = w
+            g.DrawImage(bmp, mX + dx, dy)
+        End If
+        If CxFs = "成语接龙" Then
+            xMove = (xMove + arrowX * Ai + w) Mod w
+            yMove = (yMove + arrowY * Ai + h) Mod h
+            g.DrawImage(zjTp, xMove, yMove, 32, 32)
+        End If
+    End Sub
+
+    '五词魔方：4×4 格，字 WordInfor(i,0)，底色 WordInfor(i,2)
+    Private Sub DrawMf(ByVal g As Graphics)
+        If Me.Text <> "五词魔方" Then Exit Sub
+        Dim gz As Rectangle = MfGz(), s As Integer = gz.Width \ 4
+        Dim zx As New StringFormat With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center}
+        Using f As New Font("宋体", s \ 2, FontStyle.Bold, GraphicsUnit.Pixel)
+            For i As Integer = 0 To 15
+                Dim gzi As New Rectangle(gz.X + (i Mod 4) * s, gz.Y + (i \ 4) * s, s - 2, s - 2)
+                Using br As New SolidBrush(ColorStringToColor(WordInfor(i, 2), False))
+                    g.FillRectangle(br, gzi)
+                End Using
+                g.DrawString(WordInfor(i, 0), f, Brushes.Black, gzi, zx)
+            Next
+        End Using
+    End Sub
+
+    '五词魔方格子区域：居中，边长为窗口短边的 2/3
+    Private Function MfGz() As Rectangle
+        Dim s As Integer = Math.Min(Me.DisplayRectangle.Width, Me.DisplayRectangle.Height) \ 6
+        Return New Rectangle((Me.DisplayRectangle.Width - 4 * s) \ 2, (Me.DisplayRectangle.Height - 4 * s) \ 2, 4 * s, 4 * s)
+    End Function
+
     Private Sub FormGame_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+        MousePressPoint = e.Location
+        x0 = e.X : y0 = e.Y
+        ' 五词魔方：单击格子偏左（右）处，该行左（右）移一格；偏上（下）处，该列上（下）移一格。
+        ' 只移字、序号、颜色三列，第 4 列不动；MouseUp 随即判断。
+        If Me.Text = "五词魔方" AndAlso PartLockYN Then
+            Dim gz As Rectangle = MfGz(), s As Integer = gz.Width \ 4
+            If Not gz.Contains(e.Location) Then Exit Sub
+            Dim c As Integer = (e.X - gz.X) \ s, r As Integer = (e.Y - gz.Y) \ s
+            Dim ox As Integer = e.X - gz.X - c * s - s \ 2, oy As Integer = e.Y - gz.Y - r * s - s \ 2
+            Dim hx As Boolean = Math.Abs(ox) >= Math.Abs(oy)  '横移
+            Dim yw As Integer = If(If(hx, ox, oy) < 0, 3, 1)  '移位：1 右（下），3 左（上）
+            For col As Integer = 0 To 2
+                Dim t(3) As String
+                For k As Integer = 0 To 3
+                    t((k + yw) Mod 4) = WordInfor(If(hx, r * 4 + k, k * 4 + c), col)
+                Next
+                For k As Integer = 0 To 3
+                    WordInfor(If(hx, r * 4 + k, k * 4 + c), col) = t(k)
+                Next
+            Next
+        End If
+        '词句魔方、词句考场的单击由游戏问题补在此处
     End Sub
 
     Private Sub FormGame_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs)
+        '成语接龙、音乐词展：按住拖动滚动层，松开时 MouseUp 记下
+        If e.Button <> MouseButtons.None AndAlso (CxFs = "成语接龙" OrElse CxFs = "音乐词展") Then
+            dx = xi + (e.X - x0)
+            dy = yi + (e.Y - y0)
+        End If
     End Sub
 
-    '把成语接龙画成滚动图片（见多媒体问题）
+    '把成语接龙 CyjlStr 画成一行图片放入 srcBitmap 由绘图线程滚动，也作存桌面用的 PictureTextImg
     Public Shared Sub DrawCyjl()
+        If CyjlStr = Nothing Then Exit Sub
+        Dim fnt As New Font("宋体", 24, FontStyle.Bold)
+        Dim sz As SizeF = GetWordSize(CyjlStr, fnt)
+        Dim bmp As New Bitmap(CInt(sz.Width) + 1, CInt(sz.Height) + 1)
+        Using g As Graphics = Graphics.FromImage(bmp), br As New SolidBrush(ColorStringToColor(ReadXml(DirPath & "data\config.xml", "文字颜色", "title"), False))
+            g.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
+            g.DrawString(CyjlStr, fnt, br, 0, 0)
+        End Using
+        fnt.Dispose()
+        ZjLockYN = True
+        srcBitmap = bmp
+        PictureTextImg = bmp
+        ZjLockYN = False
     End Sub
 End Class

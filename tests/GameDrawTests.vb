@@ -1,0 +1,143 @@
+Imports System.Reflection
+
+Public Class GameDrawTests
+    Private ReadOnly game As New FormGame
+    Private ReadOnly w, h As Integer
+    Private ReadOnly bm As Bitmap
+    Private ReadOnly g As Graphics
+
+    Public Sub New()
+        Start()
+        w = game.DisplayRectangle.Width : h = game.DisplayRectangle.Height
+        bm = New Bitmap(w, h) : g = Graphics.FromImage(bm)
+        BackImg = New Bitmap(w, h) '上红下蓝
+        Using gb As Graphics = Graphics.FromImage(BackImg)
+            gb.Clear(Color.Red) : gb.FillRectangle(Brushes.Blue, 0, h \ 2, w, h - h \ 2)
+        End Using
+        BackDhzs = 1 : BackMoveWay = BackMoveWayLb.原地不动 : CxFs = "词目"
+        BackLockYN = False : ForeLockYN = True : TextLockYN = True : PartLockYN = True : ZjLockYN = True
+    End Sub
+
+    Private Function Ys(ByVal x As Integer, ByVal y As Integer) As Integer
+        Return bm.GetPixel(x, y).ToArgb
+    End Function
+
+    Private Sub Shu(ByVal nm As String, ByVal x As Integer, ByVal y As Integer)
+        GetType(Control).GetMethod(nm, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(game, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+    End Sub
+
+    <Fact>
+    Public Sub LayerIsDrawnOnlyWhileItsLockIsDown()
+        BackLockYN = True
+        game.DrawDmt(g)
+        Assert.Equal(Color.Black.ToArgb, Ys(5, 5))
+        BackLockYN = False
+        Word.cm = "一心一意"
+        game.DrawDmt(g)
+        Assert.Equal(Color.Red.ToArgb, Ys(5, 5))
+        Assert.Equal(Color.Red.ToArgb, Ys(w \ 2, 70))
+        TextLockYN = False
+        game.DrawDmt(g)
+        Dim wz As Integer = 0
+        For x As Integer = 0 To w - 1
+            If Ys(x, 70) <> Color.Red.ToArgb Then wz += 1
+        Next
+        Assert.InRange(wz, 10, w \ 2)
+    End Sub
+
+    <Fact>
+    Public Sub EveryTransitionEndsInTheWholePicture()
+        For Each way As BackMoveWayLb In [Enum].GetValues(GetType(BackMoveWayLb))
+            BackMoveWay = way
+            game.DrawDmt(g)
+            If way <> BackMoveWayLb.原地不动 Then Assert.False(Ys(5, 5) = Color.Red.ToArgb AndAlso Ys(w \ 2, h \ 4) = Color.Red.ToArgb, way.ToString)
+            For t As Integer = 1 To 30
+                game.DrawDmt(g)
+            Next
+            Assert.Equal(1.0, FormGame.trbc)
+            For Each pt As Point In {New Point(5, 5), New Point(w - 5, 5), New Point(w \ 2, h \ 4)}
+                Assert.Equal(Color.Red.ToArgb, Ys(pt.X, pt.Y))
+            Next
+            Assert.Equal(Color.Blue.ToArgb, Ys(5, h - 5))
+            Assert.Equal(Color.Blue.ToArgb, Ys(w - 5, h - 5))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ParticlesStayAboutTheWindowAndComeBack()
+        Dim dp As New DownPartImg With {.w0 = w, .h0 = h}
+        For Each lb As PartWay In {PartWay.rain, PartWay.snow, PartWay.lover, PartWay.ball, PartWay.circle, PartWay.fire, PartWay.flower, PartWay.leaf}
+            Select Case lb
+                Case PartWay.rain : ModImg.GetRainArr(w, h)
+                Case PartWay.snow : ModImg.GetSnowArr(w, h)
+                Case PartWay.lover : ModImg.GetHeartArr(w, h)
+                Case PartWay.ball : ModImg.GetBallArr(w, h)
+                Case PartWay.circle : ModImg.GetHxBallArr(w, h)
+                Case PartWay.fire : ModImg.GetFireArr(w, h)
+                Case PartWay.flower : dp.GetFlowerArr()
+                Case PartWay.leaf : dp.GetLeafArr()
+            End Select
+            PartName = lb
+            For t As Integer = 1 To 400
+                FormGame.MoveLz(PartImgSz, w, h)
+            Next
+            For Each p As PartImg In PartImgSz
+                Assert.InRange(p.x, -250, w + 250)
+                Assert.InRange(p.y, -h, h + 100)
+            Next
+        Next
+        Assert.True(PartImgDown)
+        Assert.False(PartLockYN)
+        Assert.NotNull(PartImgSz(UBound(PartImgSz)).img)
+    End Sub
+
+    <Fact>
+    Public Sub MagicSquareClickSlidesTheRowThenMouseUpSolvesIt()
+        ReDim WordInfor(16, 4)
+        For m As Integer = 0 To 15
+            Dim j As Integer = If(m < 4, (m + 1) Mod 4, m) '首行左移了一格
+            WordInfor(m, 0) = "心意一三"(j Mod 4) : WordInfor(m, 1) = j
+            WordInfor(m, 2) = "0,255,0" : WordInfor(m, 4) = "k" & m
+        Next
+        For r As Integer = 0 To 3
+            WordInfor(16, r) = 0
+        Next
+        fy0 = 1 : Szcy = {DcJmJmZf("心心心心", 1, YSMM)}
+        game.Text = "五词魔方" : PartLockYN = True
+        Dim s As Integer = Math.Min(w, h) \ 6
+        Dim x As Integer = (w - 4 * s) \ 2 + s + s * 3 \ 4, y As Integer = (h - 4 * s) \ 2 + s \ 2
+        Shu("OnMouseDown", x, y)
+        For m As Integer = 0 To 3
+            Assert.Equal(CStr(m), WordInfor(m, 1))
+            Assert.Equal("k" & m, WordInfor(m, 4))
+        Next
+        Assert.Equal("心意一三", WordInfor(0, 0) & WordInfor(1, 0) & WordInfor(2, 0) & WordInfor(3, 0))
+        Shu("OnMouseUp", x, y)
+        Assert.Equal(PartWay.flower, PartName)
+        Assert.False(PartLockYN)
+        game.DrawDmt(g)
+        Assert.Equal(Color.Lime.ToArgb, Ys(x - s \ 4, y - s \ 3))
+    End Sub
+
+    <Fact>
+    Public Sub SimplestAndMiniModesAreStoredAndAutoPlayFollowsTheSetting()
+        Dim cfg As String = DirPath & "data\config.xml", bak As String = File.ReadAllText(cfg), zt As String = MeNet.RichTextBox1.Text
+        Try
+            AutoMusicYN = False
+            Dim fs As New FormSet
+            fs.RadioZjms.Checked = True
+            Assert.Equal("ZJS", DmtmsYN)
+            Assert.Equal("ZJS", ReadXml(cfg, "是否多媒体", "title"))
+            Assert.False(MyPlayer.settings.autoStart)
+            MyPlayer.settings.autoStart = True
+            fs.RadioXwbms.Checked = True
+            Assert.Equal("WB", DmtmsYN)
+            Assert.Equal("WB", ReadXml(cfg, "是否多媒体", "title"))
+            Assert.False(MyPlayer.settings.autoStart)
+            Assert.False(MeGame.Visible)
+            Assert.False(MeNet.mnuCqbj.Enabled)
+        Finally
+            File.WriteAllText(cfg, bak) : MeNet.RichTextBox1.Text = zt
+        End Try
+    End Sub
+End Class
