@@ -538,13 +538,14 @@ Partial Public Class FormGame
             myWallpaper = myReg.GetValue("Wallpaper", "nothing")
         End If
         myReg.Close()
+        If myWallpaper = "nothing" Then MeNet.RichTextBox1.Text = "请先设置好桌面背景图!" : Exit Sub
         Dim myImage As New Bitmap(SCREEN_W, SCREEN_H, Imaging.PixelFormat.Format24bppRgb)
         Dim filePath As String = DirPath & "tempImg\" & CStr(Word.ID) & ".jpg"
         Try
             ' A cached image for the current word ID is used first; otherwise the live background
             ' is copied while BackLockYN holds it, with SjBackImg as the last resort.
             If File.Exists(filePath) Then
-                myImage = New Bitmap(filePath)
+                myImage = New Bitmap(filePath.Replace("\", "/"))
             Else
                 BackLockYN = True  '锁住背景图
                 Dim tempImg As Bitmap = CType(BackImg.Clone, Bitmap)
@@ -605,7 +606,7 @@ Partial Public Class FormGame
                     File.Delete(StystemPath)
                     BackLockYN = True  '锁住背景图
                     Dim imgFg As Bitmap = CType(BackImg.Clone, Bitmap)
-                    imgFg.Save(StystemPath, Imaging.ImageFormat.Jpeg)
+                    imgFg.Save(StystemPath.Replace("\", "/"), Imaging.ImageFormat.Jpeg)
                     Beep()
                     BackLockYN = False
                     imgFg.Dispose()
@@ -615,7 +616,7 @@ Partial Public Class FormGame
             Else
                 BackLockYN = True  '锁住背景图
                 Dim imgFg As Bitmap = CType(BackImg.Clone, Bitmap)
-                imgFg.Save(StystemPath, Imaging.ImageFormat.Jpeg)
+                imgFg.Save(StystemPath.Replace("\", "/"), Imaging.ImageFormat.Jpeg)
                 Beep()
                 BackLockYN = False
                 imgFg.Dispose()

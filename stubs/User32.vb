@@ -7,7 +7,7 @@ Imports Microsoft.Win32
 Module User32
     Public Function SystemParametersInfo(ByVal uAction As Integer, ByVal uParam As Integer, ByVal lpvParam As String, ByVal fuWinIni As Integer) As Integer
         If uAction <> 20 Then Return 0
-        Dim key As RegistryKey = Registry.CurrentUser.CreateSubKey("Control Panel\Desktop")
+        Dim key As RegistryKey = Registry.CurrentUser.CreateSubKey("Control Panel\Desktop\") '与程序读的键同名：Mono 按名缓存键
         key.SetValue("Wallpaper", lpvParam)
         key.Close()
         Return 1
