@@ -115,6 +115,7 @@ Public Class GameDrawTests
         Shu("OnMouseUp", x, y)
         Assert.Equal(PartWay.flower, PartName)
         Assert.False(PartLockYN)
+        PartLockYN = True '飞花不遮格子
         game.DrawDmt(g)
         Assert.Equal(Color.Lime.ToArgb, Ys(x - s \ 4, y - s \ 3))
     End Sub
