@@ -110,7 +110,7 @@ Partial Class FormGame
         Me.Name = "FormGame"
         Me.ShowIcon = False
         Me.ShowInTaskbar = False
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "多媒体窗口"
         Me.ContextMenuStrip1.ResumeLayout(False)
         Me.ResumeLayout(False)
