@@ -112,7 +112,7 @@ Module ModSub
         Return "http://www.media-host.example/AutoMv/music/" & Trim(yy(Int(Rnd() * yy.Length)))
     End Function
 
-    ''' <summary>迷你式、最简式显示（见多媒体问题）</summary>
+    ''' <summary>迷你式、最简式显示</summary>
     Friend Sub GetWbfs(ByVal strFs As String)
         DmtmsYN = strFs
         ModifyXml(DirPath & "data\config.xml", "是否多媒体", "title", strFs)
