@@ -31,7 +31,7 @@ Module ModImg
             ' The background file is required. Without it, nothing is written and the method
             ' returns before any lock flag is touched.
             If File.Exists(BackImgBdPath) Then
-                bkImg = Image.FromFile(BackImgBdPath)
+                bkImg = Image.FromFile(BackImgBdPath.Replace("\", "/"))
                 j = BackImgBdPath.Substring(BackImgBdPath.LastIndexOf(".") + 1).ToLower
             Else
                 Sub_Main.MeNet.RichTextBox1.Text = "保存失败!"
@@ -47,7 +47,7 @@ Module ModImg
                     imgFormat = System.Drawing.Imaging.ImageFormat.Gif
                 Case "png"
                     imgFormat = System.Drawing.Imaging.ImageFormat.Png
-                Case "tiff"
+                Case "tif", "tiff"
                     imgFormat = System.Drawing.Imaging.ImageFormat.Tiff
                 Case "icon"
                     imgFormat = System.Drawing.Imaging.ImageFormat.Icon
@@ -59,7 +59,7 @@ Module ModImg
             End Select
             Dim ms As New MemoryStream()
             bkImg.Save(ms, imgFormat)
-            bt = ms.GetBuffer
+            bt = ms.ToArray
             Dim sz As String = Convert.ToBase64String(bt)
             ms.Close()
             '保存前景图片
@@ -116,8 +116,8 @@ Module ModImg
             stf = Replace(stf, ">", ")")
             ' Element names /pic/imginfor, cminfor, foreimg and photo must match the XPath used in
             ' getBackImgForXml and getForeImgForXml.
-            xmldoc.LoadXml("<pic><imginfor>" & backImgHz & "</imginfor>" & _
-                           "<cminfor>" & stf & _
+            xmldoc.LoadXml("<pic><imginfor>" & System.Security.SecurityElement.Escape(backImgHz) & "</imginfor>" & _
+                           "<cminfor>" & System.Security.SecurityElement.Escape(stf) & _
                            "</cminfor><foreimg>" & foreImgStr & _
                            "</foreimg><photo>" & sz & "</photo></pic>")
             Dim xmlFile As String = Nothing
@@ -144,6 +144,7 @@ Module ModImg
             Sub_Main.MeNet.RichTextBox1.Text = "保存成功!"
             bkImg.Dispose()
         Catch ex As Exception
+            TextLockYN = False
             Sub_Main.MeNet.RichTextBox1.Text = "保存失败!"
         End Try
     End Sub
@@ -158,7 +159,7 @@ Module ModImg
             Dim bt As Byte()
             Dim ExpandName As String
             Dim imgFormat As System.Drawing.Imaging.ImageFormat
-            Dim frImg As Image = Image.FromFile(ForeImgBdPath)
+            Dim frImg As Image = Image.FromFile(ForeImgBdPath.Replace("\", "/"))
             ExpandName = ForeImgBdPath.Substring(ForeImgBdPath.LastIndexOf(".") + 1).ToLower
             Select Case ExpandName
                 Case "jpg"
@@ -169,7 +170,7 @@ Module ModImg
                     imgFormat = System.Drawing.Imaging.ImageFormat.Gif
                 Case "png"
                     imgFormat = System.Drawing.Imaging.ImageFormat.Png
-                Case "tiff"
+                Case "tif", "tiff"
                     imgFormat = System.Drawing.Imaging.ImageFormat.Tiff
                 Case "icon"
                     imgFormat = System.Drawing.Imaging.ImageFormat.Icon
@@ -181,7 +182,7 @@ Module ModImg
 
             Dim ms As New MemoryStream()
             frImg.Save(ms, imgFormat)
-            bt = ms.GetBuffer
+            bt = ms.ToArray
             Dim sz As String = Convert.ToBase64String(bt)
             ms.Close()
             frImg.Dispose()
