@@ -115,7 +115,7 @@ Partial Public Class ImgBrows
         If SeekImgRun Then Exit Sub
 
         Dim myStr As String = Microsoft.VisualBasic.Right(e.Url.ToString(), 5)
-        If myStr = ":back" Then Exit Sub
+        If myStr = "blank" Then Exit Sub
 
         k = InStr(myStr, "=")
         Dim scrl As HtmlWindow = WebBrowser1.Document.Window

@@ -33,21 +33,23 @@ Partial Public Class ImgBrows
 
     Private Sub mnuSqj_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSqj.Click
         If Not ForeImg Is Nothing Then
-            ForeImgBdPath = 0
+            ForeImgBdPath = Nothing
             ForeImg = Nothing
             ForeLockYN = True
             MeNet.RichTextBox1.Text = "删除成功！"
         Else
-            MeNet.RichTextBox1.Text = "当前无音乐！"
+            MeNet.RichTextBox1.Text = "当前无前景！"
         End If
     End Sub
 
     Private Sub mnuQjzbj_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuQjzbj.Click '切换背景与前景
         ' Both locks are raised before the images move. Only the background lock is released, so
         ' the foreground stays locked with no image.
+        If ForeImg Is Nothing Then Exit Sub
         BackLockYN = True
         ForeLockYN = True
         BackImg = ForeImg
+        BackDhzs = ForeDhzs
         ForeImg = Nothing
 
         BackImgBdPath = ForeImgBdPath
@@ -172,11 +174,11 @@ Partial Public Class ImgBrows
     Private Sub mnuJs_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuJs.Click
         TextBox1.Visible = True
         If CxFs = "英语" Then
-            ' Word.py must contain "|": the part before it is shown as phonetics and the part
-            ' after (next statement) as part meanings, so "ab|cd" shows "ab" and "cd".
-            TextBox1.Text = "【词目】:" & Word.cm & vbCrLf & "【音标】:" & Mid(Word.py, 1, InStr(Word.py, "|") - 1) & vbCrLf _
+            ' The part of Word.py before "|" is shown as phonetics and the part after (next
+            ' statement) as part meanings, so "ab|cd" shows "ab" and "cd"; without "|" the latter is empty.
+            TextBox1.Text = "【词目】:" & Word.cm & vbCrLf & "【音标】:" & Split(Word.py, "|")(0) & vbCrLf _
                              & "【单词分解说明】:" & Sub_Main.FormTitle & vbCrLf
-            TextBox1.Text &= "【单词分解部分词意】:" & Mid(Word.py, InStr(Word.py, "|") + 1) & vbCrLf
+            TextBox1.Text &= "【单词分解部分词意】:" & If(InStr(Word.py, "|") > 0, Mid(Word.py, InStr(Word.py, "|") + 1), "") & vbCrLf
             TextBox1.Text &= "【词意】:" & Word.cy & vbCrLf
             TextBox1.Text &= "【例句】:" & Word.zj & vbCrLf
             TextBox1.Text &= "【同根词列表】:" & CyjlStr
@@ -213,6 +215,7 @@ Partial Public Class ImgBrows
         TextBox1.Visible = False
         ButtonWc.Visible = False
         ButtonQx.Visible = False
+        mnuJs.Checked = False : mnuYhxx.Checked = False
         MenuStrip1.Enabled = True
     End Sub
 
@@ -243,7 +246,7 @@ Partial Public Class ImgBrows
                 ' the first 【, and keys 1 to 7 are headword, phonetics, breakdown note, part
                 ' meanings, meaning, examples and related words. Removing a 【 shifts every later
                 ' index.
-                key = str1.Split("【"c)
+                key = str1.Replace(vbCr, "").Split("【"c)
                 str3 = key(1)
                 ' Drops everything up to and including "】:", so "【音标】:ab" keeps "ab".
                 str3 = Mid(str3, InStr(str3, "】:") + 2)
@@ -273,6 +276,7 @@ Partial Public Class ImgBrows
                 ' Examples of five characters or fewer leave the previous Word.zj unchanged.
                 If str3.Length > 5 Then Word.zj = str3
                 str3 = key(7)
+                str3 = Mid(str3, InStr(str3, "】:") + 2)
                 str3 = str3.Replace(vbLf, "")
                 ' Related-word text of eight characters or fewer leaves the previous CyjlStr
                 ' unchanged.
