@@ -13,6 +13,7 @@ Partial Public Class ImgBrows
         ' height.
         Me.Left = MeNet.Left + MeNet.Width
         Me.Top = SCREEN_H - Me.Height - 40
+        ButtonWc.Left = ClientSize.Width - 77 : ButtonQx.Left = ButtonWc.Left - 49   '取消、完成随窗宽靠右
 
         WebBrowser1.Navigate(curSeekUrl)
 

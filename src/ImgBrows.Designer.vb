@@ -141,6 +141,7 @@ Partial Class ImgBrows
         Me.MenuStrip1.BackColor = System.Drawing.Color.LightSeaGreen
         Me.MenuStrip1.BackgroundImage = My.Resources.Resources.v2ant
         Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuBjQj, Me.mnuDtJt, Me.mnuYh, Me.mnuComb, Me.mnuComb2, Me.ToolStripMenuItem3, Me.mnuCw, Me.mnuDw, Me.mnuRw, Me.mnuXw, Me.mnuQd, Me.mnuSd, Me.mnuJg, Me.mnuWj, Me.mnuTa, Me.mnuWz, Me.mnuSy, Me.mnuTools, Me.mnuClose})
+        Me.MenuStrip1.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.Flow   'Mono 的菜单字大，放不下时折行
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Padding = New System.Windows.Forms.Padding(4, 2, 0, 2)
