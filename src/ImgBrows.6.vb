@@ -69,7 +69,7 @@ Partial Public Class ImgBrows
         blnSuccess = NetFileReadToArray(strUrl, strArbdPath)
 
         ' In a single-line If, every statement after Else runs only when the download fails.
-        If blnSuccess Then GetMusicWebPage(strArbdPath) Else : Beep() : Sub_Main.MeNet.RichTextBox1.Text = "读远程资源失败！"
+        If blnSuccess Then GetMusicWebPage(strArbdPath) Else Beep() : Sub_Main.MeNet.RichTextBox1.Text = "读远程资源失败！"
 
     End Sub
 
@@ -80,7 +80,7 @@ Partial Public Class ImgBrows
         strUrl = "http://www.musicdata.example/AutoMv/data/器乐.txt"
         blnSuccess = NetFileReadToArray(strUrl, strArbdPath)
 
-        If blnSuccess Then GetMusicWebPage(strArbdPath) Else : Beep() : Sub_Main.MeNet.RichTextBox1.Text = "读远程资源失败！"
+        If blnSuccess Then GetMusicWebPage(strArbdPath) Else Beep() : Sub_Main.MeNet.RichTextBox1.Text = "读远程资源失败！"
 
     End Sub
 
@@ -91,7 +91,7 @@ Partial Public Class ImgBrows
         strUrl = "http://www.musicdata.example/AutoMv/data/中文歌.txt"
         blnSuccess = NetFileReadToArray(strUrl, strArbdPath)
 
-        If blnSuccess Then GetMusicWebPage(strArbdPath) Else : Beep() : Sub_Main.MeNet.RichTextBox1.Text = "读远程资源失败！"
+        If blnSuccess Then GetMusicWebPage(strArbdPath) Else Beep() : Sub_Main.MeNet.RichTextBox1.Text = "读远程资源失败！"
 
     End Sub
 
@@ -102,7 +102,7 @@ Partial Public Class ImgBrows
         strUrl = "http://www.musicdata.example/AutoMv/data/外国歌.txt"
         blnSuccess = NetFileReadToArray(strUrl, strArbdPath)
 
-        If blnSuccess Then GetMusicWebPage(strArbdPath) Else : Beep() : Sub_Main.MeNet.RichTextBox1.Text = "读远程资源失败！"
+        If blnSuccess Then GetMusicWebPage(strArbdPath) Else Beep() : Sub_Main.MeNet.RichTextBox1.Text = "读远程资源失败！"
 
     End Sub
 
@@ -113,7 +113,7 @@ Partial Public Class ImgBrows
         strUrl = "http://www.musicdata.example/AutoMv/data/儿歌.txt"
         blnSuccess = NetFileReadToArray(strUrl, strArbdPath)
 
-        If blnSuccess Then GetMusicWebPage(strArbdPath) Else : Beep() : Sub_Main.MeNet.RichTextBox1.Text = "读远程资源失败！"
+        If blnSuccess Then GetMusicWebPage(strArbdPath) Else Beep() : Sub_Main.MeNet.RichTextBox1.Text = "读远程资源失败！"
 
 
     End Sub
@@ -125,7 +125,7 @@ Partial Public Class ImgBrows
         strUrl = "http://www.musicdata.example/AutoMv/data/悲歌.txt"
         blnSuccess = NetFileReadToArray(strUrl, strArbdPath)
 
-        If blnSuccess Then GetMusicWebPage(strArbdPath) Else : Beep() : Sub_Main.MeNet.RichTextBox1.Text = "读远程资源失败！"
+        If blnSuccess Then GetMusicWebPage(strArbdPath) Else Beep() : Sub_Main.MeNet.RichTextBox1.Text = "读远程资源失败！"
 
 
     End Sub
@@ -137,7 +137,7 @@ Partial Public Class ImgBrows
         strUrl = "http://www.musicdata.example/AutoMv/data/红歌.txt"
         blnSuccess = NetFileReadToArray(strUrl, strArbdPath)
 
-        If blnSuccess Then GetMusicWebPage(strArbdPath) Else : Beep() : Sub_Main.MeNet.RichTextBox1.Text = "读远程资源失败！"
+        If blnSuccess Then GetMusicWebPage(strArbdPath) Else Beep() : Sub_Main.MeNet.RichTextBox1.Text = "读远程资源失败！"
 
     End Sub
 
@@ -148,7 +148,7 @@ Partial Public Class ImgBrows
         strUrl = "http://www.musicdata.example/AutoMv/data/励志.txt"
         blnSuccess = NetFileReadToArray(strUrl, strArbdPath)
 
-        If blnSuccess Then GetMusicWebPage(strArbdPath) Else : Beep() : Sub_Main.MeNet.RichTextBox1.Text = "读远程资源失败！"
+        If blnSuccess Then GetMusicWebPage(strArbdPath) Else Beep() : Sub_Main.MeNet.RichTextBox1.Text = "读远程资源失败！"
 
 
     End Sub
@@ -160,7 +160,7 @@ Partial Public Class ImgBrows
         strUrl = "http://www.musicdata.example/AutoMv/data/生活.txt"
         blnSuccess = NetFileReadToArray(strUrl, strArbdPath)
 
-        If blnSuccess Then GetMusicWebPage(strArbdPath) Else : Beep() : Sub_Main.MeNet.RichTextBox1.Text = "读远程资源失败！"
+        If blnSuccess Then GetMusicWebPage(strArbdPath) Else Beep() : Sub_Main.MeNet.RichTextBox1.Text = "读远程资源失败！"
 
 
     End Sub
