@@ -226,8 +226,9 @@ Module ModImg
     End Function
 
     Friend Function getForeImgForXml(ByVal xmlFile As String) As Bitmap
-        ' Rebuilds the foreground bitmap from /pic/foreimg. The file is rewritten as GIF only when
-        ' ForeDhzs > 1, so ForeDhzs has to be set from the card before this call.
+        ' Rebuilds the foreground bitmap from /pic/foreimg. The file is rewritten as GIF when
+        ' ForeDhzs > 1 and in its own format otherwise, so ForeDhzs has to be set from the card
+        ' before this call.
         Try
             Dim xmlDoc As New XmlDocument()
             xmlDoc.Load(xmlFile)
@@ -240,6 +241,8 @@ Module ModImg
             '图片写到硬盘中
             If ForeDhzs > 1 Then
                 img1.Save(ForeImgBdPath.Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Gif)
+            Else
+                img1.Save(ForeImgBdPath.Replace("\", "/"))   '静态前景也写出，再保存时才有前景文件
             End If
             ms1.Close()
             getForeImgForXml = img1
