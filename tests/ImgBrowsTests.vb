@@ -63,6 +63,18 @@ Public Class ImgBrowsTests
     End Sub
 
     <Fact>
+    Public Sub MusicListComesFromTheSite()
+        SiteTests.Zx(Sub()
+                         MeNet.RichTextBox1.Text = ""
+                         MeImg.mnuSy_yq.PerformClick()
+                         Assert.Equal("", MeNet.RichTextBox1.Text)
+                         Assert.Contains(">梅花三弄.wma</a>", File.ReadAllText(DirPath & "data/tphtm.htm"))
+                     End Sub)
+        MeImg.mnuSy_yq.PerformClick()
+        Assert.Equal("读远程资源失败！", MeNet.RichTextBox1.Text)
+    End Sub
+
+    <Fact>
     Public Sub SavedCardComesBackWhenTheWordIsClickedAgain()
         Xz("字数\4字")
         Dim n As Integer = Jg().IndexOf("一心一意")
@@ -107,9 +119,16 @@ Public Class ImgBrowsTests
             Assert.Equal("专心 & 一意", Word.cy)
             Assert.Equal("一心一意", Word.cm)
             Assert.Equal("甲&乙", Word.userName)
+            MeImg.mnuPzgx.PerformClick()
+            ForeImg = Nothing
+            Dj(n)
+            Assert.Equal(Color.Blue.ToArgb, ForeImg.GetPixel(1, 1).ToArgb)
         Finally
             DmtmsYN = "WB"
             If pzwj IsNot Nothing Then File.Delete(pzwj)
+            For Each f As String In Directory.GetFiles(DirPath & "tempImg", Word.ID & "*.png")
+                File.Delete(f)   '读回时写出的背景、前景
+            Next
         End Try
     End Sub
 End Class

@@ -35,7 +35,7 @@ Public Class SiteTests
     End Sub
 
     '开站点替身，网络请求经它代理，做完 zy 后复原
-    Private Shared Sub Zx(ByVal zy As Action)
+    Friend Shared Sub Zx(ByVal zy As Action)
         Dim tl As Sockets.TcpListener = Site.Zd.Ks(0, wjj)
         Dim jdl As IWebProxy = WebRequest.DefaultWebProxy
         WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & CType(tl.LocalEndpoint, IPEndPoint).Port & "/")
