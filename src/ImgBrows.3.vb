@@ -56,12 +56,11 @@ Partial Public Class ImgBrows
                 If mnuBjQj.Text = "背景" Then
                     Dim imgdhzs As Integer = 1
                     Dim imgTp As Bitmap
-                    ' The background copy is named by Word.ID, not imgNo. "tempimg" differs from
-                    ' "tempImg" only in case, which Windows paths ignore.
-                    BackImgBdPath = DirPath & "tempimg\" & Word.ID.ToString & tempLx
+                    ' The background copy is named by Word.ID, not imgNo.
+                    BackImgBdPath = DirPath & "tempImg\" & Word.ID.ToString & tempLx
 
                     If mnuDtJt.Text = "动态" Then
-                        imgTp = New Bitmap(tempLj)
+                        imgTp = New Bitmap(tempLj.Replace("\", "/"))
                         Dim fd As New FrameDimension(imgTp.FrameDimensionsList(0))
                         imgdhzs = imgTp.GetFrameCount(fd)
                         ' An animated image forces mnuComb to "原地不动", which mnuComb_TextChanged
@@ -137,7 +136,7 @@ Partial Public Class ImgBrows
                     Dim imgdhzs As Integer = 1
                     Dim imgTp As Bitmap
                     If mnuDtJt.Text = "动态" Then
-                        imgTp = New Bitmap(tempLj)
+                        imgTp = New Bitmap(tempLj.Replace("\", "/"))
                         Dim fd As New FrameDimension(imgTp.FrameDimensionsList(0))
                         imgdhzs = imgTp.GetFrameCount(fd)
                         If tempLx.ToLower = ".gif" Then imgTp.MakeTransparent()
@@ -428,9 +427,9 @@ Partial Public Class ImgBrows
         For i = 0 To ImgTpList.Count - 1
             temstr = ImgTpList.Item(i)
             temstr = Replace(temstr, vbLf, "")
-            ' Linefeeds are removed, then the five characters starting at position 37 must equal
+            ' Linefeeds are removed, then the first five characters of the file name must equal
             ' one of the keys. The menu handlers always pass five-character keys.
-            tempName = Mid(temstr, 37, 5)
+            tempName = Mid(temstr, InStrRev(temstr, "/") + 1, 5)
             If tempName = gjc1 OrElse tempName = gjc2 Then picfilelist.Add(temstr)
         Next
         If picfilelist.Count > 0 Then
