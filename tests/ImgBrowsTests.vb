@@ -63,6 +63,30 @@ Public Class ImgBrowsTests
     End Sub
 
     <Fact>
+    Public Sub PictureCategoryListsItsPicturesOfTheImageList()
+        Dim lj As String = vbLf & "http://www.imgsource.example/source/imagezy/"
+        ImgTpList.AddRange({lj & "BJZHC_桃花.jpg", lj & "QJZHC_荷花.png", lj & "OJZHC_梅花.gif", lj & "BJZSM_松树.jpg"})
+        Try
+            MeImg.mnuBjQj.Text = "背景"
+            MeImg.mnuDtJt.Text = "静态"
+            MeImg.mnuZwhc.PerformClick()
+            Dim ym As String = File.ReadAllText(DirPath & "data/tphtm.htm")
+            Assert.Contains("/source/imageslt/BJZHC_桃花.jpg""", ym)
+            Assert.DoesNotContain("荷花", ym)
+            Assert.DoesNotContain("松树", ym)
+            MeImg.mnuBjQj.Text = "前景"
+            MeImg.mnuZwhc.PerformClick()
+            ym = File.ReadAllText(DirPath & "data/tphtm.htm")
+            Assert.Contains("荷花", ym)
+            Assert.Contains("梅花", ym)
+            Assert.DoesNotContain("桃花", ym)
+        Finally
+            ImgTpList.Clear()
+            MeImg.mnuBjQj.Text = "背景"
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub MusicListComesFromTheSite()
         SiteTests.Zx(Sub()
                          MeNet.RichTextBox1.Text = ""
