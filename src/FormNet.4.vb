@@ -193,7 +193,7 @@ Partial Public Class FormNet
         Dim db1 As Short = MsgBox("您真的要删除当前词目的媒体配置文件吗？", MsgBoxStyle.YesNo, "友情提示")
         ' MsgBox returns 6 for Yes. Any other answer leaves the file alone.
         If db1 = 6 Then
-            Dim imgStr As String = DirPath & "image\" & Word.ID.ToString & ".tif"
+            Dim imgStr As String = DirPath & "image\" & If(CxFs = "英语", Word.cm.Replace("+", "").Replace("(", "").Replace(")", ""), Word.ID.ToString) & ".tif"
             If File.Exists(imgStr) Then
                 Try
                     File.Delete(imgStr)
