@@ -2263,11 +2263,6 @@ getimgnew:
             PartImgSz(i).img = imgs(Rnd() * 4)
         Next
         imgs = Nothing
-        img1.Dispose()
-        img2.Dispose()
-        img3.Dispose()
-        img4.Dispose()
-        img5.Dispose()
     End Sub
     ''' <summary>
     ''' 绘制一朵八瓣花

@@ -40,8 +40,8 @@ Public Class ImgBrowsTests
             MeImg.mnuComb2.Text = MeImg.mnuComb2.Items(i)
             Assert.Equal(lz(i), PartName)
             Assert.False(PartLockYN)
+            If i > 0 Then Assert.True(PartImgSz(0).img.Width > 0)   '飞花的图由 DownPartImg 画
         Next
-        Assert.NotEmpty(PartImgSz)
         MeImg.mnuComb2.Text = "无"
         Assert.Equal(PartWay.粒子, PartName)
         Assert.True(PartLockYN)
