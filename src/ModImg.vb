@@ -194,7 +194,7 @@ Module ModImg
 
     Friend Function getBackImgForXml(ByVal xmlFile As String) As Bitmap
         ' Rebuilds the background bitmap from /pic/photo. It also writes the picture to
-        ' BackImgBdPath, but only when that path ends in jpg, jpeg, gif or png. A missing node or
+        ' BackImgBdPath, but only when that path ends in jpg, jpeg, gif, png or bmp. A missing node or
         ' bad Base64 lands in the Catch and returns Nothing.
         Try
             Dim xmlDoc As New XmlDocument()
@@ -216,6 +216,8 @@ Module ModImg
                     img1.Save(BackImgBdPath.Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Gif)
                 Case "png"
                     img1.Save(BackImgBdPath.Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Png)
+                Case "bmp"
+                    img1.Save(BackImgBdPath.Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Bmp)
             End Select
             ms1.Close()
             sz = Nothing

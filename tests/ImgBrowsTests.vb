@@ -107,7 +107,7 @@ Public Class ImgBrowsTests
         Try
             Dj(n)
             pzwj = DirPath & "image\" & Word.ID & ".tif"
-            BackImgBdPath = Ht("bj.png", Color.Red, ImageFormat.Png)
+            BackImgBdPath = Ht("bj.bmp", Color.Red, ImageFormat.Bmp)
             BackImg = GetImgForArray(BackImgBdPath)
             BackDhzs = 1
             ForeImgBdPath = Ht("qj.png", Color.Blue, ImageFormat.Png)
@@ -144,13 +144,14 @@ Public Class ImgBrowsTests
             Assert.Equal("一心一意", Word.cm)
             Assert.Equal("甲&乙", Word.userName)
             MeImg.mnuPzgx.PerformClick()
+            Assert.Equal("保存成功!", MeNet.RichTextBox1.Text)
             ForeImg = Nothing
             Dj(n)
             Assert.Equal(Color.Blue.ToArgb, ForeImg.GetPixel(1, 1).ToArgb)
         Finally
             DmtmsYN = "WB"
             If pzwj IsNot Nothing Then File.Delete(pzwj)
-            For Each f As String In Directory.GetFiles(DirPath & "tempImg", Word.ID & "*.png")
+            For Each f As String In Directory.GetFiles(DirPath & "tempImg", Word.ID & "*.*")
                 File.Delete(f)   '读回时写出的背景、前景
             Next
         End Try
