@@ -31,7 +31,7 @@ Module ModImg
             ' The background file is required. Without it, nothing is written and the method
             ' returns before any lock flag is touched.
             If File.Exists(BackImgBdPath) Then
-                bkImg = Image.FromFile(BackImgBdPath)
+                bkImg = Image.FromFile(BackImgBdPath.Replace("\", "/"))
                 j = BackImgBdPath.Substring(BackImgBdPath.LastIndexOf(".") + 1).ToLower
             Else
                 Sub_Main.MeNet.RichTextBox1.Text = "保存失败!"
@@ -47,7 +47,7 @@ Module ModImg
                     imgFormat = System.Drawing.Imaging.ImageFormat.Gif
                 Case "png"
                     imgFormat = System.Drawing.Imaging.ImageFormat.Png
-                Case "tiff"
+                Case "tif", "tiff"
                     imgFormat = System.Drawing.Imaging.ImageFormat.Tiff
                 Case "icon"
                     imgFormat = System.Drawing.Imaging.ImageFormat.Icon
@@ -59,7 +59,7 @@ Module ModImg
             End Select
             Dim ms As New MemoryStream()
             bkImg.Save(ms, imgFormat)
-            bt = ms.GetBuffer
+            bt = ms.ToArray
             Dim sz As String = Convert.ToBase64String(bt)
             ms.Close()
             '保存前景图片
@@ -116,8 +116,8 @@ Module ModImg
             stf = Replace(stf, ">", ")")
             ' Element names /pic/imginfor, cminfor, foreimg and photo must match the XPath used in
             ' getBackImgForXml and getForeImgForXml.
-            xmldoc.LoadXml("<pic><imginfor>" & backImgHz & "</imginfor>" & _
-                           "<cminfor>" & stf & _
+            xmldoc.LoadXml("<pic><imginfor>" & System.Security.SecurityElement.Escape(backImgHz) & "</imginfor>" & _
+                           "<cminfor>" & System.Security.SecurityElement.Escape(stf) & _
                            "</cminfor><foreimg>" & foreImgStr & _
                            "</foreimg><photo>" & sz & "</photo></pic>")
             Dim xmlFile As String = Nothing
@@ -144,6 +144,7 @@ Module ModImg
             Sub_Main.MeNet.RichTextBox1.Text = "保存成功!"
             bkImg.Dispose()
         Catch ex As Exception
+            TextLockYN = False
             Sub_Main.MeNet.RichTextBox1.Text = "保存失败!"
         End Try
     End Sub
@@ -158,7 +159,7 @@ Module ModImg
             Dim bt As Byte()
             Dim ExpandName As String
             Dim imgFormat As System.Drawing.Imaging.ImageFormat
-            Dim frImg As Image = Image.FromFile(ForeImgBdPath)
+            Dim frImg As Image = Image.FromFile(ForeImgBdPath.Replace("\", "/"))
             ExpandName = ForeImgBdPath.Substring(ForeImgBdPath.LastIndexOf(".") + 1).ToLower
             Select Case ExpandName
                 Case "jpg"
@@ -169,7 +170,7 @@ Module ModImg
                     imgFormat = System.Drawing.Imaging.ImageFormat.Gif
                 Case "png"
                     imgFormat = System.Drawing.Imaging.ImageFormat.Png
-                Case "tiff"
+                Case "tif", "tiff"
                     imgFormat = System.Drawing.Imaging.ImageFormat.Tiff
                 Case "icon"
                     imgFormat = System.Drawing.Imaging.ImageFormat.Icon
@@ -181,7 +182,7 @@ Module ModImg
 
             Dim ms As New MemoryStream()
             frImg.Save(ms, imgFormat)
-            bt = ms.GetBuffer
+            bt = ms.ToArray
             Dim sz As String = Convert.ToBase64String(bt)
             ms.Close()
             frImg.Dispose()
@@ -193,7 +194,7 @@ Module ModImg
 
     Friend Function getBackImgForXml(ByVal xmlFile As String) As Bitmap
         ' Rebuilds the background bitmap from /pic/photo. It also writes the picture to
-        ' BackImgBdPath, but only when that path ends in jpg, jpeg, gif or png. A missing node or
+        ' BackImgBdPath, but only when that path ends in jpg, jpeg, gif, png or bmp. A missing node or
         ' bad Base64 lands in the Catch and returns Nothing.
         Try
             Dim xmlDoc As New XmlDocument()
@@ -215,6 +216,8 @@ Module ModImg
                     img1.Save(BackImgBdPath.Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Gif)
                 Case "png"
                     img1.Save(BackImgBdPath.Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Png)
+                Case "bmp"
+                    img1.Save(BackImgBdPath.Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Bmp)
             End Select
             ms1.Close()
             sz = Nothing
@@ -225,8 +228,9 @@ Module ModImg
     End Function
 
     Friend Function getForeImgForXml(ByVal xmlFile As String) As Bitmap
-        ' Rebuilds the foreground bitmap from /pic/foreimg. The file is rewritten as GIF only when
-        ' ForeDhzs > 1, so ForeDhzs has to be set from the card before this call.
+        ' Rebuilds the foreground bitmap from /pic/foreimg. The file is rewritten as GIF when
+        ' ForeDhzs > 1 and in its own format otherwise, so ForeDhzs has to be set from the card
+        ' before this call.
         Try
             Dim xmlDoc As New XmlDocument()
             xmlDoc.Load(xmlFile)
@@ -239,6 +243,8 @@ Module ModImg
             '图片写到硬盘中
             If ForeDhzs > 1 Then
                 img1.Save(ForeImgBdPath.Replace("\", "/"), System.Drawing.Imaging.ImageFormat.Gif)
+            Else
+                img1.Save(ForeImgBdPath.Replace("\", "/"))   '静态前景也写出，再保存时才有前景文件
             End If
             ms1.Close()
             getForeImgForXml = img1
