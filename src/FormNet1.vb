@@ -844,7 +844,7 @@ Partial Public Class FormNet
         Word.size = GetWordSize(Word.cm, New Font("宋体", 12))
         TextLockYN = False
         If pjMs Then MePj.GetPjxx()
-        Dim pzwj As String = DirPath & "image\" & If(CxFs = "英语", Word.cm, Word.ID) & ".tif"
+        Dim pzwj As String = DirPath & "image\" & If(CxFs = "英语", Word.cm.Replace("+", "").Replace("(", "").Replace(")", ""), Word.ID) & ".tif"
         mnuWljs.Enabled = True
         mnuCydg.Enabled = True
         mnuDele.Enabled = File.Exists(pzwj)
