@@ -250,6 +250,7 @@ Module ModXzch
         Dim bcfMaxSl As Short, getResult As Boolean
         Dim arrFind As ArrayList, pdys, cydsIm, cydsSx, cyjlTmp As String
         Dim i As Integer, strTmp As System.Text.StringBuilder
+        Dim cs As Integer  '重试次数
 
         strTmp = New System.Text.StringBuilder()
         bcfMaxSl = Val(Sub_Main.MeNet.mnuTCBox.Text)
@@ -283,7 +284,8 @@ Module ModXzch
                     End If
                     bcfMaxSl = 50
                     arrFind.Clear()
-                    strTmp.Remove(0, CyjlStr.Length)
+                    strTmp.Clear()
+                    cs += 1 : If cs > 30 Then GoTo tpjg '多次接不满五个成语
                 Else
                     Exit Sub
                 End If
@@ -333,7 +335,6 @@ Module ModXzch
             PartImgSz(i).vx = -1
         Next
         curePage = 1
-        Recodnum = 0
         FormGame.ArrowX = 1
         FormGame.ArrowY = 0
         PartImgSz(0).vy = 1
@@ -341,16 +342,18 @@ Module ModXzch
         FormGame.yMove = 10 + Rnd() * (Sub_Main.MeGame.Height - 60)
         FormGame.Ai = 4
         ZjLockYN = False
+        PartLockYN = False
 
         CxFs = "成语接龙"
         '----------
         Sub_Main.MeNet.Cursor = System.Windows.Forms.Cursors.Arrow
         Sub_Main.MeGame.Cursor = System.Windows.Forms.Cursors.Arrow
         Sub_Main.MeNet.RichTextBox1.Text = ""
-        FormGame.Select()
+        Sub_Main.MeGame.Select()
         '-----------启动背景音乐
         cydsIm = getMusicFile()
         PlaySx(cydsIm)
+        Sub_Main.MeNet.mnuPlay.Enabled = (cydsIm <> Nothing)  '可暂停、续玩
         Exit Sub
 ' Reached when GetJlcl fails; this message replaces the one it wrote.
 tpjg:
@@ -626,7 +629,6 @@ CYhx2:
         ' 1 to Count.
         dhindex = Rnd() * (Bcfsz.Count - 1) + 1
         pdysh = Bcfsz(dhindex)
-        pdysh = ModFunction.DcJmJmZf(pdysh, 1, Sub_Main.YSMM)
         arrGetArry = New Collection
         arrGetArry.Add(pdysh, pdysh)
 
@@ -782,7 +784,7 @@ NextArty2:
         '----------深度查找(太耗时，送此时需显示窗体更显示进度)
         pdys = LCase(Mid(Trim(Sub_Main.MeNet.RichTextBox1.Text), 2, 1))
         ' Each step follows the last character of the previous idiom. An idiom already in arrFind
-        ' is not added again, but the chain still continues from it.
+        ' ends the chain.
         For m = 1 To jlsd '使用预查数据（序号递增）
             findData = False
             xjPy = Mid(seekZj, 4, 1) '获取成语第四个字有否在常用字中
@@ -826,9 +828,8 @@ NextArty2:
                 End If
             Next
             '-------
-            If arrFind.Contains(seekZj) = False Then
-                arrFind.Add(seekZj)
-            End If
+            If arrFind.Contains(seekZj) Then Exit For
+            arrFind.Add(seekZj)
             If Not findData Then
                 Exit For
             End If
