@@ -41,6 +41,7 @@ Partial Public Class FormGame
     Public Shared dcwz(,) As String '内容对错，0 前半文字，1 后半文字
     Private sxwz As String   '刷新文字
     Public Shared ylCjb As New ArrayList  '词句组合表
+    Public Shared cjXz As Integer = -1  '词句魔方所选前半句
     Private cjRecod As Boolean  '成就记录
     Public Shared ylYN As Boolean   '用联判断
     Private eCancel As Boolean = True '防止弹出新窗口

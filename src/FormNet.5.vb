@@ -534,6 +534,7 @@ Partial Public Class FormNet
             End If
         End If
 
+        If CxFs = "词句魔方" Then Cjmf() '换句子类型，另开一局
         '词句考场中不能使用新库
         If CxFs = "词句考场" Then
             If mnuTCBox.SelectedIndex > 0 Then

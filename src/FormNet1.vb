@@ -697,8 +697,10 @@ Partial Public Class FormNet
             End If
             Exit Sub
         End If
+        Dim ylJs As Boolean = treePath IsNot Nothing AndAlso treePath(0) = "娱乐"  '离开或重选游戏
         treePath = tn.FullPath.Split("\"c)
         CxFs = treePath(0)
+        If ylJs Then Ylhy()
         Dim zjd As String = Nothing  '子结点
         Select Case tn.FullPath
             Case "记录号" : zjd = "第一页,上一页,下一页,最后一页,指定页"
@@ -727,6 +729,8 @@ Partial Public Class FormNet
             Case "英语\词汇\级别\职称英语" : zjd = "职称英语A类,职称英语B类,职称英语C类"
             Case "英语\句子" : zjd = "英语短句"
             Case "词展" : zjd = "词展,音乐词展,全屏词展,对联词展"
+            Case "娱乐" : zjd = "成语接龙,词句竞猜,五词魔方,词句魔方,试题"
+            Case "娱乐\成语接龙" : zjd = "接龙列表,环形接龙,接龙游戏"
         End Select
         If zjd IsNot Nothing Then
             fill_treeleaf(zjd.Split(","c), 1)
@@ -764,11 +768,13 @@ Partial Public Class FormNet
                 RichTextBox1.Text = "还在建设中，敬请期待！"
             Case "词展"
                 If tn.Level = 1 Then Czkq(tn.Text)
+            Case "娱乐"
+                If tn.Level > 0 Then Ylkq(tn)
         End Select
     End Sub
 
     '提示输入，搜索可用
-    Private Sub SrTs(ByVal ts As String)
+    Friend Sub SrTs(ByVal ts As String)
         RichTextBox1.Text = ts
         mnuSeek.Enabled = True
         RichTextBox1.Focus()
