@@ -1049,7 +1049,7 @@ Partial Public Class FormGame
         js += 1
         w = Me.DisplayRectangle.Width : h = Me.DisplayRectangle.Height
         g.Clear(Color.Black)
-        For Each ceng As Action(Of Graphics) In New Action(Of Graphics)() {AddressOf DrawBj, AddressOf DrawQj, AddressOf DrawWz, AddressOf DrawLz, AddressOf DrawZj, AddressOf DrawMf}
+        For Each ceng As Action(Of Graphics) In New Action(Of Graphics)() {AddressOf DrawBj, AddressOf DrawQj, AddressOf DrawWz, AddressOf DrawLz, AddressOf DrawZj, AddressOf DrawMf, AddressOf DrawCj}
             g.ResetTransform() : g.ResetClip()
             Try
                 ceng(g)
@@ -1240,7 +1240,112 @@ Partial Public Class FormGame
                 Next
             Next
         End If
-        '词句魔方、词句考场的单击由游戏问题补在此处
+        If CxFs = "词句魔方" Then Cjmfdj(e.Location)
+        If CxFs = "词句考场" Then Kcdj(e.Location)
+    End Sub
+
+    '词句魔方：先点左边的前半句，再点右边的后半句。相接则配成（得该组剩余值的五分之一），
+    '不接则该组剩余值减25；十组配齐按积分定级别
+    Private Sub Cjmfdj(ByVal p As Point)
+        For j As Integer = 0 To 9
+            If ylCjb.Contains(j) Then Continue For
+            If CjGz(j, 0).Contains(p) Then cjXz = j
+            If cjXz < 0 OrElse Not CjGz(ylWz(j, 2), 1).Contains(p) Then Continue For
+            If j = cjXz Then
+                ylCjb.Add(j) : yxjf += ylWz(j, 3) \ 5 : cjXz = -1
+                PlaySx2("咚咚咚", True)
+                If ylCjb.Count = 10 Then
+                    Dim jb As Integer = yxjf
+                    CjpdYxjb(jb)
+                    MeNet.RichTextBox1.Text = "十组全部配好，得" & yxjf & "分，级别：" & yxjb & "！"
+                End If
+            Else
+                ylWz(cjXz, 3) = Math.Max(0, ylWz(cjXz, 3) - 25)
+                PlaySx2("失败", True)
+                MeNet.RichTextBox1.Text = "这两个半句不相接，请再选！"
+            End If
+            Exit Sub
+        Next
+    End Sub
+
+    '词句考场：点甲乙丙丁作答（对者2分）或点下一题，随即换题
+    Private Sub Kcdj(ByVal p As Point)
+        Dim q As Integer = zjcsSelect
+        If q > UBound(jlMj) Then Exit Sub
+        For k As Integer = 1 To 4
+            If Not KcGz(k).Contains(p) Then Continue For
+            If Replace(jlMj(q, k), vbCrLf, "") = jlMj(q, 5) Then
+                yxjf += 2
+                PlaySx2("咚咚咚", True)
+            Else
+                PlaySx2("失败", True)
+                MeNet.RichTextBox1.Text = "答错了，正确答案是：" & jlMj(q, 5) & "！"
+            End If
+            Kcxt()
+            Exit Sub
+        Next
+        If KcGz(5).Contains(p) Then Kcxt()
+    End Sub
+
+    '下一题，重新计时；题已做完则按积分定级别
+    Private Sub Kcxt()
+        zjcsSelect += 1 : startTime = Now
+        If zjcsSelect <= UBound(jlMj) Then Exit Sub
+        Dim jb As Integer = yxjf
+        CjpdYxjb(jb)
+        MeNet.RichTextBox1.Text = "考试结束，得" & yxjf & "分，级别：" & yxjb & "！"
+    End Sub
+
+    '词句魔方第 i 行的框：zy 为 0 在左（前半句），1 在右（后半句）
+    Private Function CjGz(ByVal i As Integer, ByVal zy As Integer) As Rectangle
+        Dim kd As Integer = Me.DisplayRectangle.Width \ 2, hg As Integer = (Me.DisplayRectangle.Height - 50) \ 10
+        Return New Rectangle(zy * kd + 10, 40 + i * hg, kd - 20, hg - 6)
+    End Function
+
+    '词句考场的框：0 题干，1 至 4 甲乙丙丁，5 下一题
+    Private Function KcGz(ByVal k As Integer) As Rectangle
+        Dim kd As Integer = Me.DisplayRectangle.Width, hg As Integer = (Me.DisplayRectangle.Height - 100) \ 7
+        If k = 5 Then Return New Rectangle(kd - 140, Me.DisplayRectangle.Height - 50, 120, 36)
+        If k = 0 Then Return New Rectangle(20, 40, kd - 40, 2 * hg - 6)
+        Return New Rectangle(20, 40 + (k + 1) * hg, kd - 40, hg - 6)
+    End Function
+
+    '词句魔方：左列前半句，右列打乱的后半句，所选者黄框，配好的绿字；
+    '词句考场：题干、甲乙丙丁与下一题，每题限一分钟，到时换题。上方为进度与得分
+    Private Sub DrawCj(ByVal g As Graphics)
+        If CxFs <> "词句魔方" AndAlso CxFs <> "词句考场" Then Exit Sub
+        Dim ts As String  '上方提示
+        Using f As New Font("宋体", 16, FontStyle.Bold)
+            If CxFs = "词句魔方" Then
+                For j As Integer = 0 To 9
+                    Dim br As Brush = If(ylCjb.Contains(j), Brushes.Lime, Brushes.White)
+                    Kz(g, CjGz(j, 0), jlMj(j, 0), f, br, j = cjXz)
+                    Kz(g, CjGz(ylWz(j, 2), 1), jlMj(j, 1), f, br, False)
+                Next
+                ts = "已配好 " & ylCjb.Count & " 组  得分：" & yxjf & "  " & yxjb
+            ElseIf zjcsSelect <= UBound(jlMj) Then
+                Dim q As Integer = zjcsSelect, sy As Integer = 60 - Int((Now - startTime).TotalSeconds)  '剩余秒数
+                If sy <= 0 Then Me.Invoke(New MethodInvoker(AddressOf Kcxt))
+                Kz(g, KcGz(0), jlMj(q, 0), f, Brushes.White, False)
+                For k As Integer = 1 To 4
+                    Kz(g, KcGz(k), Mid("甲乙丙丁", k, 1) & "、" & jlMj(q, k), f, Brushes.White, False)
+                Next
+                Kz(g, KcGz(5), "下一题", f, Brushes.Yellow, False)
+                ts = "第 " & q + 1 & " 题  剩 " & sy & " 秒  得分：" & yxjf
+            Else
+                ts = "考试结束  得分：" & yxjf & "  级别：" & yxjb
+            End If
+            g.DrawString(ts, f, Brushes.Yellow, 10, 8)
+        End Using
+    End Sub
+
+    '半透明底的框中写字，xz 为真时黄色粗边
+    Private Sub Kz(ByVal g As Graphics, ByVal gz As Rectangle, ByVal wz As String, ByVal f As Font, ByVal br As Brush, ByVal xz As Boolean)
+        Using bj As New SolidBrush(Color.FromArgb(150, 0, 0, 0)), p As New Pen(If(xz, Color.Yellow, Color.Gray), If(xz, 3, 1))
+            g.FillRectangle(bj, gz)
+            g.DrawRectangle(p, gz)
+        End Using
+        g.DrawString(wz, f, br, gz, New StringFormat With {.LineAlignment = StringAlignment.Center})
     End Sub
 
     Private Sub FormGame_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs)
