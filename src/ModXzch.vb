@@ -269,6 +269,7 @@ Module ModXzch
                 ' raw chain, empty runs the game.
                 cydsIm = LCase(Trim(Mid(Sub_Main.MeNet.DataGridView1.CurrentCell.Value, 2, 1)))
                 If cydsIm = "x" Then
+                    CyjlStr = strTmp.ToString()  '多媒体窗体滚动的也是此接龙
                     Sub_Main.MeNet.RichTextBox1.Text = strTmp.ToString()
                     strTmp = Nothing
                     Sub_Main.MeNet.mnuPlay.Enabled = False
