@@ -735,6 +735,7 @@ Partial Public Class FormNet
         If zjd IsNot Nothing Then
             fill_treeleaf(zjd.Split(","c), 1)
             tn.Expand()
+            tn.EnsureVisible()  '上级结点已在选中前收起
         End If
         Select Case CxFs
             Case "结果库总"
