@@ -162,7 +162,7 @@ Partial Public Class FormNet
             arrKeys = Nothing
             array_len = Nothing
 
-            System.Diagnostics.Process.Start(fname)
+            If Path.DirectorySeparatorChar = "\"c Then System.Diagnostics.Process.Start(fname) Else System.Diagnostics.Process.Start("xdg-open", fname.Replace("\", "/")) '无文件关联处由 xdg-open 打开
         Catch ex As Exception
 
 
@@ -191,7 +191,7 @@ Partial Public Class FormNet
         End If
 
         If File.Exists(PjF) Then
-            System.Diagnostics.Process.Start(PjF)
+            If Path.DirectorySeparatorChar = "\"c Then System.Diagnostics.Process.Start(PjF) Else System.Diagnostics.Process.Start("xdg-open", PjF.Replace("\", "/")) '无文件关联处由 xdg-open 打开
         Else
             RichTextBox1.Text = "文件受损！"
         End If
