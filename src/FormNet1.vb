@@ -687,6 +687,7 @@ Partial Public Class FormNet
     '树状视图：定查询方式，添加子结点，在结点上查询或提示输入
     Private Sub TreeView1_AfterSelect(sender As Object, e As TreeViewEventArgs) Handles TreeView1.AfterSelect
         Dim tn As TreeNode = e.Node
+        If e.Action = TreeViewAction.Unknown AndAlso Windows.Forms.Control.MouseButtons <> Windows.Forms.MouseButtons.None Then Exit Sub  '得到焦点时自选的首结点，单击的结点随后选中
         If gjdSz IsNot Nothing Then  '音码字母表
             If tn.Text = "返回" Then
                 TreeView1.Nodes.Clear()
