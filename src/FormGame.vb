@@ -234,7 +234,7 @@ Partial Public Class FormGame
         If Not myReg Is Nothing Then
             myWallpaper = myReg.GetValue("Wallpaper", "nothing")
         End If
-        myReg.Close()
+        If myReg Is Nothing Then myWallpaper = "nothing" Else myReg.Close()
         If myWallpaper = "nothing" Then
             Beep()
             MeNet.RichTextBox1.Text = "请先设置好桌面背景图!"
@@ -289,7 +289,6 @@ Partial Public Class FormGame
         End Try
 
         Dim format1 As New StringFormat
-        format1.FormatFlags = StringFormatFlags.DirectionVertical
 
         Dim ConfigFile As String = DirPath & "data\config.xml"
         Dim s2 As String = ReadXml(ConfigFile, "文字颜色", "title") '色彩
@@ -304,7 +303,7 @@ Partial Public Class FormGame
             ' Entry 1 starts at SCREEN_W-20 and entry 2 at SCREEN_W-40. The index sits at the top
             ' and the vertical text starts 20 px down.
             myG.DrawString((j - 1).ToString, fnt1, brushN, SCREEN_W - (fnt1.Size + 8) * j, 0)
-            myG.DrawString(mCol.Item(j), fnt1, brushN, SCREEN_W - (fnt1.Size + 8) * j, fnt1.Size + 8, format1)
+            myG.DrawString(mCol.Item(j), fnt1, brushN, New RectangleF(SCREEN_W - (fnt1.Size + 8) * j, fnt1.Size + 8, fnt1.Size + 8, SCREEN_H), format1)
         Next
         Try
             BackImg.Save(newWp, Imaging.ImageFormat.Bmp)
@@ -336,7 +335,7 @@ Partial Public Class FormGame
         If Not myReg Is Nothing Then
             myWallpaper = myReg.GetValue("Wallpaper", "nothing")
         End If
-        myReg.Close()
+        If myReg Is Nothing Then myWallpaper = "nothing" Else myReg.Close()
         If myWallpaper = "nothing" Then
             Beep()
             MeNet.RichTextBox1.Text = "请先设置好桌面背景图!"
@@ -538,7 +537,7 @@ Partial Public Class FormGame
         If Not myReg Is Nothing Then
             myWallpaper = myReg.GetValue("Wallpaper", "nothing")
         End If
-        myReg.Close()
+        If myReg Is Nothing Then myWallpaper = "nothing" Else myReg.Close()
         If myWallpaper = "nothing" Then MeNet.RichTextBox1.Text = "请先设置好桌面背景图!" : Exit Sub
         Dim myImage As New Bitmap(SCREEN_W, SCREEN_H, Imaging.PixelFormat.Format24bppRgb)
         Dim filePath As String = DirPath & "tempImg\" & CStr(Word.ID) & ".jpg"
@@ -685,7 +684,7 @@ Partial Public Class FormGame
         If Not myReg Is Nothing Then
             myWallpaper = myReg.GetValue("Wallpaper", "nothing")
         End If
-        myReg.Close()
+        If myReg Is Nothing Then myWallpaper = "nothing" Else myReg.Close()
         If myWallpaper = "nothing" Then
             Beep()
             MeNet.RichTextBox1.Text = "请先设置好桌面背景图!"
@@ -733,7 +732,6 @@ Partial Public Class FormGame
         End Try
 
         Dim format1 As New StringFormat
-        format1.FormatFlags = StringFormatFlags.DirectionVertical
 
         Dim s2 As String = ReadXml(DirPath & "data\config.xml", "文字颜色", "title") '色彩
         Dim clrYrgb As Color = ColorStringToColor(s2, False)
@@ -744,7 +742,7 @@ Partial Public Class FormGame
         myG.DrawImage(WordImg, 0, 0, SCREEN_W, SCREEN_H)
         For j = 1 To mCol.Count
             myG.DrawString((j - 1).ToString, fnt1, brushN, SCREEN_W - (fnt1.Size + 8) * j, 0)
-            myG.DrawString(mCol.Item(j), fnt1, brushN, SCREEN_W - (fnt1.Size + 8) * j, fnt1.Size + 8, format1)
+            myG.DrawString(mCol.Item(j), fnt1, brushN, New RectangleF(SCREEN_W - (fnt1.Size + 8) * j, fnt1.Size + 8, fnt1.Size + 8, SCREEN_H), format1)
         Next
         Try
             BackImg.Save(newWp, Imaging.ImageFormat.Bmp)

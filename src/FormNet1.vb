@@ -867,11 +867,12 @@ Partial Public Class FormNet
         For Each xm As ToolStripItem In MeGame.ContextMenuStrip1.Items
             xm.Enabled = (xm IsNot MeGame.rnuGbYp AndAlso xm IsNot MeGame.rnuCjjlzm)
         Next
+        FormGame.srcBitmap = Nothing  '新词不留旧乐谱
         If ReadPzwj() Then Exit Sub
         If AutoPartYN Then
             If CxFs = "英语" Then GetYwPart() Else GetZwPart()
         End If
-        If AutoMusicYN Then PlaySx(getMusicFile())
+        If AutoMusicYN Then PlayCjyy(getMusicFile())
         If AutoSeekYN Then mnuSgSt.PerformClick()
     End Sub
 End Class

@@ -544,7 +544,7 @@ Module ModImg
         '*********抓网页图片**********
         Dim bt As Bitmap
         Dim imgOK As Boolean
-        If Not SjBackImgLb Is Nothing AndAlso NetLinkYN Then
+        If Not SjBackImgLb Is Nothing AndAlso SjBackImgLb.Count > 0 AndAlso NetLinkYN Then
             Dim n As Int32 = SjBackImgLb.Count - 1
             Randomize()
             Dim no As Int32 = Int(Rnd() * n)

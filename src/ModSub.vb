@@ -96,6 +96,15 @@ Module ModSub
         MyPlayer.controls.play()
     End Sub
 
+    ''' <summary>放词句的音乐，可暂停、停止</summary>
+    Friend Sub PlayCjyy(ByVal url As String)
+        If url = Nothing Then Exit Sub
+        PlaySx(url)
+        MeNet.mnuPlay.Enabled = True
+        MeNet.mnuStop.Enabled = True
+        MeNet.mnuPlay.Image = My.Resources.pause
+    End Sub
+
     ''' <summary>播放 sound\ 下的音效；blnHt 为真时后台播放，否则播完再返回</summary>
     Friend Sub PlaySx2(ByVal strName As String, ByVal blnHt As Boolean)
         Try
@@ -182,7 +191,7 @@ Module ModSub
                 Case PartWay.circle : GetHxBallArr(w, h)
             End Select
             PartLockYN = (PartName = PartWay.粒子)
-            If tp(9) <> "" Then PlaySx(tp(9))
+            PlayCjyy(tp(9))
             TextLockYN = True
             Word.userName = tp(10)
             If CxFs = "英语" Then

@@ -121,6 +121,37 @@ Public Class GameDrawTests
     End Sub
 
     <Fact>
+    Public Sub DesktopItemsAskForAWallpaperThenWriteTheWordsInColumns()
+        Dim scb As String = DirPath & "data\scb.txt", bak() As Byte = File.ReadAllBytes(scb)
+        Dim zm As String = Path.GetTempPath() & "zm.bmp"
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Control Panel\Desktop\", False)
+        Try
+            MeGame.rnuBjzm.Enabled = True : MeGame.rnuCjzm.Enabled = True
+            MeGame.rnuBjzm.PerformClick()
+            Assert.Equal("请先设置好桌面背景图!", MeNet.RichTextBox1.Text)
+            Using b As New Bitmap(SCREEN_W, SCREEN_H), gb As Graphics = Graphics.FromImage(b)
+                gb.Clear(Color.White)
+                b.Save(zm)
+            End Using
+            SystemParametersInfo(20, 0, zm, 3)
+            Word.cm = "桌面测试"
+            MeGame.rnuCjzm.PerformClick()
+            Dim wz As Integer = 0
+            Using b As New Bitmap(Path.GetTempPath() & "zm_word.bmp")
+                For x As Integer = SCREEN_W - 180 To SCREEN_W - 1
+                    For y As Integer = 40 To 100
+                        If b.GetPixel(x, y).ToArgb <> Color.White.ToArgb Then wz += 1
+                    Next
+                Next
+            End Using
+            Assert.True(wz > 50)  '字在序号之下
+        Finally
+            File.WriteAllBytes(scb, bak)
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Control Panel\Desktop\", False)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SimplestAndMiniModesAreStoredAndAutoPlayFollowsTheSetting()
         Dim cfg As String = DirPath & "data\config.xml", bak As String = File.ReadAllText(cfg), zt As String = MeNet.RichTextBox1.Text
         Try

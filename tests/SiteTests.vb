@@ -90,6 +90,41 @@ Public Class SiteTests
     End Sub
 
     <Fact>
+    Public Sub OnlineStartWithoutPictureNamesFallsBackToTheDefault()
+        SjBackImgLb.Clear()
+        BackImg = Nothing
+        NetLinkYN = True
+        Try
+            GetSjBackImg()
+            Assert.NotNull(BackImg)
+        Finally
+            NetLinkYN = False
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WordMusicPausesResumesAndStops()
+        Xz("字数\4字")
+        DmtmsYN = "DMT" : AutoMusicYN = True
+        Try
+            FormGame.srcBitmap = New Bitmap(8, 8)  '上一个词的乐谱
+            Zx(Sub() Dj(0))
+            Assert.Equal(WMPLib.WMPPlayState.wmppsPlaying, MyPlayer.playState)
+            MeNet.mnuPlay.PerformClick()
+            Assert.Equal(WMPLib.WMPPlayState.wmppsPaused, MyPlayer.playState)
+            MeNet.mnuPlay.PerformClick()
+            Assert.Equal(WMPLib.WMPPlayState.wmppsPlaying, MyPlayer.playState)
+            MeNet.mnuStop.PerformClick()
+            Assert.Equal(WMPLib.WMPPlayState.wmppsStopped, MyPlayer.playState)
+            Assert.False(MeNet.mnuStop.Enabled)
+            MeGame.rnuSsYp.PerformClick()
+            Assert.Equal("网络不通无法找！", MeNet.RichTextBox1.Text)
+        Finally
+            DmtmsYN = "WB" : AutoMusicYN = False
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub WebExplanationStopsAtTheLicenceCheck()
         MeNet.mnuWljs.Enabled = True
         Word.cm = "一心一意"
