@@ -151,11 +151,12 @@ Partial Public Class FormNet
             Dim SW As New System.IO.StreamWriter(fname, False, System.Text.Encoding.Default)
             SW.WriteLine("免费版本中转存数目受限制！" + vbCrLf)
             ' Phrases are written two per line, shortest first. With an odd count the last,
-            ' longest phrase is not written; 7 phrases give the pairs (0,1), (2,3) and (4,5).
+            ' longest phrase stands on its own line; 7 phrases give (0,1), (2,3), (4,5) and (6).
             For j = 0 To Keys.Count - 2 Step 2
                 MyStr = arrKeys(j) + Space(4) + arrKeys(j + 1)
                 SW.WriteLine(MyStr) '第二数据项
             Next
+            If Keys.Count Mod 2 = 1 Then SW.WriteLine(arrKeys(Keys.Count - 1))
             SW.Close()
             Keys.Clear()
             Lens.Clear()
@@ -857,8 +858,8 @@ Partial Public Class FormNet
         mnuCydg.Enabled = True
         mnuDele.Enabled = File.Exists(pzwj)
         mnuFj.Enabled = (CxFs = "英语")
-        mnuFyc.Enabled = (DmtmsYN = "DMT")
-        mnuJyc.Enabled = (DmtmsYN = "DMT")
+        mnuFyc.Enabled = (DmtmsYN = "DMT" AndAlso (CxFs = "英语" OrElse UBound(WordInfor, 2) >= 9))  '反义、近义要 ZF、JB 列
+        mnuJyc.Enabled = mnuFyc.Enabled
         mnuCqbj.Enabled = (DmtmsYN = "DMT")
         If DmtmsYN <> "DMT" Then
             RichTextBox1.Text = strJs

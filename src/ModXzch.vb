@@ -1122,7 +1122,8 @@ NextArty2:
                         MdbRow = MdbTable.Rows(seekResult)
                         ' The row is joined with ASCII commas and split again below, so field
                         ' values must not contain one.
-                        result.Add(MdbRow(0) & "," & MdbRow(1) & "," & MdbRow(2) & "," & MdbRow(3) & "," & MdbRow(4) & "," & MdbRow(5) & "," & MdbRow(6) & "," & MdbRow(7) & "," & MdbRow(8) & "," & MdbRow(9) & "," & MdbRow(10))
+                        Dim hang As String = MdbRow(0) & "," & MdbRow(1) & "," & MdbRow(2) & "," & MdbRow(3) & "," & MdbRow(4) & "," & MdbRow(5) & "," & MdbRow(6) & "," & MdbRow(7) & "," & MdbRow(8) & "," & MdbRow(9) & "," & MdbRow(10)
+                        If Not result.Contains(hang) Then result.Add(hang) '含两组字的词只加一次
                     Next
                     MdbTable.Dispose()
                     MdbRow.Delete()
@@ -1276,9 +1277,9 @@ NextArty2:
                     Case "ABA"
                         seekStr = "select * from " & seekTable & " where ( len(CM)= 3  and mid(CM,1,1)= mid(CM,3 ,1) )"
                     Case "ABC"
-                        seekStr = "select * from " & seekTable & " where ( len(CM)= 3  and mid(CM,3,1)<> mid(CM,2 ,1) and mid(CM,1,1)<> mid(CM,2 ,1) )"
+                        seekStr = "select * from " & seekTable & " where ( len(CM)= 3  and mid(CM,3,1)<> mid(CM,2 ,1) and mid(CM,1,1)<> mid(CM,2 ,1) and mid(CM,1,1)<> mid(CM,3 ,1) )"
                     Case "AABC"
-                        seekStr = "select * from " & seekTable & " where ( len(CM)= 4  and mid(CM,1,1)= mid(CM,2 ,1) and mid(CM,3,1)<> mid(CM,4 ,1) )"
+                        seekStr = "select * from " & seekTable & " where ( len(CM)= 4  and mid(CM,1,1)= mid(CM,2 ,1) and mid(CM,2,1)<> mid(CM,3 ,1) and mid(CM,3,1)<> mid(CM,4 ,1) )"
                     Case "ABAC"
                         seekStr = "select * from " & seekTable & " where ( len(CM)= 4  and mid(CM,1,1)= mid(CM,3 ,1) )"
                     Case "ABCA"

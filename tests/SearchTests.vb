@@ -171,11 +171,61 @@ Public Class SearchTests
 
     <Fact>
     Public Sub SaveWritesTheResultList()
-        Xz("字数\3字")
+        Xz("叠字\AABB")
+        Assert.Equal(1, Jg().Count Mod 2)
         File.Delete(DirPath & "data/temp.txt")
         MeNet.mnuSave.PerformClick()
         Dim l() As String = File.ReadAllLines(DirPath & "data/temp.txt", Text.Encoding.Default)
         Assert.Equal("免费版本中转存数目受限制！", l(0))
         Assert.Contains(Jg()(0), l(2))
+        Dim cs As New List(Of String)
+        For i As Integer = 2 To l.Length - 1
+            cs.AddRange(l(i).Split({" "c}, StringSplitOptions.RemoveEmptyEntries))
+        Next
+        cs.Sort() : Dim jgb As List(Of String) = Jg() : jgb.Sort()
+        Assert.Equal(jgb, cs)
+    End Sub
+
+    <Fact>
+    Public Sub DoubledPatternsTakeNoWordOfAnotherPattern()
+        Xz("叠字\ABC")
+        Assert.NotEmpty(Jg())
+        Assert.All(Jg(), Sub(c) Assert.True(c(0) <> c(1) AndAlso c(1) <> c(2) AndAlso c(0) <> c(2), c))
+        Xz("叠字\AABC")
+        Assert.NotEmpty(Jg())
+        Assert.All(Jg(), Sub(c) Assert.True(c(0) = c(1) AndAlso c(1) <> c(2) AndAlso c(2) <> c(3), c))
+    End Sub
+
+    <Fact>
+    Public Sub SentenceKindsEachFindTheirSentences()
+        Xz("词性\句子")
+        Dim n As Integer = Jg().Count
+        Dim m As Integer = 0
+        For Each lb As String In {"风光", "意志", "事业", "哲理", "情感", "战争", "时光", "生活", "爱心", "励志"}
+            Xz("词性\句子\" & lb)
+            Assert.NotEmpty(Jg())
+            Assert.All(Jg(), Sub(c) Assert.Contains("，", c))
+            m += Jg().Count
+        Next
+        Assert.True(m < n)  '其余的句子留给词句魔方
+    End Sub
+
+    <Fact>
+    Public Sub FunGroupsListAWordOnce()
+        Xz("趣味\动物类\走兽类")
+        Assert.NotEmpty(Jg())
+        Assert.Equal(Jg().Count, New HashSet(Of String)(Jg()).Count)
+    End Sub
+
+    <Fact>
+    Public Sub FavouriteRowOffersNoAntonymsOrSynonyms()
+        Xz("收藏本")
+        DmtmsYN = "DMT"
+        Try
+            Dj(0)
+            Assert.False(MeNet.mnuFyc.Enabled OrElse MeNet.mnuJyc.Enabled)
+        Finally
+            DmtmsYN = "WB"
+        End Try
     End Sub
 End Class
