@@ -2767,6 +2767,7 @@ getimgnew:
             Exit Sub
         End If
         SjBackImg = GetImgForArray(zjtxs)
+        BackImg = SjBackImg.Clone  '背景层画对联底图
         Dim sjzi() As String
         Dim czNr$ = Nothing
         sjzi = Word.cy.Split("；")
@@ -2842,6 +2843,7 @@ getimgnew:
             grp.DrawImage(myImg1_a_temp, 0, 0, twz1, twz2)
             fy = SjBackImg.Height - ForeCtrl.Height
             fx = 50  '   设置水印文字竖排时x，y的初始坐标
+            ForeDhzs = 1 : ForeLockYN = False  '前景层画纵联
         Else
             myImg1_a = New Bitmap(600, 400)
             grp = Graphics.FromImage(myImg1_a)

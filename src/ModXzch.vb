@@ -529,6 +529,7 @@ tpjg:
                     If Mid(xjList, 1, 1) <> currIndex Then
                         Exit For
                     End If
+                    If InStr(preCy, xjList) > 0 Then Continue For '路径中已有的成语不再接
                     seekIndex = Mid(xjList, 4, 1)
                     If Bcfsz.Contains(seekIndex) Then
                         If Not pdzhcyp.Contains(seekIndex) Then
@@ -564,7 +565,7 @@ NextArty:
             cyChang = Right(pdzhcyp(dhindex), 1) '接龙下一个成语
             For mcount = 1 To pdxzlb.Count
                 xjList = pdxzlb(mcount)
-                If cyChang = Mid(xjList, 1, 1) Then
+                If cyChang = Mid(xjList, 1, 1) AndAlso InStr(pdzhcyp(dhindex), xjList) = 0 Then
                     noRepeat = True
                     strCyPath = pdzhcyp(dhindex) & xjList
                     Exit For
@@ -670,6 +671,7 @@ CYhx2:
                     If Mid(xjList, 1, 1) <> currIndex Then
                         Exit For
                     End If
+                    If InStr(preCy, xjList) > 0 Then Continue For '路径中已有的成语不再接
                     seekIndex = Mid(xjList, 4, 1)
                     If Bcfsz.Contains(seekIndex) Then
                         If Not pdzhcyp.Contains(seekIndex) Then
@@ -701,7 +703,7 @@ NextArty2:
             cyChang = Right(pdzhcyp(dhindex), 1) '接龙下一个成语
             For mcount = 1 To pdxzlb.Count
                 xjList = pdxzlb(mcount)
-                If cyChang = Mid(xjList, 1, 1) Then
+                If cyChang = Mid(xjList, 1, 1) AndAlso InStr(pdzhcyp(dhindex), xjList) = 0 Then
                     noRepeat = True
                     strCyPath = pdzhcyp(dhindex) & xjList
                     Exit For
