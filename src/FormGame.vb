@@ -1100,7 +1100,7 @@ Partial Public Class FormGame
 
     '前景：在 fx,fy 处画 fw×fh；自右向左时左移，出左边后从右边再来；对联词展先画横批 ForeCtrl
     Private Sub DrawQj(ByVal g As Graphics)
-        If CxFs = "对联词展" AndAlso ForeCtrl IsNot Nothing Then g.DrawImage(ForeCtrl, (w - ForeCtrl.Width) \ 2, 0) '横批
+        If CxFs = "对联词展" AndAlso ForeCtrl IsNot Nothing Then g.DrawImage(ForeCtrl, (w - ForeCtrl.Width) \ 2, (h - ForeCtrl.Height) \ 2) '横批
         If ForeLockYN OrElse ForeImg Is Nothing Then Exit Sub
         If ForeDhzs > 1 Then ForeImg.SelectActiveFrame(Imaging.FrameDimension.Time, (js \ 2) Mod ForeDhzs)
         If ForeMoveWay = BackMoveWayLb.自右向左 Then

@@ -167,6 +167,7 @@ Module ModFunction
 
     ''' <summary>取 lo..hi 的随机排列</summary>
     Friend Function GetSjs(ByVal lo As Integer, ByVal hi As Integer, ByRef arrSjs() As Short) As Boolean
+        Randomize()
         ReDim arrSjs(hi - lo)
         For i As Integer = 0 To hi - lo
             arrSjs(i) = lo + i

@@ -32,6 +32,12 @@ Public Class FormTests
         File.Delete(fn)
         MePj.Button1.PerformClick()
         Assert.Equal("gāo xìng+高兴+愉快而兴奋。+形容+偏正+++hh+4+", File.ReadAllText(fn, Encoding.Default).TrimEnd())
+        Dim dj As Reflection.MethodInfo = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        dj.Invoke(MePj.Label6, {EventArgs.Empty})
+        MePj.TreeView1.SelectedNode = MePj.TreeView1.Nodes(0)
+        Assert.Equal("频度:常用－阳性", MePj.Label6.Text)
+        dj.Invoke(MePj.Label7, {EventArgs.Empty})  '下一类目清树不改前一选择
+        Assert.Equal("频度:常用－阳性", MePj.Label6.Text)
         MePj.Close()
         Assert.False(pjMs)
     End Sub

@@ -121,6 +121,24 @@ Public Class GameDrawTests
     End Sub
 
     <Fact>
+    Public Sub CoupletShowsItsBackgroundAndTheWordOnTheBanner()
+        CxFs = "对联词展" : Word.cm = "一心一意"
+        GetDlczWP()
+        TextLockYN = True
+        Assert.Equal(SjBackImg.GetPixel(5, 5), BackImg.GetPixel(5, 5))
+        game.DrawDmt(g)
+        Assert.Equal(SjBackImg.GetPixel(5, 5).ToArgb, Ys(5, 5))
+        Dim x0 As Integer = (w - ForeCtrl.Width) \ 2, y0 As Integer = (h - ForeCtrl.Height) \ 2, hs As Integer = 0
+        For x As Integer = x0 To x0 + ForeCtrl.Width - 1
+            For y As Integer = y0 To y0 + ForeCtrl.Height - 1
+                Dim c As Color = bm.GetPixel(x, y)
+                If c.R > 200 AndAlso c.G > 200 AndAlso c.B < 80 Then hs += 1
+            Next
+        Next
+        Assert.True(hs > 50)  '横批上的黄字
+    End Sub
+
+    <Fact>
     Public Sub DesktopItemsAskForAWallpaperThenWriteTheWordsInColumns()
         Dim scb As String = DirPath & "data\scb.txt", bak() As Byte = File.ReadAllBytes(scb)
         Dim zm As String = Path.GetTempPath() & "zm.bmp"

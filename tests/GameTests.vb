@@ -41,6 +41,12 @@ Public Class GameTests
         Assert.Equal(11, cl.Length)  '深度 10，另加收尾的成语
         Assert.StartsWith("一", cl(0))
         Assert.EndsWith("一", cl(10))
+        For Each gz As String In Jg()  '每个首字：环中无重复的成语，或请另选字
+            cl = Jlss(gz)
+            If MeNet.RichTextBox1.Text = "请另选字或增大接龙深度！" Then Continue For
+            Jlgz(cl)
+            Assert.Equal(cl.Length, New HashSet(Of String)(cl).Count)
+        Next
     End Sub
 
     <Fact>

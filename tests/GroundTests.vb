@@ -90,6 +90,11 @@ Public Class GroundTests
         Dim l As New List(Of Short)(arr)
         l.Sort()
         Assert.Equal(New Short() {0, 1, 2, 3, 4, 5, 6, 7, 8, 9}, l.ToArray())
+        Dim arr2() As Short = Nothing
+        Rnd(-1) : Randomize(1) : GetSjs(0, 29, arr)  '两次启动时随机数发生器相同
+        Threading.Thread.Sleep(50)
+        Rnd(-1) : Randomize(1) : GetSjs(0, 29, arr2)
+        Assert.NotEqual(arr, arr2)
         Assert.Equal(Color.FromArgb(30, 144, 255), ColorStringToColor("30,144,255", False))
     End Sub
 End Class
