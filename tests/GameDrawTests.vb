@@ -142,6 +142,7 @@ Public Class GameDrawTests
     Public Sub DesktopItemsAskForAWallpaperThenWriteTheWordsInColumns()
         Dim scb As String = DirPath & "data\scb.txt", bak() As Byte = File.ReadAllBytes(scb)
         Dim zm As String = Path.GetTempPath() & "zm.bmp"
+        Dim yzm As Object = Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Control Panel\Desktop", "Wallpaper", Nothing)  '本机原桌面
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Control Panel\Desktop\", False)
         Try
             MeGame.rnuBjzm.Enabled = True : MeGame.rnuCjzm.Enabled = True
@@ -166,6 +167,8 @@ Public Class GameDrawTests
         Finally
             File.WriteAllBytes(scb, bak)
             Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Control Panel\Desktop\", False)
+            If yzm IsNot Nothing Then SystemParametersInfo(20, 0, yzm, 3)
+            For Each f As String In Directory.GetFiles(Path.GetTempPath(), "zm*.bmp") : File.Delete(f) : Next
         End Try
     End Sub
 
