@@ -48,7 +48,7 @@ Public Class FormPj
     '结构
     Private Sub Label4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label4.Click
         If Len(sender.text) > 2 Then
-            clickXm = Nothing  '清空树时 Mono 选中的结点不算选择
+            clickXm = Nothing
             TreeView1.Nodes.Clear()
             Dim cls, str As String
             cls = "主谓,并列,偏正,动宾,补充,其它"
@@ -65,7 +65,7 @@ Public Class FormPj
     '分类
     Private Sub Label5_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label5.Click
         If Len(sender.text) > 2 Then
-            clickXm = Nothing  '清空树时 Mono 选中的结点不算选择
+            clickXm = Nothing
             TreeView1.Nodes.Clear()
             Dim cls, str As String
             cls = "外观,语言,能力,素质,人生,情谊,国政,文教,事业,时空,事物"
@@ -82,7 +82,7 @@ Public Class FormPj
     '频度
     Private Sub Label6_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label6.Click
         If Len(sender.text) > 2 Then
-            clickXm = Nothing  '清空树时 Mono 选中的结点不算选择
+            clickXm = Nothing
             TreeView1.Nodes.Clear()
             Dim cls, str As String
             ' These names use the full-width dash "－". 频度 has no deeper level, so each is a final
@@ -102,7 +102,7 @@ Public Class FormPj
     '词类
     Private Sub Label7_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label7.Click
         If Len(sender.text) > 2 Then
-            clickXm = Nothing  '清空树时 Mono 选中的结点不算选择
+            clickXm = Nothing
             TreeView1.Nodes.Clear()
             Dim cls, str As String
             cls = "单字,词语,成语,诗词,名言,俗语,原理,事件"
@@ -119,7 +119,7 @@ Public Class FormPj
     '正反
     Private Sub Label8_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label8.Click
         If Len(sender.text) > 2 Then
-            clickXm = Nothing  '清空树时 Mono 选中的结点不算选择
+            clickXm = Nothing
             TreeView1.Nodes.Clear()
             Dim cls, str As String
             ' Top nodes of 正反 must stay two characters long, because the 正反 label splits its path
@@ -138,7 +138,7 @@ Public Class FormPj
     '级别
     Private Sub Label9_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label9.Click
         If Len(sender.text) > 2 Then
-            clickXm = Nothing  '清空树时 Mono 选中的结点不算选择
+            clickXm = Nothing
             TreeView1.Nodes.Clear()
             Dim cls, str As String
             cls = "最高级,中级,初级,零级"
