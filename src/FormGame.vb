@@ -198,7 +198,7 @@ Partial Public Class FormGame
             Dim msr As New StreamReader(FilePath, System.Text.Encoding.GetEncoding("gb2312"))
             Do
                 lineStr = msr.ReadLine
-                If lineStr = Nothing Then Exit Do
+                If lineStr Is Nothing Then Exit Do
                 ' A phrase already in the list is not added again and nothing is drawn.
                 If Trim(lineStr) = cymc Then
                     MeNet.RichTextBox1.Text = "词目雷同！"
@@ -287,6 +287,7 @@ Partial Public Class FormGame
             MeNet.RichTextBox1.Text = "操作失败!"
             Exit Sub
         End Try
+        If WordImg Is Nothing Then Beep() : MeNet.RichTextBox1.Text = "请先设置好桌面背景图!" : Exit Sub
 
         Dim format1 As New StringFormat
 
@@ -310,6 +311,7 @@ Partial Public Class FormGame
         Catch ex As Exception
             Beep()
             MeNet.RichTextBox1.Text = "保存失败!"
+            WordImg.Dispose()
             Exit Sub
         End Try
         Try
@@ -381,6 +383,7 @@ Partial Public Class FormGame
             MeNet.RichTextBox1.Text = "操作失败!"
             Exit Sub
         End Try
+        If WordImg Is Nothing Then Beep() : MeNet.RichTextBox1.Text = "请先设置好桌面背景图!" : Exit Sub
         Dim myG As Graphics = Graphics.FromImage(BackImg)
         myG.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
         myG.DrawImage(WordImg, 0, 0, SCREEN_W, SCREEN_H)
@@ -397,6 +400,7 @@ Partial Public Class FormGame
         Catch ex As Exception
             Beep()
             MeNet.RichTextBox1.Text = "保存失败!"
+            WordImg.Dispose()
             Exit Sub
         End Try
 
@@ -623,6 +627,8 @@ Partial Public Class FormGame
             End If
             MsgBox("图片已保存在： " & StystemPath, MsgBoxStyle.Information, "提示")
         Catch ex As Exception
+            BackLockYN = False
+            MeNet.RichTextBox1.Text = "保存失败!"
         End Try
     End Sub
 
@@ -648,7 +654,7 @@ Partial Public Class FormGame
             Dim msr As New StreamReader(ConfigFile, System.Text.Encoding.GetEncoding("gb2312"))
             Do
                 lineStr = msr.ReadLine
-                If lineStr = Nothing Then Exit Do
+                If lineStr Is Nothing Then Exit Do
                 If Trim(lineStr) = cymc Then
                     MeNet.RichTextBox1.Text = "词目雷同！"
                     msr.Close()
@@ -730,6 +736,7 @@ Partial Public Class FormGame
             MeNet.RichTextBox1.Text = "操作失败!"
             Exit Sub
         End Try
+        If WordImg Is Nothing Then Beep() : MeNet.RichTextBox1.Text = "请先设置好桌面背景图!" : Exit Sub
 
         Dim format1 As New StringFormat
 
@@ -749,6 +756,7 @@ Partial Public Class FormGame
         Catch ex As Exception
             Beep()
             MeNet.RichTextBox1.Text = "保存失败!"
+            WordImg.Dispose()
             Exit Sub
         End Try
         Try
@@ -957,13 +965,17 @@ Partial Public Class FormGame
             cmImgReq.Timeout = 3000
             Dim cmImgRpn As HttpWebResponse = CType(cmImgReq.GetResponse, HttpWebResponse)
             Dim receiveStream As System.IO.Stream = cmImgRpn.GetResponseStream()
-            gifImg = New Bitmap(receiveStream)
+            ' A bitmap read from a stream still needs it, so a copy is kept before the stream closes.
+            Using ygImg As New Bitmap(receiveStream)
+                gifImg = New Bitmap(ygImg)
+            End Using
             cmImgReq.Abort()
             cmImgRpn.Close()
             receiveStream.Dispose()
         Catch ex As Exception
             MeNet.RichTextBox1.Text = "找乐谱失败！"
             rnuGbYp.Enabled = False
+            Me.Cursor = Cursors.Arrow
             Exit Sub
         End Try
         gifImg = CType(DrawTransImage2(gifImg, 200), Bitmap)

@@ -16,6 +16,7 @@ Public Class FormLrc
 
     Friend Sub ShowLrc(ByVal MusicText As String, ByVal s As Double, ByVal wordLeng As Integer) 'MusicText 显示的文字 s显示比例
         If czYN = False Then Exit Sub
+        If BP IsNot Nothing Then BP.Dispose() '不为空就销毁
         BP = New Bitmap(Me.Width, Me.Height)  '创建位图
         Using g As Graphics = Graphics.FromImage(BP)
             g.SmoothingMode = SmoothingMode.HighQuality
@@ -131,10 +132,14 @@ Public Class FormLrc
         If showText = Nothing Then Exit Sub '第一次不执行
 
         If CxFs = "词展" Then   '这种方法，是在词展模式下，移动鼠标到词展上，鼠标会变成小手轴
-            Dim showSize As SizeF = GetWordSize(showText, New Font("幼圆", 40, FontStyle.Regular, GraphicsUnit.Pixel))
+            Dim ftCz As New Font("幼圆", 40, FontStyle.Regular, GraphicsUnit.Pixel)
+            Dim showSize As SizeF = GetWordSize(showText, ftCz)
+            ftCz.Dispose()
             Dim rt As New Rectangle((SCREEN_W - showSize.Width) / 2, SCREEN_H - showSize.Height - 3 * 5, showSize.Width, showSize.Height)
             If rt.Contains(e.X + Me.Left, e.Y + Me.Top) Then
                 Me.Cursor = Cursors.Hand
+            Else
+                Me.Cursor = Cursors.Default
             End If
         End If
     End Sub

@@ -58,8 +58,9 @@ Partial Public Class FormNet
             MsgBox(s, 64 + 0, "提示")
         End If
 
-        ' The saved version number is raised only when the online file's length equals the local
-        ' telvivik.exe length. Equal lengths are taken to mean the newer program is already in place.
+        ' The saved version number is raised only when the online file's length is known and equals
+        ' the local telvivik.exe length. Equal lengths are taken to mean the newer program is already
+        ' in place.
         If BdBbh < NetBbh Then  '删除旧版程序
             Dim netTelvivikLen As Long = 0   '网络新版程序体积
             Try
@@ -79,7 +80,7 @@ Partial Public Class FormNet
                 Dim fInfo As New FileInfo(telvivik_FileName)
                 telvivikLen = fInfo.Length
             End If
-            If netTelvivikLen = telvivikLen Then
+            If netTelvivikLen > 0 AndAlso netTelvivikLen = telvivikLen Then
                 BdBbh = NetBbh
                 ERR = ModifyXml(DirPath & "data\config.xml", "版本号", "title", NetBbh) 'FileName, section, key, value
             End If
@@ -577,7 +578,9 @@ tgcg:
             Word.cm = WordInfor(jgk, 1)
             Word.py = WordInfor(jgk, 2)
             ' The word's display size is measured in 宋体 at 12 points.
-            Word.size = GetWordSize(Word.cm, (New System.Drawing.Font("宋体", 12)))
+            Using ft As New System.Drawing.Font("宋体", 12)
+                Word.size = GetWordSize(Word.cm, ft)
+            End Using
             TextLockYN = False
             PlaySx2("咚咚咚", True)
             ZjLockYN = True

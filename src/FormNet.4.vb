@@ -225,7 +225,7 @@ Partial Public Class FormNet
 
     Private Sub mnuSyxg_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSyxg.Click
         ' The text box must hold 1 or 2. It is passed unchanged to DcJmJmZf as its mode.
-        Dim cs As Byte = RichTextBox1.Text
+        Dim cs As Integer = Val(RichTextBox1.Text)
         If cs = 1 Or cs = 2 Then
         Else
             MsgBox("请在文本框中输入1或2")
@@ -264,7 +264,7 @@ Partial Public Class FormNet
         Dim path1 As String = DirPath & bh & ".mdb"
         Dim path2 As String = DirPath & bh & ".rar"
         Dim wCz1 As Boolean = ClsZip.ZipFile(path1, path2)
-        MsgBox("ok!")
+        MsgBox(If(wCz1, "ok!", "压缩失败！"))
     End Sub
 
     Private Sub mnuJmwj_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuJmwj.Click
@@ -273,7 +273,7 @@ Partial Public Class FormNet
         Dim path1 As String = DirPath & bh & ".rar"
         ' This works on the .rar written by the compress command, so that command runs first.
         Dim isok1 As Boolean = JmjmFile(path1, YSMM, "in")
-        MsgBox("ok!")
+        MsgBox(If(isok1, "ok!", "加密失败！"))
     End Sub
 
     Private Sub mnuYswjj_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuYswjj.Click
@@ -287,12 +287,11 @@ Partial Public Class FormNet
         Dim wj As New System.IO.StreamWriter(f, False, System.Text.Encoding.Default)
         Dim urlB, userid, pass As String
         urlB = "ftp://files.example/wwwroot/AutoMv/music"
-        userid = "ftpuser"
-        pass = "<FTP_PASSWORD>"
+        userid = ReadXml(DirPath & "data\config.xml", "ftp", "user")
+        pass = ReadXml(DirPath & "data\config.xml", "ftp", "password")
         Dim nLen As Integer = 1800
         Dim bh() As String = GetFTPFile(urlB, userid, pass, nLen)
-        ' UBound covers every slot, so all 1801 entries are written, including the empty trailing
-        ' ones after the last name.
+        ' UBound covers every slot, so the empty trailing ones after the last name are written too.
         For i As Integer = 0 To UBound(bh)
             wj.WriteLine(bh(i))
         Next
@@ -324,11 +323,11 @@ Partial Public Class FormNet
                New IO.StreamReader(oReponseStream, System.Text.Encoding.Default)
 
         sReturn(nIndex) = oStreamReader.ReadLine
-        ' Reading stops at the first Nothing, so slots after the last name stay Nothing. At most
-        ' nLen names fit: with nLen = 1800 the array has 1801 slots, indices 0 to 1800, and a
-        ' listing longer than that does not fit.
+        ' Reading stops at the first Nothing, so slots after the last name stay Nothing. A listing
+        ' longer than the nLen + 1 slots grows the array by one slot a name.
         While Not IsNothing(sReturn(nIndex))
             nIndex += 1
+            If nIndex > UBound(sReturn) Then ReDim Preserve sReturn(nIndex)
             sReturn(nIndex) = oStreamReader.ReadLine()
         End While
 
@@ -344,7 +343,7 @@ Partial Public Class FormNet
         'bdFile 是本地文件，如"C:\COC\系统函数库模块代码\ceshi\1.xml"，webFile是上传到网站上的文件名，如"ceshi\1.xml"
         Dim oFtpWebRq As FtpWebRequest = FtpWebRequest.Create("http://files.example/telvivik/up/ftp://203.0.113.10/" & webFile) '创建FTP联机
         oFtpWebRq.Method = Net.WebRequestMethods.Ftp.UploadFile
-        oFtpWebRq.Credentials = New Net.NetworkCredential("ftpuser", "<FTP_PASSWORD>")
+        oFtpWebRq.Credentials = New Net.NetworkCredential(ReadXml(DirPath & "data\config.xml", "ftp", "user"), ReadXml(DirPath & "data\config.xml", "ftp", "password"))
         Dim oFtpRqStm As IO.Stream
         Dim oFtpWebRs As FtpWebResponse
 

@@ -55,6 +55,7 @@ Partial Public Class FormNet
                     SeekImgRun = False
                     ProgressBar1.Value = 0
                     MeNet.ProgressBar1.Visible = False
+                    Me.Cursor = Cursors.Arrow
                     Exit Sub
                 End If
                 Dim ii As Integer
@@ -63,6 +64,7 @@ Partial Public Class FormNet
                     SeekImgRun = False
                     ProgressBar1.Value = 0
                     MeNet.ProgressBar1.Visible = False
+                    Me.Cursor = Cursors.Arrow
                     Exit Sub
                 End If
 
@@ -92,11 +94,12 @@ Partial Public Class FormNet
                         i1 = InStr(s5, ".jpg")
                         i2 = InStr(s5, ".gif")
                         i3 = InStr(s5, ".png")
-                        ' The cut length assumes only one of the three extensions is in the piece.
-                        ' For example, ".jpg" at position 20 gives Mid(s5, 1, 23), which ends
-                        ' right after "jpg".
-                        If i1 + i2 + i3 > 0 Then
-                            s4 = Mid(s5, 1, i1 + i2 + i3 + 3)
+                        ' The first extension found ends the address. For example, ".jpg" at
+                        ' position 20 gives Mid(s5, 1, 23), which ends right after "jpg".
+                        If i1 = 0 OrElse (i2 > 0 AndAlso i2 < i1) Then i1 = i2
+                        If i1 = 0 OrElse (i3 > 0 AndAlso i3 < i1) Then i1 = i3
+                        If i1 > 0 Then
+                            s4 = Mid(s5, 1, i1 + 3)
                             aa.Add(s4)
                             '找宽度
                             i4 = InStr(s5, "w=")
@@ -146,6 +149,7 @@ Partial Public Class FormNet
                     SeekImgRun = False
                     ProgressBar1.Value = 0
                     MeNet.ProgressBar1.Visible = False
+                    Me.Cursor = Cursors.Arrow
                     Exit Sub
                 End If
                 Randomize()
@@ -199,7 +203,9 @@ Partial Public Class FormNet
                             ' The frame count has to be read from the downloaded image. The
                             ' resized Bitmap made on the next line has a single frame.
                             i8 = MpicTmp.GetFrameCount(ImgFd) '取得动画数
-                            MpicTmp = New Bitmap(MpicTmp, MeGame.DisplayRectangle.Width, MeGame.DisplayRectangle.Height)
+                            Dim MpicYt As Bitmap = MpicTmp
+                            MpicTmp = New Bitmap(MpicYt, MeGame.DisplayRectangle.Width, MeGame.DisplayRectangle.Height)
+                            MpicYt.Dispose()
                             BackLockYN = True
                             BackDhzs = i8
                             BackMoveWay = BackMoveWayLb.原地不动
@@ -311,7 +317,7 @@ Partial Public Class FormNet
         If CxFs = "英语" Then
             '获取英语的反义词
             Dim s0 As String = DataGridView1.CurrentCell.Value
-            If s0.Length < 1 Then
+            If Len(s0) < 1 Then
                 RichTextBox1.Text = "请选择表格中的单词！"
                 Exit Sub
             End If
@@ -401,7 +407,7 @@ Partial Public Class FormNet
         Dim sltsql As String = Nothing
         If CxFs = "英语" Then
             Dim s0 As String = DataGridView1.CurrentCell.Value
-            If s0.Length < 1 Then
+            If Len(s0) < 1 Then
                 RichTextBox1.Text = "请选择表格中的单词！"
                 Exit Sub
             End If

@@ -183,7 +183,8 @@ Public Class FormPj
             fs.WriteLine(s)
             fs.Close()
         Catch err As Exception
-
+            MeNet.RichTextBox1.Text = "保存失败!"
+            Exit Sub
         End Try
 
         Dim url As String

@@ -140,7 +140,8 @@ Public Class FormSet
         If sender.checked Then
             BackImgType = BackImgSelectType.照片图片目录
             Dim fod As New FolderBrowserDialog
-            fod.ShowDialog()
+            ' A cancelled choice falls back to 本站图片, as too few pictures do.
+            If fod.ShowDialog() <> DialogResult.OK Then RadioBztp.Checked = True : Exit Sub
             ' The trailing backslash lets later code append file names directly.
             FormNet.sjbjDirectory = fod.SelectedPath & "\"
             If IO.Directory.Exists(FormNet.sjbjDirectory) Then
@@ -185,6 +186,8 @@ Public Class FormSet
         If sender.checked Then
             BackImgType = BackImgSelectType.软件收藏
             FormNet.sjbjDirectory = DirPath & "myimage\"
+            ' A missing folder is made, so it counts as too few pictures below.
+            IO.Directory.CreateDirectory(FormNet.sjbjDirectory)
             If IO.Directory.Exists(FormNet.sjbjDirectory) Then
                 Dim imgColl = My.Computer.FileSystem.GetFiles _
                 (FormNet.sjbjDirectory, FileIO.SearchOption.SearchTopLevelOnly, "*.jpg")

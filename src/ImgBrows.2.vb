@@ -154,9 +154,11 @@ Partial Public Class ImgBrows
         If CxFs = "开始" Then ' 将搜出的词句插入列表框
             myStr2 = WebBrowser1.Document.Body.InnerText
 
-            Dim myArr() As String = myStr2.Split(vbCrLf)
+            Dim myArr() As String = Split(myStr2, vbCrLf)
             For i = 0 To UBound(myArr)
                 myStr = myArr(i)
+                ' A line with no "." names no file, so it is passed over.
+                If InStr(myStr, ".") = 0 Then Continue For
                 ImgTpList.Add(myStr)
                 j = InStr(myStr, "_")
                 ' Keywords are the text between the first "_" and the first "." of a file name.
@@ -312,8 +314,11 @@ NGHCYS:     myPosition = Int(Rnd() * myArr.Length)
                 j = InStr(Text, ".jpg")
                 k = InStr(Text, ".gif")
                 curPage = InStr(Text, ".png")
-                If j + k + curPage > 0 Then
-                    myStr_3 = Mid(Text, 2, j + k + curPage + 2)
+                ' The first extension found ends the address.
+                If j = 0 OrElse (k > 0 AndAlso k < j) Then j = k
+                If j = 0 OrElse (curPage > 0 AndAlso curPage < j) Then j = curPage
+                If j > 0 Then
+                    myStr_3 = Mid(Text, 2, j + 2)
                     myList.Add(myStr_3)
                 End If
             End If
@@ -361,8 +366,9 @@ NGHCYS:     myPosition = Int(Rnd() * myArr.Length)
             myPx = (curPage - 1) * 6 + myPy
 
             Subreg_url = Nothing
-            If Mid(myUrl, 1, 8) <> "file:///" AndAlso LCase(InStrRev(myUrl, 4)) = ".jpg" AndAlso LCase(Microsoft.VisualBasic.Right(myUrl, 4)) <> ".wma" Then
+            If Mid(myUrl, 1, 8) <> "file:///" AndAlso LCase(Microsoft.VisualBasic.Right(myUrl, 4)) = ".jpg" AndAlso LCase(Microsoft.VisualBasic.Right(myUrl, 4)) <> ".wma" Then
                 Subreg_url = getImgUrl(myUrl)
+                If Subreg_url Is Nothing Then Exit Sub
                 Subreg_url = Subreg_url.Replace("\", "")
                 Dim myCm As String = Word.cm : myCm = myCm.Replace("+", "") : myCm = myCm.Replace("(", "") : myCm = myCm.Replace(")", "")
                 DownImgForUrl(Subreg_url, myCm)

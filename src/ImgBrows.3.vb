@@ -69,7 +69,9 @@ Partial Public Class ImgBrows
                         If imgdhzs > 1 Then
                             mnuComb.Text = "原地不动"
                         ElseIf imgTp.Width < MeGame.DisplayRectangle.Width Then
-                            imgTp = New Bitmap(imgTp, MeGame.DisplayRectangle.Width, MeGame.DisplayRectangle.Height)
+                            Dim imgYt As Bitmap = imgTp  '原图占着文件，换下即释放
+                            imgTp = New Bitmap(imgYt, MeGame.DisplayRectangle.Width, MeGame.DisplayRectangle.Height)
+                            imgYt.Dispose()
                         End If
                     Else
                         imgdhzs = 1
@@ -103,7 +105,7 @@ Partial Public Class ImgBrows
                                         yhfx = "lrtd"
                                 End Select
                                 If yhfx <> "no" Then
-                                    img = ImgFeather(img, 50, yhfx)
+                                    img = If(ImgFeather(img, 50, yhfx), img)
                                 End If
                                 g = Graphics.FromImage(backImg)
                                 g.Clear(Color.Black)
@@ -158,7 +160,8 @@ Partial Public Class ImgBrows
                         If tempLx.ToLower = ".gif" Then imgTp.MakeTransparent()
                         ForeLockYN = True
                         ' Static foregrounds are always feathered on all four edges.
-                        imgTp = ImgFeather(imgTp, 50, "lrtd")
+                        ' An image too small to feather is used as it is.
+                        imgTp = If(ImgFeather(imgTp, 50, "lrtd"), imgTp)
                         ForeImg = imgTp.Clone
                         ForeImg0 = ForeImg
                         fx = (MeGame.Width - ForeImg.Width) / 2
@@ -335,9 +338,8 @@ Partial Public Class ImgBrows
 #Region "浏览图片"
     '根据列表数组显示网页
     Private Sub GetMusicWebPage(ByVal musicList As Array)
-        ' The builder starts at 2048 characters and cannot exceed 102400. Appending past that
-        ' throws ArgumentOutOfRangeException.
-        Dim str1 As New StringBuilder(CInt(2 ^ 11), CInt(2 ^ 10 * 100))
+        ' The builder starts at 2048 characters and grows with the list.
+        Dim str1 As New StringBuilder(CInt(2 ^ 11))
         str1.Append("<html>" + vbCrLf)
         str1.Append("<head>" + vbCrLf)
         str1.Append("<meta http-equiv=""Content-Type"" content=""text/html; charset=gb2312"">" + vbCrLf)
@@ -371,7 +373,7 @@ Partial Public Class ImgBrows
 
     '根据数组图片显示网页
     Private Sub GetImgWebPage()
-        Dim str1 As New StringBuilder(CInt(2 ^ 11), CInt(2 ^ 10 * 100))
+        Dim str1 As New StringBuilder(CInt(2 ^ 11))
         str1.Append("<html>" + vbCrLf)
         str1.Append("<head>" + vbCrLf)
         str1.Append("<meta http-equiv=""Content-Type"" content=""text/html; charset=gb2312"">" + vbCrLf)
@@ -472,7 +474,9 @@ Partial Public Class ImgBrows
                 If BackDhzs > 1 Then
                     mnuComb.Text = "原地不动"
                 ElseIf BackImg.Width < MeGame.DisplayRectangle.Width Then
-                    BackImg = New Bitmap(BackImg, MeGame.DisplayRectangle.Width, MeGame.DisplayRectangle.Height)
+                    Dim imgYt As Bitmap = BackImg  '原图占着文件，换下即释放
+                    BackImg = New Bitmap(imgYt, MeGame.DisplayRectangle.Width, MeGame.DisplayRectangle.Height)
+                    imgYt.Dispose()
                 End If
             Else
                 BackDhzs = 1
@@ -529,7 +533,9 @@ Partial Public Class ImgBrows
                 If BackDhzs > 1 Then
                     mnuComb.Text = "原地不动"
                 ElseIf BackImg.Width < MeGame.DisplayRectangle.Width Then
-                    BackImg = New Bitmap(BackImg, MeGame.DisplayRectangle.Width, MeGame.DisplayRectangle.Height)
+                    Dim imgYt As Bitmap = BackImg  '原图占着文件，换下即释放
+                    BackImg = New Bitmap(imgYt, MeGame.DisplayRectangle.Width, MeGame.DisplayRectangle.Height)
+                    imgYt.Dispose()
                 End If
             Else
                 BackDhzs = 1

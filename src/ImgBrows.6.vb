@@ -250,7 +250,7 @@ Partial Public Class ImgBrows
                 str3 = key(1)
                 ' Drops everything up to and including "】:", so "【音标】:ab" keeps "ab".
                 str3 = Mid(str3, InStr(str3, "】:") + 2)
-                Word.cm = Word.cm.Replace(vbLf, "")
+                Word.cm = str3.Replace(vbLf, "")
                 str3 = key(2)
                 str3 = Mid(str3, InStr(str3, "】:") + 2)
                 str3 = str3.Replace(vbLf, "")
@@ -297,6 +297,7 @@ Partial Public Class ImgBrows
         ButtonQx.Visible = False
         MeNet.RichTextBox1.Text = "信息已更改！"
         TextLockYN = False
+        ft.Dispose()
         MenuStrip1.Enabled = True
     End Sub
 

@@ -20,12 +20,12 @@ Module ModImg
         ' optional foreground picture and the display settings. It saves the XML under
         ' DirPath\image, zips it to a file with the same base name and a .tif extension, and then
         ' deletes the XML. Any exception only shows the failure text in the text box.
+        Dim bkImg As Image = Nothing
         Try
             Dim bt As Byte()
             Dim stf As String
             Dim j$
             Dim backImgHz As String
-            Dim bkImg As Image = Nothing
             '保存背景图片
             j = Nothing
             ' The background file is required. Without it, nothing is written and the method
@@ -54,8 +54,8 @@ Module ModImg
                 Case "bmp"
                     imgFormat = System.Drawing.Imaging.ImageFormat.Bmp
                 Case Else
-                    ' Extensions not in the list fall back to MemoryBmp.
-                    imgFormat = System.Drawing.Imaging.ImageFormat.MemoryBmp
+                    ' Extensions not in the list, such as ico, are saved as PNG.
+                    imgFormat = System.Drawing.Imaging.ImageFormat.Png
             End Select
             Dim ms As New MemoryStream()
             bkImg.Save(ms, imgFormat)
@@ -146,6 +146,7 @@ Module ModImg
         Catch ex As Exception
             TextLockYN = False
             Sub_Main.MeNet.RichTextBox1.Text = "保存失败!"
+            If bkImg IsNot Nothing Then bkImg.Dispose()
         End Try
     End Sub
     ''' <summary>
@@ -1562,6 +1563,7 @@ getimgnew:
         ' Splits the page on double quotes and returns the first quoted value ending in .jpg,
         ' jpeg, .gif or .png that does not contain "gp=0". Returns Nothing if there is none.
         Dim zfc As String = ReadWebCode(url)
+        If zfc Is Nothing Then Return Nothing
         Dim s() As String = zfc.Split(Chr(34))   '  按引号将网页代码分成不同的字符，存入数组备用
         Dim f1 As Int32
         Dim s1$
@@ -2582,6 +2584,7 @@ getimgnew:
             Dim ts0 As SizeF = GetWordSize("正在检测网络", New System.Drawing.Font("宋体", 30))
             g.DrawString("正在检测网络" & vbCrLf & "请稍等...", New Drawing.Font("宋体", 30), bsh, SCREEN_W / 2 - ts0.Width / 2, SCREEN_H / 2 - ts0.Height)
             g.Dispose()
+            API.ReleaseDC(0, hdc)
             bsh.Dispose()
         Catch ex As Exception
         End Try

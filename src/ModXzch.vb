@@ -182,8 +182,8 @@ Module ModXzch
     Private Function GetJlwzSz(ByVal arrFind As ArrayList, ByVal collBcf As Collection, ByVal zjh As String, ByRef arrJlzl() As String) As Boolean
         ' Turns a chain of idioms into 4-character tokens: zjh (two characters), a flag, then one
         ' character. Flag 1 marks an idiom's first character and the chain's last, 0 any other
-        ' character, 2 a branch point that CyjlSx grows a side chain from. zjh must be exactly two
-        ' characters so the character stays at position 4. Example: three 4-character idioms give
+        ' character, 2 a branch point that CyjlSx grows a side chain from. With a two-character zjh
+        ' the character stays at position 4. Example: three 4-character idioms give
         ' 3 + 3 + 3 + 1 = 10 tokens.
         Randomize()
         Dim ranNum, arrCount As Short, arrIndex, szIndex As Integer
@@ -214,6 +214,8 @@ Module ModXzch
                                 arrTmp.Add(zjh & "2" & szStr(szIndex)) '特殊字附加的
                                 addFlag = True
                                 collXms.Add(szStr(szIndex), szStr(szIndex), Nothing, Nothing)
+                            Else
+                                arrTmp.Add(zjh & "0" & szStr(szIndex)) '非正常的字
                             End If
                         Else
                             arrTmp.Add(zjh & "0" & szStr(szIndex)) '非正常的字
@@ -379,9 +381,9 @@ tpjg:
         End If
         arrFind = New ArrayList
         Dim strTmp As New System.Text.StringBuilder
-        Dim iok As Boolean
-        ' Retries until GetJlcl returns at least bcfMaxSl idioms; a failed lookup ends with the
-        ' failure message.
+        Dim iok As Boolean, cs As Integer
+        ' Retries until GetJlcl returns at least bcfMaxSl idioms; a failed lookup, or 30 short
+        ' chains, ends with the failure message.
         While True
             iok = GetJlcl(bcfMaxSl, strK, arrFind)
             If iok Then
@@ -389,6 +391,7 @@ tpjg:
                     Exit While
                 Else
                     arrFind.Clear()
+                    cs += 1 : If cs > 30 Then searchFail = True : GoTo tpjg
                 End If
             Else '-----无结果
                 searchFail = True
@@ -425,10 +428,11 @@ tpjg:
                     ' chain can be told apart.
                     iok = GetJlwzSz(arrFind, Bcfsz, "1" & jltznum, arrXj)
                     ' Starts at 1 because token 0 is the branch character itself, already written
-                    ' by the main chain.
+                    ' by the main chain. From the tenth side chain the prefix has three
+                    ' characters, so the character is read from the token's end.
                     For arrIndex = 1 To UBound(arrXj)
-                        bCfZm = ModFunction.DcJmJmZf(Mid(arrXj(arrIndex), 4, 1), 2, Sub_Main.YSMM)
-                        strTmp.Append((Mid(arrXj(arrIndex), 1, 3) & bCfZm))
+                        bCfZm = ModFunction.DcJmJmZf(Strings.Right(arrXj(arrIndex), 1), 2, Sub_Main.YSMM)
+                        strTmp.Append((Strings.Left(arrXj(arrIndex), Len(arrXj(arrIndex)) - 1) & bCfZm))
                     Next
                 End If
                 jltznum += 1
@@ -1757,7 +1761,7 @@ NextArty2:
                                         mjxx = "X"
                                 End Select
                             Case "大学英语词组"
-                                mjxx = "D"
+                                mjxx = "Y"
                             Case "全部"
 
                         End Select
@@ -1959,8 +1963,9 @@ CxAzjg:
             jvhao = Mid(cy, k0, k1 - k0 + 1)
             cy = Replace(cy, jvhao, "")
         End If
-        ' Markers are removed in list order, wherever they occur in the text.
-        Dim bcf() As String = New String() {"n.", "v.", "vt.", "vi.", "a.", "adj.", "ad.", "/", "adv.", "interj.", "int.", "pron.", "&", "的"}
+        ' Markers are removed in list order, wherever they occur in the text; adv. and pron. go
+        ' before the v. and n. they end with.
+        Dim bcf() As String = New String() {"adv.", "pron.", "n.", "v.", "vt.", "vi.", "a.", "adj.", "ad.", "/", "interj.", "int.", "&", "的"}
         For i = 0 To UBound(bcf)
             cy = Replace(cy, bcf(i), "")
         Next

@@ -32,6 +32,10 @@ Public Class FormTests
         File.Delete(fn)
         MePj.Button1.PerformClick()
         Assert.Equal("gāo xìng+高兴+愉快而兴奋。+形容+偏正+++hh+4+", File.ReadAllText(fn, Encoding.Default).TrimEnd())
+        File.Delete(fn) : Directory.CreateDirectory(fn)  '写不进时告知，不响成功声
+        MePj.Button1.PerformClick()
+        Directory.Delete(fn)
+        Assert.Equal("保存失败!", MeNet.RichTextBox1.Text)
         Dim dj As Reflection.MethodInfo = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         dj.Invoke(MePj.Label6, {EventArgs.Empty})
         MePj.TreeView1.SelectedNode = MePj.TreeView1.Nodes(0)

@@ -148,6 +148,11 @@ Public Class GameDrawTests
             MeGame.rnuBjzm.Enabled = True : MeGame.rnuCjzm.Enabled = True
             MeGame.rnuBjzm.PerformClick()
             Assert.Equal("请先设置好桌面背景图!", MeNet.RichTextBox1.Text)
+            File.WriteAllText(scb, "甲" & vbCrLf & vbCrLf & "乙" & vbCrLf, Text.Encoding.GetEncoding("gb2312"))  '空行后的词句不丢
+            SystemParametersInfo(20, 0, Path.GetTempPath() & "zm无.bmp", 3)
+            Word.cm = "缺图测试"
+            MeGame.rnuCjzm.PerformClick()
+            Assert.Equal("请先设置好桌面背景图!", MeNet.RichTextBox1.Text)
             Using b As New Bitmap(SCREEN_W, SCREEN_H), gb As Graphics = Graphics.FromImage(b)
                 gb.Clear(Color.White)
                 b.Save(zm)
@@ -164,6 +169,7 @@ Public Class GameDrawTests
                 Next
             End Using
             Assert.True(wz > 50)  '字在序号之下
+            Assert.Equal({"甲", "乙", "缺图测试", "桌面测试"}, File.ReadAllLines(scb, Text.Encoding.GetEncoding("gb2312")))
         Finally
             File.WriteAllBytes(scb, bak)
             Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Control Panel\Desktop\", False)

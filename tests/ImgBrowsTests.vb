@@ -60,6 +60,12 @@ Public Class ImgBrowsTests
         Assert.Equal("新解释", Word.cy)
         Assert.Equal("信息已更改！", MeNet.RichTextBox1.Text)
         Assert.True(MeImg.MenuStrip1.Enabled)
+        CxFs = "英语" : Word.cm = "glad" : Word.py = "ɡlæd|"
+        MeImg.mnuJs.PerformClick()
+        MeImg.TextBox1.Text = MeImg.TextBox1.Text.Replace("glad", "happy")
+        MeImg.ButtonWc.PerformClick()
+        Assert.Equal("happy", Word.cm)  '英语词目也可改
+        CxFs = "字数"
     End Sub
 
     <Fact>

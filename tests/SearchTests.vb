@@ -141,6 +141,18 @@ Public Class SearchTests
         Assert.Equal(Jg()(0), Word.cm)
         Assert.Matches("\p{IsCJKUnifiedIdeographs}", Word.cy)
         Assert.True(MeNet.mnuFj.Enabled)
+        Xz("英语\词汇\级别\大学英语词组")
+        Ss("g")
+        Assert.Equal({"give up"}, Jg())  '不混入小学四年级
+        DmtmsYN = "DMT"
+        Try
+            MeNet.DataGridView1.CurrentCell = MeNet.DataGridView1.Rows(1).Cells(0)  '空格子
+            MeNet.mnuFyc.Enabled = True
+            MeNet.mnuFyc.PerformClick()
+            Assert.Equal("请选择表格中的单词！", MeNet.RichTextBox1.Text)
+        Finally
+            DmtmsYN = "WB"
+        End Try
         Xz("英语\词汇\词意")
         Ss("快乐")
         Assert.NotEmpty(Jg())

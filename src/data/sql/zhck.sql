@@ -1,5 +1,5 @@
 -- 英语词库：CM 单词，YB 音标，CY 汉语释义（生成时加密），FJ 构词分解，FJY 分解释义，JC 级别字母
--- JC：A-F 小学一至六年级，G 初中，H 高中，I 高考，J-M 新概念1-4，N 自考，O 四级，P 六级，Q GRE，R MBA，S 托福，T 雅思，U 研究生，5 职称（V/W/X 职称A/B/C类）
+-- JC：A-F 小学一至六年级，G 初中，H 高中，I 高考，J-M 新概念1-4，N 自考，O 四级，P 六级，Q GRE，R MBA，S 托福，T 雅思，U 研究生，5 职称（V/W/X 职称A/B/C类），Y 大学英语词组
 create table zhck (CM text not null, YB text, CY text, FJ text, FJY text, JC text);
 insert into zhck values
 ('apple','/ˈæpl/','n. 苹果','','','AGHIJ'),
@@ -231,4 +231,10 @@ insert into zhck values
 ('comfortable','/ˈkʌmftəbl/','adj. 舒适的','comfort+able','舒适+能…的','HIKLNO'),
 ('visible','/ˈvɪzəbl/','adj. 看得见的','vis+ible','看+能…的','ILNOPSTU5V'),
 ('public','/ˈpʌblɪk/','adj. 公共的','','','HIKLNO'),
-('widen','/ˈwaɪdn/','v. 加宽','wide+en','宽的+使…','MPQRSTU5X');
+('widen','/ˈwaɪdn/','v. 加宽','wide+en','宽的+使…','MPQRSTU5X'),
+('look forward to','','期待，盼望','','','Y'),
+('take part in','','参加，参与','','','Y'),
+('in spite of','','尽管，不顾','','','Y'),
+('as a result of','','由于，作为…的结果','','','Y'),
+('give up','','放弃','','','Y'),
+('make use of','','利用','','','Y');
