@@ -25,7 +25,7 @@ Module ModImg
             Dim bt As Byte()
             Dim stf As String
             Dim j$
-            Dim backImgHz As String
+            Dim imgInfor As String
             '保存背景图片
             j = Nothing
             ' The background file is required. Without it, nothing is written and the method
@@ -76,32 +76,32 @@ Module ModImg
                 ForeDhzs = "0"
             End If
             '保存文字
-            Dim platName As String = Nothing
+            Dim musicUrl As String = Nothing
             ' Music field: in English mode, a player URL containing "wordwma" is left out and the
             ' field stays empty. Other modes always store the current URL.
             If CxFs = "英语" Then
                 If InStr(MyPlayer.URL, "wordwma") < 1 Then
-                    platName = MyPlayer.URL
+                    musicUrl = MyPlayer.URL
                 End If
             Else
-                platName = MyPlayer.URL
+                musicUrl = MyPlayer.URL
             End If
             Dim xmldoc As New XmlDocument()
             ' imgInfor is position-based:
             ' ext|backFrames|backMove|foreExt|foreFrames|fx,fy|fw,fh|foreMove|scene|music|userName.
             ' Anything that splits it on "|" depends on this order, so adding or removing a field
             ' shifts every later index.
-            backImgHz = j                              '背景图片文件后缀
-            backImgHz &= "|" & BackDhzs.ToString       '|背景图片动画帧数
-            backImgHz &= "|" & BackMoveWay         '|背景图片移动方式
-            backImgHz &= "|" & stf                 '|前景图片|文件后缀
-            backImgHz &= "|" & ForeDhzs.ToString  '|动画帧数
-            backImgHz &= "|" & fx.ToString & "," & fy.ToString      '|坐标x,y
-            backImgHz &= "|" & fw.ToString & "," & fh.ToString      '高宽
-            backImgHz &= "|" & ForeMoveWay             '|移动方式
-            backImgHz &= "|" & PartName                '|场景
-            backImgHz &= "|" & platName                '|音乐
-            backImgHz &= "|" & Word.userName           '|名称
+            imgInfor = j                              '背景图片文件后缀
+            imgInfor &= "|" & BackDhzs.ToString       '|背景图片动画帧数
+            imgInfor &= "|" & BackMoveWay         '|背景图片移动方式
+            imgInfor &= "|" & stf                 '|前景图片|文件后缀
+            imgInfor &= "|" & ForeDhzs.ToString  '|动画帧数
+            imgInfor &= "|" & fx.ToString & "," & fy.ToString      '|坐标x,y
+            imgInfor &= "|" & fw.ToString & "," & fh.ToString      '高宽
+            imgInfor &= "|" & ForeMoveWay             '|移动方式
+            imgInfor &= "|" & PartName                '|场景
+            imgInfor &= "|" & musicUrl                '|音乐
+            imgInfor &= "|" & Word.userName           '|名称
             TextLockYN = True
             ' English cards store eight "|" fields ending with the score position and Hxdm. Other
             ' modes store three: py|cm|cy.
@@ -116,7 +116,7 @@ Module ModImg
             stf = Replace(stf, ">", ")")
             ' Element names /pic/imginfor, cminfor, foreimg and photo must match the XPath used in
             ' getBackImgForXml and getForeImgForXml.
-            xmldoc.LoadXml("<pic><imginfor>" & System.Security.SecurityElement.Escape(backImgHz) & "</imginfor>" & _
+            xmldoc.LoadXml("<pic><imginfor>" & System.Security.SecurityElement.Escape(imgInfor) & "</imginfor>" & _
                            "<cminfor>" & System.Security.SecurityElement.Escape(stf) & _
                            "</cminfor><foreimg>" & foreImgStr & _
                            "</foreimg><photo>" & sz & "</photo></pic>")
@@ -131,7 +131,7 @@ Module ModImg
                 cm = cm.Replace(")", "")
                 xmlFile = DirPath & "image\" & cm & ".xml"
             Else
-                xmlFile = DirPath & "image\" & CStr(Word.ID) & ".xml"
+                xmlFile = DirPath & "image\" & Word.ID & ".xml"
             End If
             xmldoc.Save(xmlFile)
             BackLockYN = False
@@ -267,14 +267,11 @@ Module ModImg
         Dim jumpTxt$
         Dim fireTxt$
         Dim ballTxt$
-        Dim music$
-        Dim W0!, H0!
+        Dim cellTxt$
         Dim wiz%, hiz%
 
-        W0 = MeGame.DisplayRectangle.Width
-        H0 = MeGame.DisplayRectangle.Height
-        wiz = W0
-        hiz = H0
+        wiz = MeGame.DisplayRectangle.Width
+        hiz = MeGame.DisplayRectangle.Height
         rainTxt = "雨苦悲泪忧水哭"
         leafTxt = "叶风飘吹思秋树林"
         snowTxt = "雪寒冷冰霜冻死"
@@ -284,12 +281,12 @@ Module ModImg
         jumpTxt = "走奔跑步行舞"
         ballTxt = "梦影幻消天"
         ' The cell value is assigned to a String, so the current cell must hold text.
-        music = MeNet.DataGridView1.CurrentCell.Value
+        cellTxt = MeNet.DataGridView1.CurrentCell.Value
         Dim ts As Boolean = True
-        If music.IndexOfAny(rainTxt) >= 0 Then
+        If cellTxt.IndexOfAny(rainTxt) >= 0 Then
             PartName = PartWay.rain
             Call GetRainArr(wiz, hiz)
-        ElseIf music.IndexOfAny(leafTxt) >= 0 Then
+        ElseIf cellTxt.IndexOfAny(leafTxt) >= 0 Then
             Dim leaf As New DownPartImg
             ' Leaf and flower need the downloaded particle pictures. If PartImgDown is False, no
             ' scene starts and PartName keeps its previous value.
@@ -304,10 +301,10 @@ Module ModImg
             Else
                 ts = False
             End If
-        ElseIf music.IndexOfAny(snowTxt) >= 0 Then
+        ElseIf cellTxt.IndexOfAny(snowTxt) >= 0 Then
             PartName = PartWay.snow
             Call GetSnowArr(wiz, hiz)
-        ElseIf music.IndexOfAny(flowerTxt) >= 0 Then
+        ElseIf cellTxt.IndexOfAny(flowerTxt) >= 0 Then
             Dim flower As New DownPartImg
             If PartImgDown Then
                 PartName = PartWay.flower
@@ -319,16 +316,16 @@ Module ModImg
             Else
                 ts = False
             End If
-        ElseIf music.IndexOfAny(heartTxt) >= 0 Then
+        ElseIf cellTxt.IndexOfAny(heartTxt) >= 0 Then
             PartName = PartWay.lover
             Call GetHeartArr(wiz, hiz)
-        ElseIf music.IndexOfAny(fireTxt) >= 0 Then
+        ElseIf cellTxt.IndexOfAny(fireTxt) >= 0 Then
             PartName = PartWay.fire
             Call GetFireArr(wiz, hiz)
-        ElseIf music.IndexOfAny(jumpTxt) >= 0 Then
+        ElseIf cellTxt.IndexOfAny(jumpTxt) >= 0 Then
             PartName = PartWay.circle
             Call GetHxBallArr(wiz, hiz)
-        ElseIf music.IndexOfAny(ballTxt) >= 0 Then
+        ElseIf cellTxt.IndexOfAny(ballTxt) >= 0 Then
             PartName = PartWay.ball
             Call GetBallArr(wiz, hiz)
         Else
@@ -359,25 +356,22 @@ Module ModImg
         Dim flowerTxt() As String
         Dim heartTxt() As String
         Dim starTxt() As String
-        Dim music$
-        Dim W0!, H0!
+        Dim cellTxt$
         Dim wiz%, hiz%
 
-        W0 = MeGame.DisplayRectangle.Width
-        H0 = MeGame.DisplayRectangle.Height
-        wiz = W0
-        hiz = H0
+        wiz = MeGame.DisplayRectangle.Width
+        hiz = MeGame.DisplayRectangle.Height
         rainTxt = {"rain", "pain", "sad", "tears", "sentimental", "water", "crying"}
         leafTxt = {"leaf", "wind", "flying", "blew", "autumn", "woods", "go"}
         snowTxt = {"snow", "cold", "ice", "frost", "frozen", "death"}
         flowerTxt = {"flower", "feelings", "love", "think", "spring", "smile", "rose"}
         heartTxt = {"heart", "happy", "fly", "hope", "sky", "dream", "lover"}
         starTxt = {"star", "fire", "light"}
-        music = MeNet.DataGridView1.CurrentCell.Value
-        music = music.ToLower
+        cellTxt = MeNet.DataGridView1.CurrentCell.Value
+        cellTxt = cellTxt.ToLower
         Dim ts As Boolean = False
         For i As Int32 = 0 To UBound(rainTxt)
-            If music = rainTxt(i) Then
+            If cellTxt = rainTxt(i) Then
                 PartName = PartWay.rain
                 Call GetRainArr(wiz, hiz)
                 ts = True
@@ -386,7 +380,7 @@ Module ModImg
         Next
         If Not ts Then
             For i As Int32 = 0 To UBound(leafTxt)
-                If music = leafTxt(i) Then
+                If cellTxt = leafTxt(i) Then
                     Dim leaf As New DownPartImg
                     ' If PartImgDown is False, a leaf match leaves ts False, so the remaining
                     ' groups are still compared.
@@ -404,7 +398,7 @@ Module ModImg
         End If
         If Not ts Then
             For i As Int32 = 0 To UBound(snowTxt)
-                If music = snowTxt(i) Then
+                If cellTxt = snowTxt(i) Then
                     PartName = PartWay.snow
                     Call GetSnowArr(wiz, hiz)
                     ts = True
@@ -414,7 +408,7 @@ Module ModImg
         End If
         If Not ts Then
             For i As Int32 = 0 To UBound(flowerTxt)
-                If music = flowerTxt(i) Then
+                If cellTxt = flowerTxt(i) Then
                     Dim flower As New DownPartImg
                     If PartImgDown Then
                         PartName = PartWay.flower
@@ -433,7 +427,7 @@ Module ModImg
         End If
         If Not ts Then
             For i As Int32 = 0 To UBound(heartTxt)
-                If music = heartTxt(i) Then
+                If cellTxt = heartTxt(i) Then
                     ' Heart words choose floating hearts or rising bubbles with equal odds.
                     Call Randomize()
                     If Rnd() > 0.5 Then
@@ -450,7 +444,7 @@ Module ModImg
         End If
         If Not ts Then
             For i As Int32 = 0 To UBound(starTxt)
-                If music = starTxt(i) Then
+                If cellTxt = starTxt(i) Then
                     PartName = PartWay.fire
                     Call GetFireArr(wiz, hiz)
                     ts = True
@@ -585,7 +579,7 @@ Module ModImg
                     ' [3.5, 4), each 1/8, while 1 to 3 get 1/4 each.
                     ct = Rnd() * (mc.Count - 1)
                     Try
-                        SjBackImg = New Bitmap(mc(ct).ToString)
+                        SjBackImg = New Bitmap(mc(ct))
                     Catch ex As Exception
                     End Try
                     ' imgOK turns True even if the chosen file fails to load. In that case
@@ -781,7 +775,7 @@ SeekImg10:
                     no = Rnd() * (mc.Count - 1)
                     If Not sjCol.Contains(no.ToString) Then
                         sjCol.Add(no, no.ToString)
-                        imgC = mc(no).ToString
+                        imgC = mc(no)
                         ' Local copies continue the numbering from f2, after any downloaded files.
                         nmc = DirPath & "tempImg\" & f2.ToString & ".jpg"
                         Try
@@ -827,7 +821,7 @@ SeekImg10:
             If nipic.Count >= 1 Then
                 cpic = Rnd() * (nipic.Count - 1)
                 Try
-                    sjbj = New Bitmap(nipic(cpic).ToString)
+                    sjbj = New Bitmap(nipic(cpic))
                     ' Scaled to the game display size so BackImg matches the surface it is drawn
                     ' on.
                     sjbj = New Bitmap(sjbj, imgw, imgh)
@@ -1297,9 +1291,9 @@ SeekImg10:
                                     ' surrounding spaces. For example, t2="800 x 600 · 45kB" gives
                                     ' "800 " and " 600 ", which become 800 and 600.
                                     ms = Mid(imgWebPath, 1, f8 - 1)
-                                    imgList.Add(ms.ToString)
+                                    imgList.Add(ms)
                                     ms = Mid(imgWebPath, f8 + 1)
-                                    imgList.Add(ms.ToString)
+                                    imgList.Add(ms)
                                 Else
                                     imgList.Add("0")
                                     imgList.Add("0")
@@ -1320,16 +1314,16 @@ SeekImg10:
             End If
         Next
         '   从imgList串中找到符合要求的图片序号
-        Dim imgByXhs As New ArrayList, imgy As Int64, imgx As Int64     '    搜出的图片你所对应的序号
+        Dim imgByXhs As New ArrayList, listW As Int64, listH As Int64     '    搜出的图片你所对应的序号
         ' Reads imgList in steps of three: address, then width, then height.
         For dcc = 0 To (imgList.Count - 3) Step 3
-            imgy = Val(imgList(dcc + 1))
-            imgx = Val(imgList(dcc + 2))
+            listW = Val(imgList(dcc + 1))
+            listH = Val(imgList(dcc + 2))
             ' Keeps candidates whose listed width and height are at least a third of the display,
             ' that are landscape or square, and that are under 1441x901. At most the first five
             ' are kept. With a 960x600 display: 1024x768 passes, 600x800 fails (portrait) and
             ' 1600x900 fails (too wide).
-            If imgy >= imgw AndAlso imgx >= imgh AndAlso imgy >= imgx AndAlso imgy < 1441 AndAlso imgx < 901 Then
+            If listW >= imgw AndAlso listH >= imgh AndAlso listW >= listH AndAlso listW < 1441 AndAlso listH < 901 Then
                 imgByXhs.Add(imgList(dcc))
                 If imgByXhs.Count >= 5 Then
                     Exit For
@@ -1368,7 +1362,7 @@ getimgnew:
                     ' Only "+" is removed from the English file name here.
                     BackImgBdPath = DirPath & "tempImg\" & cm & "." & ms
                 Else
-                    BackImgBdPath = DirPath & "tempImg\" & CStr(Word.ID) & "." & ms
+                    BackImgBdPath = DirPath & "tempImg\" & Word.ID & "." & ms
                 End If
                 ' While ylYN is set, the picture only goes into BackImg: nothing is saved, and the
                 ' frame count and movement are left unchanged.
@@ -1669,9 +1663,9 @@ getimgnew:
                                     imgWebPath = Mid(imgWebPath, 1, f7 - 1)
                                     f8 = InStr(imgWebPath, "x")
                                     ms = Mid(imgWebPath, 1, f8 - 1)
-                                    imgList.Add(ms.ToString)
+                                    imgList.Add(ms)
                                     ms = Mid(imgWebPath, f8 + 1)
-                                    imgList.Add(ms.ToString)
+                                    imgList.Add(ms)
                                 Else
                                     imgList.Add("0")
                                     imgList.Add("0")
@@ -1692,7 +1686,7 @@ getimgnew:
             End If
         Next
         '   此段为直接抓取背景图的十个处理
-        Dim ct As Int32, imgy As Int32, imgx As Int32
+        Dim ct As Int32, listW As Int32, listH As Int32
         ct = 0
         For f2 = 0 To imgList.Count - 3 Step 3
             ' ylYN must stay True. Turning it off cancels the batch between downloads.
@@ -1700,9 +1694,9 @@ getimgnew:
                 seekBackImg = False
                 Exit Sub
             End If
-            imgy = Val(imgList(f2 + 1))
-            imgx = Val(imgList(f2 + 2))
-            If imgy >= imgw AndAlso imgx >= imgh AndAlso imgy >= imgx AndAlso imgy < 1441 AndAlso imgx < 901 Then
+            listW = Val(imgList(f2 + 1))
+            listH = Val(imgList(f2 + 2))
+            If listW >= imgw AndAlso listH >= imgh AndAlso listW >= listH AndAlso listW < 1441 AndAlso listH < 901 Then
                 Try
                     '        从网络上抓图片
                     Dim chs As Net.HttpWebRequest = System.Net.WebRequest.Create(imgList(f2))
@@ -1737,22 +1731,22 @@ getimgnew:
     Friend Sub GetSjBjT()
         ' Needs more than three .jpg files; otherwise nothing changes. Files of 100 bytes or less
         ' are passed over once by a second draw, and after that the default picture is used.
-        Dim fw As String = DirPath & "myimage\"
-        If IO.Directory.Exists(fw) Then
+        Dim imgDir As String = DirPath & "myimage\"
+        If IO.Directory.Exists(imgDir) Then
             Randomize()
             Dim nipic As ReadOnlyCollection(Of String)
             Dim cpic%, bmPath$
-            nipic = My.Computer.FileSystem.GetFiles(fw, FileIO.SearchOption.SearchTopLevelOnly, "*.jpg")
+            nipic = My.Computer.FileSystem.GetFiles(imgDir, FileIO.SearchOption.SearchTopLevelOnly, "*.jpg")
             If nipic.Count > 3 Then
                 cpic = Rnd() * (nipic.Count - 1)
-                bmPath = nipic(cpic).ToString
+                bmPath = nipic(cpic)
 
                 Dim tf3 As New IO.FileInfo(bmPath)
                 If tf3.Length > 100 Then
                     SjBackImg = New Bitmap(bmPath)
                 Else
                     cpic = Rnd() * (nipic.Count - 1)
-                    bmPath = nipic(cpic).ToString
+                    bmPath = nipic(cpic)
                     Dim tf4 As New IO.FileInfo(bmPath)
                     If tf4.Length > 100 Then
                         SjBackImg = New Bitmap(bmPath)
@@ -1886,8 +1880,7 @@ getimgnew:
             End If
             ' The size is measured after the text is final, with bold 34-point 宋体, while
             ' TextLockYN is held.
-            Dim zjSize As Drawing.SizeF = GetWordSize(Word.zj, New System.Drawing.Font("宋体", 34, FontStyle.Bold))
-            Word.size = zjSize
+            Word.size = GetWordSize(Word.zj, New System.Drawing.Font("宋体", 34, FontStyle.Bold))
             TextLockYN = False
         End If
 
@@ -2086,7 +2079,7 @@ getimgnew:
         Dim rainRect As Rectangle    '  确定椭圆大小的矩形
         Dim rainPath As GraphicsPath  '  作为颜色渐变的路径
         Dim rainBrush As Drawing2D.PathGradientBrush  '  定义油漆桶
-        Dim fh As Int32    ' 产生的随机数
+        Dim rndNo As Int32    ' 产生的随机数
         Dim rainColor As Color   ' 随机数对应的颜色（为白色和麦色中的一种）
         Dim clrs() As Color
         Dim gf As Graphics = Graphics.FromImage(bm)      '    画布
@@ -2095,14 +2088,14 @@ getimgnew:
         rainPath.AddEllipse(rainRect)
         rainBrush = New PathGradientBrush(rainPath)   '    定义油漆桶
         Randomize()
-        fh = Int(Rnd() * 40)
-        ' fh is 0 to 39, so fh Mod 5 is spread evenly. Remainders 0, 3 and 4 give white and 1 and
+        rndNo = Int(Rnd() * 40)
+        ' rndNo is 0 to 39, so rndNo Mod 5 is spread evenly. Remainders 0, 3 and 4 give white and 1 and
         ' 2 give wheat, so about 60% of drops are white and 40% wheat.
-        If fh Mod 5 = 0 Then
+        If rndNo Mod 5 = 0 Then
             rainColor = Color.White
-        ElseIf fh Mod 5 = 1 Then
+        ElseIf rndNo Mod 5 = 1 Then
             rainColor = Color.Wheat
-        ElseIf fh Mod 5 = 2 Then
+        ElseIf rndNo Mod 5 = 2 Then
             rainColor = Color.Wheat
         Else
             rainColor = Color.White
@@ -2537,7 +2530,7 @@ getimgnew:
         Dim pointArr() As PointF = myPath.PathPoints
         Dim typeArr() As Byte = myPath.PathTypes
         Dim nmyPath As GraphicsPath = Nothing
-        Dim sz As Single, wiz As Single
+        Dim sz As Single, shift As Single
         Dim clr As Color
         If SCREEN_W = 1024 AndAlso SCREEN_H = 768 Then
             sz = 0.1
@@ -2548,17 +2541,17 @@ getimgnew:
         ' k*0.001 pixels. The total is about 0.001*100*101/2 = 5 pixels at 1024x768 and about
         ' 0.001*140*141/2 = 10 pixels otherwise. The 50 extra pixels of bitmap width leave room
         ' for this.
-        For wiz = 0 To sz Step 0.001
+        For shift = 0 To sz Step 0.001
             '   遍历path中的各个点，对其按照w的值进行偏移
             For i As Int32 = 0 To myPath.PointCount - 1
-                pointArr(i).Y = pointArr(i).Y + wiz
-                pointArr(i).X = pointArr(i).X + wiz
+                pointArr(i).Y = pointArr(i).Y + shift
+                pointArr(i).X = pointArr(i).X + shift
             Next
             '   创建新的path
             nmyPath = New GraphicsPath(pointArr, typeArr)
             ' Red runs from 105 up to 105 + sz*1000, which is 205 or 245. If sz goes above 0.15,
             ' red passes 255 and Color.FromArgb throws.
-            clr = Color.FromArgb(255, 105 + wiz * 1000, 0, 0)
+            clr = Color.FromArgb(255, 105 + shift * 1000, 0, 0)
             sb = New SolidBrush(clr)
             G.FillPath(sb, nmyPath) ' 填充路径
         Next
@@ -2656,7 +2649,7 @@ getimgnew:
                         BackImgWebPath = bmxx0
                         ' The local name is the word ID plus the last four characters of the
                         ' address, for example ID 57 and ".../x.jpg" give tempImg\57.jpg.
-                        BackImgBdPath = DirPath & "tempImg\" & CStr(Word.ID) & Right(bmxx0, 4)    ' 必须存成jpg图
+                        BackImgBdPath = DirPath & "tempImg\" & Word.ID & Right(bmxx0, 4)    ' 必须存成jpg图
                     End If
                     If bmxx0 <> Nothing Then
                         If Not SeekImgRun AndAlso NetLinkYN Then
@@ -2702,23 +2695,23 @@ getimgnew:
     ''' picture file is missing, Word.cm is set to Nothing and the method returns early.
     ''' </summary>
     Friend Sub GetDlczWP()
-        Dim ujzyj$
-        Dim sjj$
-        sjj = "select * from hyzj "
-        ujzyj = DirPath & "data\hyzj.mdb"
+        Dim dbPath$
+        Dim sql$
+        sql = "select * from hyzj "
+        dbPath = DirPath & "data\hyzj.mdb"
         Dim biao$ = "hyzj"
-        Dim ggg As Boolean = DataSeek(ujzyj, biao, sjj)
+        Dim ok As Boolean = DataSeek(dbPath, biao, sql)
 
         Dim cs As String = "no"    ' 是否进行数据库测试
         Word.py = "喜庆"
 
         Dim maxNo As Int16
-        Dim tzw As Int16
-        If ggg Then
+        Dim rowNo As Int16
+        If ok Then
             maxNo = MdbTable.Rows.Count
             Randomize()
-            tzw = Int(Rnd() * maxNo)
-            MdbRow = MdbTable.Rows.Item(tzw)
+            rowNo = Int(Rnd() * maxNo)
+            MdbRow = MdbTable.Rows.Item(rowNo)
             Word.cy = MdbRow(0)
             Word.cy = DcJmJmZf(Word.cy, "2", YSMM)
             MdbTable.Dispose()
@@ -2749,7 +2742,7 @@ getimgnew:
                 bmxx0 = Replace(bmxx0, vbLf, "")   '  替换掉回车符
                 If Mid(bmxx0, 37, 1) = "B" Then
                     BackImgWebPath = bmxx0
-                    BackImgBdPath = DirPath & "tempImg\" & CStr(Word.ID) & Right(bmxx0, 4)    ' 必须存成jpg图
+                    BackImgBdPath = DirPath & "tempImg\" & Word.ID & Right(bmxx0, 4)    ' 必须存成jpg图
                     If bmxx0 <> Nothing Then
                         If Not SeekImgRun AndAlso NetLinkYN Then
                             getImg = New Threading.Thread(AddressOf GetImgForUrl)
@@ -2785,18 +2778,18 @@ getimgnew:
         TextLockYN = True  ' 将词解释锁住后先给词解释赋值
         '       前景图片设置
         Dim twz1 As Int32, twz2 As Int32     ' 因为文字内容总是两行的所以每行文字都有独立的图片，以宽度对齐
-        Dim myImg1_a As Bitmap, gif As String, myImg1_a_temp As Bitmap
+        Dim myImg1_a As Bitmap, dwPath As String, myImg1_a_temp As Bitmap
         Dim wzBrush As SolidBrush
         wzBrush = Nothing
-        gif = Nothing
+        dwPath = Nothing
         If Word.py = "喜庆" Then
-            gif = DirPath & "\pic\喜庆横联底纹1.jpg"
+            dwPath = DirPath & "\pic\喜庆横联底纹1.jpg"
             wzBrush = New SolidBrush(Color.Yellow)
         ElseIf Word.py = "中性" Then
-            gif = DirPath & "\pic\中性横联底纹1.jpg"
+            dwPath = DirPath & "\pic\中性横联底纹1.jpg"
             wzBrush = New SolidBrush(Color.Black)
         End If
-        If Not File.Exists(gif) Then
+        If Not File.Exists(dwPath) Then
             Word.cm = Nothing
             Exit Sub
         End If
@@ -2805,7 +2798,7 @@ getimgnew:
         twz1 = Int(Word.size.Width) + 100
         twz2 = Int(Word.size.Height) + 50
         myImg1_a = New Bitmap(twz1, twz2)
-        myImg1_a_temp = GetImgForArray(gif)    '    取第一行单词显示框
+        myImg1_a_temp = GetImgForArray(dwPath)    '    取第一行单词显示框
         Dim grp As Graphics = Graphics.FromImage(myImg1_a)
         grp.DrawImage(myImg1_a_temp, 0, 0, twz1, twz2)
         grp.DrawString(Word.cm, New Font("黑体", 30), wzBrush, 10 + (myImg1_a.Width - Word.size.Width) / 2, 25)
@@ -2815,11 +2808,11 @@ getimgnew:
         If sjzi.Length = 2 Then   ' 判断是否为一行字,这部分是二行字的判断
 
             If Word.py = "喜庆" Then
-                gif = DirPath & "\pic\喜庆纵联底纹1.jpg"
+                dwPath = DirPath & "\pic\喜庆纵联底纹1.jpg"
             ElseIf Word.py = "中性" Then
-                gif = DirPath & "\pic\中性纵联底纹1.jpg"
+                dwPath = DirPath & "\pic\中性纵联底纹1.jpg"
             End If
-            If Not File.Exists(gif) Then
+            If Not File.Exists(dwPath) Then
                 Word.cm = Nothing
                 Exit Sub
             End If
@@ -2837,7 +2830,7 @@ getimgnew:
             Else
                 fw = hzSize.Width * 3 + 10
             End If
-            myImg1_a_temp = GetImgForArray(gif)    '  以上为重判定前景宽高 
+            myImg1_a_temp = GetImgForArray(dwPath)    '  以上为重判定前景宽高 
             twz1 = CInt(fw) - 5  '    为了宽高美观
             ' The scroll height is the screen height minus half the background height.
             twz2 = SCREEN_H - CInt(SjBackImg.Height / 2)
