@@ -3,7 +3,7 @@ Module ModXzch
     Friend Sub GetCzText(ByRef strHyzj As String)
         Dim n As Integer, Xzsj As Boolean, addStr As String = Nothing, DaiCz As Integer = 0
         Dim lengthTz As Integer
-        Dim strYmm As String
+        Dim scbPath As String
         Dim strCurTable As String
         Dim splitzf As String = "，"
         Dim aryRet() As String
@@ -109,10 +109,10 @@ Module ModXzch
                 End If
             ElseIf Cznr = "scb" Then '英文诗歌
                 strHyzj = ""
-                strYmm = Sub_Main.DirPath & "data\scbEng.txt"
+                scbPath = Sub_Main.DirPath & "data\scbEng.txt"
                 aryScbCy = Nothing
-                If System.IO.File.Exists(strYmm) Then
-                    Xzsj = ModFunction.ReadFileToArray(strYmm, aryScbCy)
+                If System.IO.File.Exists(scbPath) Then
+                    Xzsj = ModFunction.ReadFileToArray(scbPath, aryScbCy)
                     If Xzsj Then
                         lenTsd = aryScbCy.Length
                         ' A file of five lines or fewer yields an empty result.
@@ -250,7 +250,7 @@ Module ModXzch
     '-----成语接龙1巡
     Private Sub CyjlXx(ByVal strK As String)
         Dim bcfMaxSl As Short, getResult As Boolean
-        Dim arrFind As ArrayList, pdys, cydsIm, cydsSx, cyjlTmp As String
+        Dim arrFind As ArrayList, urlKey, cydsIm, searchUrl, cyjlTmp As String
         Dim i As Integer, strTmp As System.Text.StringBuilder
         Dim cs As Integer  '重试次数
 
@@ -316,14 +316,14 @@ Module ModXzch
         Next
         ' The first four characters, UTF-8 percent-encoded with upper-case hex, form the image
         ' search query.
-        pdys = UCase(System.Web.HttpUtility.UrlEncode(Mid(cyjlTmp, 1, 4), System.Text.Encoding.GetEncoding("UTF-8")))
-        cydsSx = "http://cn.bing.com/images/search?q=" & pdys & "&qs=n&form=QBIR&pq=%E9%A3%8E%E6%83%85&sc=8-2&sp=-1&sk="
+        urlKey = UCase(System.Web.HttpUtility.UrlEncode(Mid(cyjlTmp, 1, 4), System.Text.Encoding.GetEncoding("UTF-8")))
+        searchUrl = "http://cn.bing.com/images/search?q=" & urlKey & "&qs=n&form=QBIR&pq=%E9%A3%8E%E6%83%85&sc=8-2&sp=-1&sk="
         wyym = Nothing
         BackImgWebPath = Nothing
         If Application.OpenForms("ImgBrows") Is Nothing Then
             MeImg = New ImgBrows()
         End If
-        MeImg.WebBrowser1.Navigate(cydsSx, False)
+        MeImg.WebBrowser1.Navigate(searchUrl, False)
         FormGame.srcBitmap = Nothing
         PartLockYN = True
         CxFs = "成语接龙2"
@@ -459,7 +459,7 @@ tpjg:
         Dim bcfMaxSl As Short, strCyPath, cyChang, seekIndex, currIndex, xjList, preCy As String
         Dim XzCount As Collection, pdxzlb As Collection, pdzhcyp As Collection
         Dim pdList As Collection, xjCount As Collection
-        Dim noRepeat As Boolean, xzsl As Short
+        Dim found As Boolean, xzsl As Short
         Dim arrGetArry As Collection
         Dim dhindex, szIndex, mcount, seekQyjlCy, seekLsCy As Integer
 
@@ -476,7 +476,7 @@ tpjg:
         '------------------
         If Bcfsz.Count = 0 Then
             XzCount = New Collection
-            noRepeat = GetBcfCysz(XzCount, True)
+            found = GetBcfCysz(XzCount, True)
             Sub_Main.MeNet.ProgressBar1.Value = 30
         End If
         '-----------------
@@ -549,7 +549,7 @@ tpjg:
             Next
         Next
         Sub_Main.MeNet.ProgressBar1.Value = 60
-        noRepeat = False
+        found = False
         xzsl = pdzhcyp.Count
         Randomize()
         xjCount = New Collection
@@ -570,18 +570,18 @@ NextArty:
             For mcount = 1 To pdxzlb.Count
                 xjList = pdxzlb(mcount)
                 If cyChang = Mid(xjList, 1, 1) AndAlso InStr(pdzhcyp(dhindex), xjList) = 0 Then
-                    noRepeat = True
+                    found = True
                     strCyPath = pdzhcyp(dhindex) & xjList
                     Exit For
                 End If
             Next
-            If noRepeat Then
+            If found Then
                 Exit For
             End If
         Next
         Sub_Main.MeNet.ProgressBar1.Value = 80
         '----------
-        If noRepeat Then
+        If found Then
             '---成语解码
             CyjlStr = Nothing
             ' strCyPath is a multiple of 4 characters; each 4-character slice is converted
@@ -612,7 +612,7 @@ NextArty:
         Dim bcfMaxSl As Short, pdysh, strCyPath, cyChang, seekIndex, currIndex, xjList, preCy As String
         Dim XzCount As Collection, pdxzlb As Collection, pdzhcyp As Collection
         Dim pdList As Collection, xjCount As Collection
-        Dim noRepeat As Boolean, xzsl As Short
+        Dim found As Boolean, xzsl As Short
         Dim arrGetArry As Collection
         Dim dhindex, szIndex, mcount, seekQyjlCy, seekLsCy As Integer
 
@@ -622,8 +622,8 @@ NextArty:
         '------------------
         If Bcfsz.Count = 0 Then
             XzCount = New Collection
-            noRepeat = GetBcfCysz(XzCount, True)
-            If Not noRepeat Then
+            found = GetBcfCysz(XzCount, True)
+            If Not found Then
                 Return False
             End If
             Sub_Main.MeNet.ProgressBar1.Value = 30
@@ -690,7 +690,7 @@ CYhx2:
                 arrGetArry.Add(pdList(mcount), Nothing, Nothing, Nothing)
             Next
         Next
-        noRepeat = False
+        found = False
         xzsl = pdzhcyp.Count
         Randomize()
         xjCount = New Collection
@@ -708,17 +708,17 @@ NextArty2:
             For mcount = 1 To pdxzlb.Count
                 xjList = pdxzlb(mcount)
                 If cyChang = Mid(xjList, 1, 1) AndAlso InStr(pdzhcyp(dhindex), xjList) = 0 Then
-                    noRepeat = True
+                    found = True
                     strCyPath = pdzhcyp(dhindex) & xjList
                     Exit For
                 End If
             Next
-            If noRepeat Then
+            If found Then
                 Exit For
             End If
         Next
         Sub_Main.MeNet.ProgressBar1.Value = 80
-        If Not noRepeat Then
+        If Not found Then
             GoTo CYhx2
         End If
         '----------
@@ -888,7 +888,7 @@ NextArty2:
 
     '----------得到成语字谜
     Friend Sub GetCymf()
-        Dim XzCount As ArrayList, rndColl As Collection, cyistr, xzyyCount(), pdxzCy, cyMm As String
+        Dim XzCount As ArrayList, rndColl As Collection, cyistr, pickColors(), pdxzCy, cyMm As String
         Dim cyChang As Integer, pdys, pdStr, xjpan As String, xzArr(,) As String
         Dim m, szIndex, jlsl, seekIndex, dhzs As Integer, addGz As Integer, Bhzm() As Char
         '-------------------------------------------
@@ -901,7 +901,7 @@ NextArty2:
         End If
         dhzs = Sub_Main.Szcy.Length - 1
         Dim wyys() As String = New String() {"255,0,0", "0,255,0", "61,114,235", "255,255,0", "0,255,255", "255,0,255", "19,180,177"}
-        ReDim xzyyCount(4)
+        ReDim pickColors(4)
         pdys = Nothing
         szIndex = 0
         ' Picks 5 different colours of the 7. pdys records the chosen indexes as single digits,
@@ -910,7 +910,7 @@ NextArty2:
             seekIndex = Int(Rnd() * wyys.Length)
             If InStr(pdys, seekIndex.ToString) <= 0 Then
                 pdys = pdys & seekIndex.ToString
-                xzyyCount(szIndex) = wyys(seekIndex)
+                pickColors(szIndex) = wyys(seekIndex)
                 szIndex += 1
                 If szIndex > 4 Then
                     Exit While
@@ -968,9 +968,9 @@ NextArty2:
                 ' Characters at the shared position get the fifth colour; the rest use their
                 ' idiom's colour, with m \ 4 as the idiom index.
                 If addGz = cyChang - 1 Then
-                    WordInfor(m, 2) = xzyyCount(4)
+                    WordInfor(m, 2) = pickColors(4)
                 Else
-                    WordInfor(m, 2) = xzyyCount(m \ 4)
+                    WordInfor(m, 2) = pickColors(m \ 4)
                 End If
                 WordInfor(m, 4) = Mid(XzCount(seekIndex), 5) & cyMm  '返回密码一遍查询
                 m += 1
@@ -1018,7 +1018,7 @@ NextArty2:
         WordInfor(16, 1) = 0
         WordInfor(16, 2) = 0
         WordInfor(16, 3) = 0
-        xzyyCount = Nothing
+        pickColors = Nothing
         wyys = Nothing
         xzArr = Nothing
     End Sub
@@ -1026,7 +1026,7 @@ NextArty2:
     '----------根据设定查找字库条件得到库记录集
     Public Function GetXwxsC() As Boolean
         Dim cysz() As Short, cysf() As String, cyXz As Collection, strCyZj As String, mcount As Integer
-        Dim noRepeat, findData As Boolean, strMdbPath, tableName, addStr, splitZf As String
+        Dim bcfOk, findData As Boolean, strMdbPath, tableName, addStr, splitZf As String
         Dim num As Short, zfIndex As Integer
 
         '-----------
@@ -1038,8 +1038,8 @@ NextArty2:
         Sub_Main.MeNet.ProgressBar1.Value = 40
 
         cyXz = New Collection
-        noRepeat = GetBcfCysz(cyXz, True)
-        If Not noRepeat Then
+        bcfOk = GetBcfCysz(cyXz, True)
+        If Not bcfOk Then
             Return False
         End If
         Sub_Main.MeNet.ProgressBar1.Value = 55
@@ -1175,7 +1175,7 @@ NextArty2:
 
     '----------根据条件获取汉字目的记录集
     Friend Sub GetHyck(ByVal cxWay As String, ByVal cxKey As String)
-        Dim num As Short, seekStr, seekTable, strMdbPath, splitZf, pdxzCy As String
+        Dim cmLen As Short, seekStr, seekTable, strMdbPath, splitZf, pdxzCy As String
         Dim findOption, ranNum, arrCount As Integer
 
         Try
@@ -1253,23 +1253,23 @@ NextArty2:
                 End Select
                 '------------字数------------------
             Case "字数"
-                num = Val(cxKey)
+                cmLen = Val(cxKey)
                 ' Lengths up to 10 match exactly; 11 or more means at least that many. Only
                 ' entries without the full-width comma count as words.
-                If num < 11 Then
-                    seekStr = "select * from " & seekTable & " where (len(CM)= " & num & " and instr(CM,'" & splitZf & "' ) = 0 )"
+                If cmLen < 11 Then
+                    seekStr = "select * from " & seekTable & " where (len(CM)= " & cmLen & " and instr(CM,'" & splitZf & "' ) = 0 )"
                 Else
-                    seekStr = "select * from " & seekTable & " where (len(CM) >= " & num & " and instr(CM,'" & splitZf & "' ) = 0 )"
+                    seekStr = "select * from " & seekTable & " where (len(CM) >= " & cmLen & " and instr(CM,'" & splitZf & "' ) = 0 )"
                 End If
                 '----------句子------------------
             Case "句子"
                 ' Entries containing the full-width comma are sentences. The key plus one is
                 ' compared: exactly below 18, as a minimum from 18.
-                num = Val(cxKey) + 1
-                If num < 18 Then
-                    seekStr = "select *  from " & seekTable & " where (len(CM)= " & num & " and instr(CM,'" & splitZf & "' ) > 0 )"
+                cmLen = Val(cxKey) + 1
+                If cmLen < 18 Then
+                    seekStr = "select *  from " & seekTable & " where (len(CM)= " & cmLen & " and instr(CM,'" & splitZf & "' ) > 0 )"
                 Else
-                    seekStr = "select *  from " & seekTable & " where (len(CM)>= " & num & " and instr(CM,'" & splitZf & "' ) > 0 )"
+                    seekStr = "select *  from " & seekTable & " where (len(CM)>= " & cmLen & " and instr(CM,'" & splitZf & "' ) > 0 )"
                 End If
                 '------------结构------------------
             Case "叠字"
@@ -1386,7 +1386,7 @@ NextArty2:
     '----------获取满足条件的数据并填入数组和显示于表格
     Friend Sub GetSeekData(ByVal strData As String, ByVal tableName As String, ByVal strSql As String)
         Dim seekResult As Boolean, arrCount As Short
-        Dim arrRow, seekData, num, rowTotal, seekCount, seekIndex As Integer, fyPrev As String
+        Dim arrRow, seekData, wordRow, rowTotal, seekCount, seekIndex As Integer
         seekResult = DataSeek(strData, tableName, strSql)
         Sub_Main.MeNet.ProgressBar1.Value = 30
         If seekResult Then
@@ -1477,16 +1477,15 @@ NextArty2:
                         MdbRow = MdbTable.Rows(seekData)
                         WordInfor(seekData, 0) = MdbRow(0)
                         WordInfor(seekData, 1) = MdbRow(1)
-                        fyPrev = MdbRow(2)
-                        WordInfor(seekData, 2) = fyPrev
-                        WordInfor(seekData, 3) = MdbRow(3).ToString().ToString
-                        WordInfor(seekData, 4) = MdbRow(4).ToString().ToString()
-                        WordInfor(seekData, 5) = MdbRow(5).ToString().ToString()
-                        WordInfor(seekData, 6) = MdbRow(6).ToString().ToString()
-                        WordInfor(seekData, 7) = MdbRow(7).ToString().ToString()
-                        WordInfor(seekData, 8) = MdbRow(8).ToString().ToString()
-                        WordInfor(seekData, 9) = MdbRow(9).ToString().ToString()
-                        WordInfor(seekData, 10) = MdbRow(10).ToString().ToString()
+                        WordInfor(seekData, 2) = MdbRow(2)
+                        WordInfor(seekData, 3) = MdbRow(3).ToString()
+                        WordInfor(seekData, 4) = MdbRow(4).ToString()
+                        WordInfor(seekData, 5) = MdbRow(5).ToString()
+                        WordInfor(seekData, 6) = MdbRow(6).ToString()
+                        WordInfor(seekData, 7) = MdbRow(7).ToString()
+                        WordInfor(seekData, 8) = MdbRow(8).ToString()
+                        WordInfor(seekData, 9) = MdbRow(9).ToString()
+                        WordInfor(seekData, 10) = MdbRow(10).ToString()
                     Next
                     MdbTable.Dispose()
                     MdbRow.Delete()
@@ -1519,14 +1518,14 @@ NextArty2:
                             seekCount = MdbRow(0)
                             seekIndex = System.Array.IndexOf(hbsz, seekCount)
                             If seekIndex >= 0 Then
-                                WordInfor(num, 0) = seekCount
-                                WordInfor(num, 1) = MdbRow(1)
-                                WordInfor(num, 2) = MdbRow(2)
-                                WordInfor(num, 3) = MdbRow(3).ToString() '七彩系列等
-                                WordInfor(num, 4) = MdbRow(4).ToString() '返回密码一遍查询
-                                num += 1
+                                WordInfor(wordRow, 0) = seekCount
+                                WordInfor(wordRow, 1) = MdbRow(1)
+                                WordInfor(wordRow, 2) = MdbRow(2)
+                                WordInfor(wordRow, 3) = MdbRow(3).ToString() '七彩系列等
+                                WordInfor(wordRow, 4) = MdbRow(4).ToString() '返回密码一遍查询
+                                wordRow += 1
                             End If
-                            If num > arrCount Then
+                            If wordRow > arrCount Then
                                 Exit For
                             End If
                         Next
@@ -1812,7 +1811,7 @@ CxAzjg:
             FormNet.myWeb0.Visible = False
         End If
 
-        Dim num As Short, strTmp As String, ik As Short
+        Dim rowNum As Short, strTmp As String, ik As Short
         Dim columnh As Integer
         '中间表格依次写入数据
         Dim chEnd As Integer = Sub_Main.MeNet.DataGridView1.RowCount - 1
@@ -1824,7 +1823,7 @@ CxAzjg:
                 ' 音乐词展 data has two columns, so half the length is the row count.
                 Dim seekNum As Integer = Sub_Main.WordInfor.Length / 2 - 1
                 For ik = shStart To shEnd - 1
-                    num += 1
+                    rowNum += 1
                     If ik > chEnd OrElse shStart + ik > seekNum Then  '--------搜索结果较少（<16）
                         Exit For
                     End If
@@ -1839,7 +1838,7 @@ CxAzjg:
                 End If
                 columnh = UBound(Sub_Main.WordInfor)
                 For ik = shStart To shEnd - 1
-                    num += 1
+                    rowNum += 1
                     If ik > chEnd OrElse shStart + ik > columnh Then  '--------搜索结果较少（<16）
                         Exit For
                     End If
@@ -1855,7 +1854,7 @@ CxAzjg:
                     columnh = Sub_Main.WordInfor.Length / 11 - 1
                 End If
                 For ik = shStart To shEnd - 1
-                    num += 1
+                    rowNum += 1
                     ' Rows past the data are left as they are.
                     If ik > chEnd OrElse shStart + ik > columnh Then  '--------搜索结果较少（<16）
                         Exit For
@@ -1870,7 +1869,7 @@ CxAzjg:
                     Sub_Main.MeNet.DataGridView1.Rows(ik).Cells(0).Value = strTmp
                 Next
         End Select
-        columnh = (num + 1) * Sub_Main.MeNet.DataGridView1.RowTemplate.Height
+        columnh = (rowNum + 1) * Sub_Main.MeNet.DataGridView1.RowTemplate.Height
         Sub_Main.MeNet.DataGridView1.CurrentCell = Nothing
         If Sub_Main.CxFs <> "音乐词展" AndAlso Sub_Main.CxFs <> "英语" Then
             If Sub_Main.DmtmsYN <> "DMT" OrElse Not Sub_Main.NetLinkYN Then
@@ -1889,12 +1888,12 @@ CxAzjg:
 
     '----------
     Public Function GetHyzj() As String
-        Dim findData As Boolean, addStr, strCcb, tableName, findBxlU As String
+        Dim findData As Boolean, addStr, strCcb, tableName, zjText As String
         Dim jlh, SearchQyjl As Short
         '-------------------------------------------------
-        findBxlU = ModFunction.DcJmJmZf(Sub_Main.Word.Cm, "1", Sub_Main.YSMM) '解密多字
+        zjText = ModFunction.DcJmJmZf(Sub_Main.Word.Cm, "1", Sub_Main.YSMM) '解密多字
         ' The current word goes through mode 1 to match ZJ's stored form.
-        addStr = "select ZJ from hyzj where (instr(ZJ,'" & Replace(findBxlU, "'", "''") & "' ) > 0 )"
+        addStr = "select ZJ from hyzj where (instr(ZJ,'" & Replace(zjText, "'", "''") & "' ) > 0 )"
         strCcb = Sub_Main.DirPath & "data\hyzj.mdb"
         tableName = "hyzj"
         findData = ModSub.DataSeek(strCcb, tableName, addStr)
@@ -1904,11 +1903,11 @@ CxAzjg:
             ' Picks a row from 0 to count - 1.
             jlh = Int(Rnd() * SearchQyjl) '定待查询的第几条记录
             Sub_Main.MdbRow = Sub_Main.MdbTable.Rows(jlh)  '取得数据集中的第几条记录
-            findBxlU = Sub_Main.MdbRow(0)
-            findBxlU = ModFunction.DcJmJmZf(findBxlU, "2", Sub_Main.YSMM)
+            zjText = Sub_Main.MdbRow(0)
+            zjText = ModFunction.DcJmJmZf(zjText, "2", Sub_Main.YSMM)
             Sub_Main.MdbTable.Dispose()
             Sub_Main.MdbRow.Delete()
-            Return findBxlU
+            Return zjText
         Else
             Return Nothing
         End If
@@ -1916,7 +1915,7 @@ CxAzjg:
 
     '----------得到随机汉子之句
     Public Function GetSjHyzj() As String
-        Dim findData As Boolean, addStr, strCcb, tableName, findBxlU As String
+        Dim findData As Boolean, addStr, strCcb, tableName, zjText As String
         Dim jlh, SearchQyjl As Short
         '-------------------------------------------------
         addStr = "select * from hyzj "
@@ -1928,11 +1927,11 @@ CxAzjg:
             Randomize()
             jlh = Int(Rnd() * SearchQyjl) '定待查询的第几条记录
             Sub_Main.MdbRow = Sub_Main.MdbTable.Rows(jlh)  '取得数据集中的第几条记录
-            findBxlU = Sub_Main.MdbRow(0)
-            findBxlU = ModFunction.DcJmJmZf(findBxlU, "2", Sub_Main.YSMM)
+            zjText = Sub_Main.MdbRow(0)
+            zjText = ModFunction.DcJmJmZf(zjText, "2", Sub_Main.YSMM)
             Sub_Main.MdbTable.Dispose()
             Sub_Main.MdbRow.Delete()
-            Return findBxlU
+            Return zjText
         Else
             Return Nothing
         End If
@@ -1947,21 +1946,21 @@ CxAzjg:
         cy = Replace(cy, "（", "(")
         cy = Replace(cy, "）", ")")
         Dim k0, k1 As Integer, fc() As String
-        Dim jvhao As String, i As Integer
+        Dim bracketPart As String, i As Integer
         ' Removes the first bracketed part together with identical copies; the repeat below
         ' removes one more.
         k0 = InStr(cy, "(")
         k1 = InStr(cy, ")")
         If k1 > k0 AndAlso k0 > 0 Then
-            jvhao = Mid(cy, k0, k1 - k0 + 1)
-            cy = Replace(cy, jvhao, "")
+            bracketPart = Mid(cy, k0, k1 - k0 + 1)
+            cy = Replace(cy, bracketPart, "")
         End If
         '----------
         k0 = InStr(cy, "(")
         k1 = InStr(cy, ")")
         If k1 > k0 AndAlso k0 > 0 Then
-            jvhao = Mid(cy, k0, k1 - k0 + 1)
-            cy = Replace(cy, jvhao, "")
+            bracketPart = Mid(cy, k0, k1 - k0 + 1)
+            cy = Replace(cy, bracketPart, "")
         End If
         ' Markers are removed in list order, wherever they occur in the text; adv. and pron. go
         ' before the v. and n. they end with.
