@@ -71,7 +71,7 @@ Partial Public Class FormGame
     ''' Every close request is cancelled, so this shared window is never closed this way. The other
     ''' Closing handler still runs and stops the image search.
     ''' </summary>
-    Friend Sub Telvivik_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Friend Sub FormGame_CancelClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         e.Cancel = True
     End Sub
     ''' <summary>
@@ -438,9 +438,9 @@ Partial Public Class FormGame
             MsgBox("数据库损坏，请重新启动或安装！", MsgBoxStyle.Information, "友情提示")
             End
         End If
-        Dim iStr As Short = MdbTable.Rows.Count   '记录条数
+        Dim rowCount As Short = MdbTable.Rows.Count   '记录条数
         Dim j As Integer
-        If iStr = 0 Then
+        If rowCount = 0 Then
             MsgBox("没有查到任何数据！", MsgBoxStyle.Information, "友情提示")
         Else
             Dim mCol As New Collection '组合表去重
@@ -455,7 +455,7 @@ Partial Public Class FormGame
                 ' yet. This makes the ten second halves start with different characters. Rows with
                 ' no full-width or ASCII comma are skipped.
                 Do Until dhfYn = False
-                    ind = Int(Rnd() * (iStr - 1)) '随机位置
+                    ind = Int(Rnd() * (rowCount - 1)) '随机位置
                     MdbRow = MdbTable.Rows.Item(ind)
                     Word.cm = MdbRow.Item(0)
                     dhfPos = InStr(Word.cm, dhf)
@@ -529,7 +529,7 @@ Partial Public Class FormGame
                 yxjf = 9
         End Select
     End Sub
-    Private Sub RMenu2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles rnuBjzm.Click
+    Private Sub rnuBjzm_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles rnuBjzm.Click
 
         If SeekImgRun Then
             MeNet.RichTextBox1.Text = "图片还在搜索中！"
@@ -544,7 +544,7 @@ Partial Public Class FormGame
         If myReg Is Nothing Then myWallpaper = "nothing" Else myReg.Close()
         If myWallpaper = "nothing" Then MeNet.RichTextBox1.Text = "请先设置好桌面背景图!" : Exit Sub
         Dim myImage As New Bitmap(SCREEN_W, SCREEN_H, Imaging.PixelFormat.Format24bppRgb)
-        Dim filePath As String = DirPath & "tempImg\" & CStr(Word.ID) & ".jpg"
+        Dim filePath As String = DirPath & "tempImg\" & Word.ID & ".jpg"
         Try
             ' A cached image for the current word ID is used first; otherwise the live background
             ' is copied while BackLockYN holds it, with SjBackImg as the last resort.
@@ -591,26 +591,26 @@ Partial Public Class FormGame
     Private Sub rnuScbjt_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles rnuScbjt.Click  '收藏背景图
         ' Not offered in 成语接龙 mode; the file is named after the current phrase.
         If CxFs = "成语接龙" Then Exit Sub
-        Dim StystemPath As String = DirPath & "myImage" '路径
+        Dim imgPath As String = DirPath & "myImage" '路径
         Try
-            If Not Directory.Exists(StystemPath) Then '文件目录不存在，则创建
-                Directory.CreateDirectory(StystemPath)
+            If Not Directory.Exists(imgPath) Then '文件目录不存在，则创建
+                Directory.CreateDirectory(imgPath)
             End If
             SyncLock Word.cm
-                StystemPath = StystemPath & "\" & Word.cm & ".jpg"
+                imgPath = imgPath & "\" & Word.cm & ".jpg"
                 If Word.cm = Nothing OrElse Word.cm = "" Then
                     Exit Sub  '标签字符串为空则不做处理
                 End If
             End SyncLock
             ' Overwriting needs confirmation, and the background is cloned under BackLockYN so the
             ' drawing thread does not change it mid-save.
-            If File.Exists(StystemPath) Then  '文件已存在
+            If File.Exists(imgPath) Then  '文件已存在
                 Dim yn As MsgBoxResult = MsgBox("文件已存在，是否覆盖？", MsgBoxStyle.YesNo, "友情提示")
                 If yn = MsgBoxResult.Yes Then
-                    File.Delete(StystemPath)
+                    File.Delete(imgPath)
                     BackLockYN = True  '锁住背景图
                     Dim imgFg As Bitmap = CType(BackImg.Clone, Bitmap)
-                    imgFg.Save(StystemPath.Replace("\", "/"), Imaging.ImageFormat.Jpeg)
+                    imgFg.Save(imgPath.Replace("\", "/"), Imaging.ImageFormat.Jpeg)
                     Beep()
                     BackLockYN = False
                     imgFg.Dispose()
@@ -620,12 +620,12 @@ Partial Public Class FormGame
             Else
                 BackLockYN = True  '锁住背景图
                 Dim imgFg As Bitmap = CType(BackImg.Clone, Bitmap)
-                imgFg.Save(StystemPath.Replace("\", "/"), Imaging.ImageFormat.Jpeg)
+                imgFg.Save(imgPath.Replace("\", "/"), Imaging.ImageFormat.Jpeg)
                 Beep()
                 BackLockYN = False
                 imgFg.Dispose()
             End If
-            MsgBox("图片已保存在： " & StystemPath, MsgBoxStyle.Information, "提示")
+            MsgBox("图片已保存在： " & imgPath, MsgBoxStyle.Information, "提示")
         Catch ex As Exception
             BackLockYN = False
             MeNet.RichTextBox1.Text = "保存失败!"
@@ -633,15 +633,15 @@ Partial Public Class FormGame
     End Sub
 
     Private Sub rnuSccj_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles rnuSccj.Click
-        Dim ConfigFile As String = Nothing   '文件路径
+        Dim FilePath As String = Nothing   '文件路径
         If CxFs = "英语" Then
-            ConfigFile = DirPath & "data\scbEng.txt"
+            FilePath = DirPath & "data\scbEng.txt"
         Else
-            ConfigFile = DirPath & "data\scb.txt"
+            FilePath = DirPath & "data\scb.txt"
         End If
         Dim myWallpaper As String '原路径
-        If Not File.Exists(ConfigFile) Then
-            Dim fs As New FileStream(ConfigFile, FileMode.Create)
+        If Not File.Exists(FilePath) Then
+            Dim fs As New FileStream(FilePath, FileMode.Create)
             fs.Close()
         End If
         Dim mCol As New Collection
@@ -651,7 +651,7 @@ Partial Public Class FormGame
             TextLockYN = True  '锁住文字
             Dim cymc As String = Word.cm
             TextLockYN = False
-            Dim msr As New StreamReader(ConfigFile, System.Text.Encoding.GetEncoding("gb2312"))
+            Dim msr As New StreamReader(FilePath, System.Text.Encoding.GetEncoding("gb2312"))
             Do
                 lineStr = msr.ReadLine
                 If lineStr Is Nothing Then Exit Do
@@ -669,7 +669,7 @@ Partial Public Class FormGame
             Exit Sub
         End Try
         mCol.Add(Word.cm) '追加记录
-        sw = New StreamWriter(ConfigFile, False, System.Text.Encoding.Default)
+        sw = New StreamWriter(FilePath, False, System.Text.Encoding.Default)
         Dim j As Integer
         For j = 1 To mCol.Count
             sw.WriteLine(mCol.Item(j))
@@ -925,8 +925,7 @@ Partial Public Class FormGame
                     hbImg.flowerWay = 0
                     hbImg.GetFlowerArr()
                     If NetLinkYN Then
-                        Dim infor As String = getMusicFile()
-                        PlaySx(infor)
+                        PlaySx(getMusicFile())
                     End If
                     PartLockYN = False
                     SeekImgRun = False

@@ -85,7 +85,7 @@ Public Class FormLrc
         Return SecondStringBP
     End Function
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormLrc_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If CxFs = "音乐词展" Then
             Timer1.Interval = 60
         ElseIf CxFs = "词展" Then
@@ -97,7 +97,7 @@ Public Class FormLrc
         Timer1.Enabled = True
     End Sub
 
-    Private Sub Form1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
+    Private Sub FormLrc_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
 
         ' A VB string compared to Nothing is also equal to "", so an empty text counts as not yet
         ' shown.
