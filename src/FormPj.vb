@@ -11,7 +11,7 @@ Public Class FormPj
     '保存文件，上传表名  
     Private clickXm As String '记录上次点击的类目
     '大类前景色
-    Private Sub backColorSet() '设置未点击项目的前景色
+    Private Sub foreColorReset() '设置未点击项目的前景色
         ' Resets every category label to the unselected color. Callers run this before setting the
         ' clicked label to white; in the other order the highlight would be overwritten.
         Label3.ForeColor = Color.Aqua
@@ -41,7 +41,7 @@ Public Class FormPj
             ' Set together with the tree contents, because AfterSelect reads it to decide which
             ' lists to add.
             clickXm = "词性"
-            backColorSet() '设置未点击项目的前景色
+            foreColorReset() '设置未点击项目的前景色
             sender.forecolor = Color.White
         End If
     End Sub
@@ -58,7 +58,7 @@ Public Class FormPj
                 TreeView1.Nodes.Add(str)
             Next str
             clickXm = "结构"
-            backColorSet() '设置未点击项目的前景色
+            foreColorReset() '设置未点击项目的前景色
             sender.forecolor = Color.White
         End If
     End Sub
@@ -75,7 +75,7 @@ Public Class FormPj
                 TreeView1.Nodes.Add(str)
             Next str
             clickXm = "分类"
-            backColorSet() '设置未点击项目的前景色
+            foreColorReset() '设置未点击项目的前景色
             sender.forecolor = Color.White
         End If
     End Sub
@@ -94,7 +94,7 @@ Public Class FormPj
                 TreeView1.Nodes.Add(str)
             Next str
             clickXm = "频度"
-            backColorSet() '设置未点击项目的前景色
+            foreColorReset() '设置未点击项目的前景色
             sender.forecolor = Color.White
         End If
     End Sub
@@ -112,7 +112,7 @@ Public Class FormPj
                 TreeView1.Nodes.Add(str)
             Next str
             clickXm = "词类"
-            backColorSet() '设置未点击项目的前景色
+            foreColorReset() '设置未点击项目的前景色
             sender.forecolor = Color.White
         End If
     End Sub
@@ -131,7 +131,7 @@ Public Class FormPj
                 TreeView1.Nodes.Add(str)
             Next str
             clickXm = "正反"
-            backColorSet() '设置未点击项目的前景色
+            foreColorReset() '设置未点击项目的前景色
             sender.forecolor = Color.White
         End If
     End Sub
@@ -148,7 +148,7 @@ Public Class FormPj
                 TreeView1.Nodes.Add(str)
             Next str
             clickXm = "级别"
-            backColorSet() '设置未点击项目的前景色
+            foreColorReset() '设置未点击项目的前景色
             sender.forecolor = Color.White
         End If
     End Sub
@@ -196,11 +196,9 @@ Public Class FormPj
     End Sub
     '子项(末级)选定后
     Private Sub TreeView1_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView1.AfterSelect
-        Dim tn As String = TreeView1.SelectedNode.FullPath
-        Dim tnt As String = tn
         ' tm holds one entry per level of the selected node. tm(1) and tm(2) are read only in
         ' branches where Level is at least 1 or 2, so the index is in range.
-        Dim tm As String() = tnt.Split("\")
+        Dim tm As String() = TreeView1.SelectedNode.FullPath.Split("\")
 
         ' t collects a comma-separated child list. It stays Nothing when the node gets no list,
         ' and the leaf test at the end relies on that.
@@ -1028,12 +1026,12 @@ Public Class FormPj
                     tn.Text = strTitle
                     TreeView1.Nodes.Add(tn)
                 Else
-                    Dim num As Integer = TreeView1.SelectedNode.Nodes.Count '子节点的个数
+                    Dim childCount As Integer = TreeView1.SelectedNode.Nodes.Count '子节点的个数
                     ' The count is read again before each item, so children are added only while
                     ' the node has fewer than the list length. A node filled once is not filled
                     ' again when it is reselected. Example: 名词 has 13 subgroups; the first
                     ' selection adds 13, and a later selection finds 13 and adds none.
-                    If num < arraylb.Length Then '只添加一次下级
+                    If childCount < arraylb.Length Then '只添加一次下级
                         tn.Text = strTitle
                         TreeView1.SelectedNode.Nodes.Add(tn)
                     End If

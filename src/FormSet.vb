@@ -18,8 +18,7 @@ Public Class FormSet
         Me.Top = 0
         Dim strSet As String = DirPath & "data\config.xml"
         If IO.File.Exists(strSet) Then
-            Dim str, str1 As String
-            Dim col As Color
+            Dim str As String
             Try
                 str = ReadXml(strSet, "是否多媒体", "title")
                 ' A value that matches no Case leaves every button in the group unchecked.
@@ -94,9 +93,7 @@ Public Class FormSet
                     Case "yy"
                         RadioYy.Checked = True
                 End Select
-                str1 = ReadXml(strSet, "文字颜色", "title")
-                col = ColorStringToColor(str1, False)
-                ButWzys.ForeColor = col
+                ButWzys.ForeColor = ColorStringToColor(ReadXml(strSet, "文字颜色", "title"), False)
                 str = ReadXml(strSet, "背景图来源", "title")
                 Select Case str
                     Case "照片图片目录"
@@ -289,7 +286,7 @@ Public Class FormSet
         If cd.ShowDialog() <> DialogResult.OK Then Exit Sub
         ' The colour is stored as decimal "R,G,B" without alpha; for example R 30, G 144, B 255
         ' gives "30,144,255". Load reads it back through ColorStringToColor.
-        blb = CStr(cd.Color.R) & "," & CStr(cd.Color.G) & "," & CStr(cd.Color.B)
+        blb = cd.Color.R & "," & cd.Color.G & "," & cd.Color.B
         bolOk = ModifyXml(DirPath & "data\config.xml", "文字颜色", "title", blb)
         ButWzys.ForeColor = cd.Color
     End Sub
@@ -467,9 +464,9 @@ Public Class FormSet
         ' The picture page is loaded only while fewer than 10 image paths are known. Navigation
         ' errors are ignored.
         If ImgPathList.Count() < 10 Then
-            CxFs = "开始" : Dim bstr As String = "http://www.picsite.example/cst/imgb.htm"
+            CxFs = "开始"
             Try
-                MeImg.WebBrowser1.Navigate(bstr)
+                MeImg.WebBrowser1.Navigate("http://www.picsite.example/cst/imgb.htm")
             Catch ex As Exception
             End Try
         End If
