@@ -147,7 +147,7 @@ Partial Public Class FormNet
         sender.BackColor = Color.FromArgb(255, 69, 77, 94)
     End Sub
 
-    Private Sub mnuBjxz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCqbj.Click
+    Private Sub mnuCqbj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCqbj.Click
         If Word.cm = Nothing Then Exit Sub
         ' If MeImg is already disposed this call throws. The error is ignored, and a new window is
         ' created further down.
@@ -190,9 +190,9 @@ Partial Public Class FormNet
     End Sub
 
     Private Sub mnuDele_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDele.Click
-        Dim db1 As Short = MsgBox("您真的要删除当前词目的媒体配置文件吗？", MsgBoxStyle.YesNo, "友情提示")
+        Dim answer As Short = MsgBox("您真的要删除当前词目的媒体配置文件吗？", MsgBoxStyle.YesNo, "友情提示")
         ' MsgBox returns 6 for Yes. Any other answer leaves the file alone.
-        If db1 = 6 Then
+        If answer = MsgBoxResult.Yes Then
             Dim imgStr As String = DirPath & "image\" & If(CxFs = "英语", Word.cm.Replace("+", "").Replace("(", "").Replace(")", ""), Word.ID.ToString) & ".tif"
             If File.Exists(imgStr) Then
                 Try

@@ -46,7 +46,7 @@ Partial Public Class FormNet
                     s1 = UCase(HttpUtility.UrlEncode(s0, System.Text.Encoding.GetEncoding("UTF-8")))
                 End If
                 Dim Path0 As String = "http://www.google.com.hk/search?hl=zh-CN&newwindow=1&safe=strict&tbo=d&biw=1440&bih=711&site=imghp&tbm=isch&sa=1&q=" & s1
-                Dim i8 As Integer = 1 '返回数量
+                Dim frameCount As Integer = 1 '返回数量
                 Dim s9 As String = ModFunction.ReadWebCode(Path0) '从网上读代码
                 ProgressBar1.Value = 40
                 ' An empty page (Nothing or "" compare equal in VB) ends the search with the
@@ -202,12 +202,12 @@ Partial Public Class FormNet
                             Dim ImgFd As New Imaging.FrameDimension(MpicTmp.FrameDimensionsList(0))
                             ' The frame count has to be read from the downloaded image. The
                             ' resized Bitmap made on the next line has a single frame.
-                            i8 = MpicTmp.GetFrameCount(ImgFd) '取得动画数
+                            frameCount = MpicTmp.GetFrameCount(ImgFd) '取得动画数
                             Dim MpicYt As Bitmap = MpicTmp
                             MpicTmp = New Bitmap(MpicYt, MeGame.DisplayRectangle.Width, MeGame.DisplayRectangle.Height)
                             MpicYt.Dispose()
                             BackLockYN = True
-                            BackDhzs = i8
+                            BackDhzs = frameCount
                             BackMoveWay = BackMoveWayLb.原地不动
                             ' The background keeps its own clone, so the scaled bitmap can be
                             ' disposed afterwards.
@@ -257,13 +257,13 @@ Partial Public Class FormNet
         End If
 
         Try
-            Dim xxx As String
+            Dim url As String
 
-            xxx = "http://dict.baidu.com/s?wd=" + stmp
+            url = "http://dict.baidu.com/s?wd=" + stmp
 
             ' If the browser cannot be started, the error is swallowed and nothing is shown.
             Dim objIE = CreateObject("INTERNETEXPLORER.APPLICATION")
-            objIE.Navigate(xxx)
+            objIE.Navigate(url)
             objIE.Visible = True '显示IE窗口
         Catch ex As Exception
 
@@ -276,8 +276,8 @@ Partial Public Class FormNet
 
         Me.Cursor = Cursors.WaitCursor
         Try
-            Dim WebClient As New System.Net.WebClient()
-            Dim My_StreamGet As IO.Stream = WebClient.OpenRead(s1)
+            Dim client As New System.Net.WebClient()
+            Dim My_StreamGet As IO.Stream = client.OpenRead(s1)
             ' The read gives up after 3 seconds. A download error leaves s2 as Nothing.
             My_StreamGet.ReadTimeout = 3000
             Dim My_StreamRead As New IO.StreamReader(My_StreamGet, System.Text.Encoding.Default)

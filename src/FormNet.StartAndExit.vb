@@ -8,13 +8,12 @@ Partial Public Class FormNet
     Inherits System.Windows.Forms.Form
 
     ''' <summary>初始化网络窗体.</summary>
-    Private Sub FormWzb_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub FormNet_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
         Dim j As Integer
         Dim s As String
         Dim drives As IO.DriveInfo()
-        Dim arr_name As String()
-        Dim strPicName As String
-        Dim ERR As Boolean
+        Dim strXmlName As String
+        Dim isOk As Boolean
         Dim yfjb As String
         Dim freeSpace As Long
 
@@ -28,8 +27,7 @@ Partial Public Class FormNet
         '查记录数体现本地数据库是否进行了更新
         strData = DirPath & "data\hzck.mdb"
         strSql = "select ID from hzck"
-        Dim strOK As Boolean = DataSeek(strData, "hzck", strSql)
-        If strOK Then
+        If DataSeek(strData, "hzck", strSql) Then
             '动态数据库中记录数------------------------------------
             recodNum = MdbTable.Rows.Count  '动态汉字库中表的记录数
             MdbTable.Dispose()
@@ -55,7 +53,7 @@ Partial Public Class FormNet
         If freeSpace <= 1 Then
             Beep()
             s = "本程序所在盘【" & yfjb & "】空间已不足1G，强烈建议重装在另一大盘中！"
-            MsgBox(s, 64 + 0, "提示")
+            MsgBox(s, MsgBoxStyle.Information, "提示")
         End If
 
         ' The saved version number is raised only when the online file's length is known and equals
@@ -69,7 +67,7 @@ Partial Public Class FormNet
                 ' stays 0.
                 myre.Timeout = 3000 '设置超时时间3秒，超时Web就会自动抛出异常. 
                 Dim myres As System.Net.WebResponse = myre.GetResponse()
-                netTelvivikLen = myres.ContentLength.ToString
+                netTelvivikLen = myres.ContentLength
                 myres.Close()
             Catch ex As Exception
             End Try
@@ -82,7 +80,7 @@ Partial Public Class FormNet
             End If
             If netTelvivikLen > 0 AndAlso netTelvivikLen = telvivikLen Then
                 BdBbh = NetBbh
-                ERR = ModifyXml(DirPath & "data\config.xml", "版本号", "title", NetBbh) 'FileName, section, key, value
+                isOk = ModifyXml(DirPath & "data\config.xml", "版本号", "title", NetBbh) 'FileName, section, key, value
             End If
         End If
 
@@ -102,10 +100,10 @@ Partial Public Class FormNet
         TreeView1.Enabled = True
 
         If DmtmsYN = "DMT" And NetLinkYN Then
-            Dim ulr As String
+            Dim url As String
             CxFs = "开始"
-            ulr = "http://www.wordsite.example/telvivik/cst/imgb.htm"
-            MeImg.WebBrowser1.Navigate(ulr)  '是窗体加载时自动浏览
+            url = "http://www.wordsite.example/telvivik/cst/imgb.htm"
+            MeImg.WebBrowser1.Navigate(url)  '是窗体加载时自动浏览
             MeGame.Text = "多媒体窗口"
             MeGame.Show()
         Else
@@ -116,11 +114,11 @@ Partial Public Class FormNet
         End If
 
         '第2次进入VB.NET(自动加载，设置，保存)
-        strPicName = DirPath & "data\config.xml"
-        If File.Exists(strPicName) Then
+        strXmlName = DirPath & "data\config.xml"
+        If File.Exists(strXmlName) Then
             yfjb = Nothing
             Try
-                yfjb = ReadXml(strPicName, "图片自动保存", "title")
+                yfjb = ReadXml(strXmlName, "图片自动保存", "title")
                 ' CBool accepts "True"/"False" or numeric text. Any other value throws, and the
                 ' Catch below shows one message; settings after the failing key keep their earlier
                 ' values.
@@ -130,13 +128,13 @@ Partial Public Class FormNet
                     AutoSaveYN = False
                 End If
 
-                yfjb = ReadXml(strPicName, "hfck", "title")
+                yfjb = ReadXml(strXmlName, "hfck", "title")
                 If CBool(yfjb) Then
                     AutoPartYN = True
                 Else
                     AutoPartYN = False
                 End If
-                yfjb = ReadXml(strPicName, "hyzj", "title")
+                yfjb = ReadXml(strXmlName, "hyzj", "title")
                 If CBool(yfjb) Then
                     AutoMusicYN = True
                     MyPlayer.settings.autoStart = True
@@ -145,31 +143,31 @@ Partial Public Class FormNet
                     MyPlayer.settings.autoStart = False
                 End If
 
-                yfjb = ReadXml(strPicName, "词展模式", "title")
+                yfjb = ReadXml(strXmlName, "词展模式", "title")
                 AutoYycz = yfjb
                 ' In VB, comparing a String to Nothing with = is also true for "". So an empty
                 ' "词展模式" value falls back to the "音乐词展" key as well.
                 If AutoYycz = Nothing Then
-                    yfjb = ReadXml(strPicName, "音乐词展", "title")
+                    yfjb = ReadXml(strXmlName, "音乐词展", "title")
                     AutoYycz = yfjb
                 End If
 
-                yfjb = ReadXml(strPicName, "词展内容", "title")
+                yfjb = ReadXml(strXmlName, "词展内容", "title")
                 Cznr = yfjb
-                yfjb = ReadXml(strPicName, "音乐飘移", "title")
+                yfjb = ReadXml(strXmlName, "音乐飘移", "title")
                 ' A missing or empty value gives False here instead of letting CBool throw.
                 If yfjb = Nothing Then
                     yyPy = False
                 Else
                     yyPy = CBool(yfjb)
                 End If
-                yfjb = ReadXml(strPicName, "ckdz", "title")
+                yfjb = ReadXml(strXmlName, "ckdz", "title")
                 If CBool(yfjb) Then
                     AutoSeekYN = True
                 Else
                     AutoSeekYN = False
                 End If
-                yfjb = ReadXml(strPicName, "背景图来源", "title")
+                yfjb = ReadXml(strXmlName, "背景图来源", "title")
                 ' A value matching none of the cases leaves BackImgType unchanged.
                 Select Case yfjb
                     Case "照片图片目录"
@@ -184,16 +182,16 @@ Partial Public Class FormNet
                 ' A directory is read only for the two sources that use local folders.
                 If BackImgType = BackImgSelectType.软件收藏 _
                 Or BackImgType = BackImgSelectType.照片图片目录 Then
-                    yfjb = ReadXml(strPicName, "背景图目录", "title")
+                    yfjb = ReadXml(strXmlName, "背景图目录", "title")
                     sjbjDirectory = yfjb
                 End If
             Catch ex As Exception
                 Beep()
-                MsgBox("读配置文件失败，最好重新安装！", 64 + 0, "提示")
+                MsgBox("读配置文件失败，最好重新安装！", MsgBoxStyle.Information, "提示")
             End Try
         Else
             Beep()
-            MsgBox("配置文件丢失，请重新安装！", 64 + 0, "提示")
+            MsgBox("配置文件丢失，请重新安装！", MsgBoxStyle.Information, "提示")
             End
         End If
 
@@ -217,15 +215,14 @@ Partial Public Class FormNet
         smlb(15) = "词展"
         smlb(16) = "娱乐"
         smlb(17) = "英语"
-        arr_name = smlb
-        fill_treeleaf(arr_name, 0)
+        fill_treeleaf(smlb, 0)
         DrawSpaceGrid(40, False)
 
         '分散于各处
         '创建qclj.exe桌面快捷方式
         '创建qclj.exe开始菜单快捷方式
         Dim strIcoName As String = DirPath & "pic\telvivik.ico"
-        ERR = True
+        isOk = True
         If File.Exists(strIcoName) Then
             ' This whole block runs only while tempImg\telvivik.ico exists. The file is deleted first
             ' and Exit Try skips everything else, so the shortcuts are renewed at most once per
@@ -280,14 +277,14 @@ Partial Public Class FormNet
                         "Windows\Start Menu\Programs\清词丽句\清词丽句.lnk"
                     ' The start menu shortcut is only ever replaced, never created. It is deleted
                     ' and then copied over from the desktop shortcut just saved. If no old one is
-                    ' found, ERR is set False.
+                    ' found, isOk is set False.
                     If File.Exists(strIcoName) Then
                         File.Delete(strIcoName)
                         If File.Exists(myFile) Then
                             File.Copy(myFile, strIcoName, True)
                             Exit Try
                         Else
-                            ERR = False
+                            isOk = False
                             Exit Try
                         End If
                     End If
@@ -298,17 +295,17 @@ Partial Public Class FormNet
                         If File.Exists(myFile) Then
                             File.Copy(myFile, strIcoName, True)
                         Else
-                            ERR = False
+                            isOk = False
                         End If
                     Else
-                        ERR = False
+                        isOk = False
                     End If
 
                 Catch ex As Exception
 
                 End Try
             Catch ex As Exception
-                ERR = False
+                isOk = False
             End Try
         End If
 
@@ -388,7 +385,7 @@ Partial Public Class FormNet
 
     End Sub
 
-    Private Sub mnuTextBox_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles RichTextBox1.KeyUp
+    Private Sub RichTextBox1_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles RichTextBox1.KeyUp
         Dim strTemp As String
 
         strTemp = Microsoft.VisualBasic.Strings.Right(Trim(RichTextBox1.Text), 1)
@@ -405,7 +402,7 @@ Partial Public Class FormNet
         End If
     End Sub
 
-    Private Sub mnuTextBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RichTextBox1.TextChanged
+    Private Sub RichTextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RichTextBox1.TextChanged
         If blnStart = False Then   '窗体初始化完毕
             Exit Sub
         End If
@@ -484,7 +481,7 @@ Partial Public Class FormNet
                 ' A null CurrentCell throws here and is reported as "no first character chosen".
                 strKey = Trim(DataGridView1.CurrentCell.Value)
             Catch ex As Exception
-                MsgBox("请在表格中选择成语接龙首字！", 64 + 0, "提示")
+                MsgBox("请在表格中选择成语接龙首字！", MsgBoxStyle.Information, "提示")
                 Exit Sub
             End Try
             ZjLockYN = True

@@ -111,8 +111,8 @@ Partial Public Class FormNet
             RichTextBox1.Text = "词句数目过少！"
             Exit Sub
         End If
-        Dim Keys As New ArrayList
-        Dim Lens As New ArrayList
+        Dim keyList As New ArrayList
+        Dim lenList As New ArrayList
         Dim str As New System.Text.StringBuilder()
         Dim i, j As Integer, temp As String
         ' Indices 0 to 100 are read, so at most 101 rows are used; fewer than 6 rows are rejected
@@ -128,22 +128,22 @@ Partial Public Class FormNet
             ElseIf temp = "" Then
                 Exit For '跳行输入
             End If
-            Keys.Add(temp)
+            keyList.Add(temp)
             '数据按行读取比较让人知道数据的组成顺序，
             '其中第一字符个数在前面，第二字符个数在后面，第三个在前，第四个在后，...。
-            Lens.Add(Len(temp))
+            lenList.Add(Len(temp))
         Next
 
-        Dim arrKeys(Keys.Count - 1) As String
-        Dim array_len(Lens.Count - 1) As Integer
+        Dim arrKeys(keyList.Count - 1) As String
+        Dim arrLens(lenList.Count - 1) As Integer
 
         '将两个可变长的数组转换为两个固定长度的数组，方便排序
-        For j = 0 To Keys.Count - 1
-            arrKeys(j) = Keys.Item(j)
-            array_len(j) = Lens.Item(j)
+        For j = 0 To keyList.Count - 1
+            arrKeys(j) = keyList.Item(j)
+            arrLens(j) = lenList.Item(j)
         Next
         '排序
-        Array.Sort(array_len, arrKeys)
+        Array.Sort(arrLens, arrKeys)
         Try
             '保存文件
             Dim fname, MyStr As String
@@ -152,16 +152,16 @@ Partial Public Class FormNet
             SW.WriteLine("免费版本中转存数目受限制！" + vbCrLf)
             ' Phrases are written two per line, shortest first. With an odd count the last,
             ' longest phrase stands on its own line; 7 phrases give (0,1), (2,3), (4,5) and (6).
-            For j = 0 To Keys.Count - 2 Step 2
+            For j = 0 To keyList.Count - 2 Step 2
                 MyStr = arrKeys(j) + Space(4) + arrKeys(j + 1)
                 SW.WriteLine(MyStr) '第二数据项
             Next
-            If Keys.Count Mod 2 = 1 Then SW.WriteLine(arrKeys(Keys.Count - 1))
+            If keyList.Count Mod 2 = 1 Then SW.WriteLine(arrKeys(keyList.Count - 1))
             SW.Close()
-            Keys.Clear()
-            Lens.Clear()
+            keyList.Clear()
+            lenList.Clear()
             arrKeys = Nothing
-            array_len = Nothing
+            arrLens = Nothing
 
             If Path.DirectorySeparatorChar = "\"c Then System.Diagnostics.Process.Start(fname) Else System.Diagnostics.Process.Start("xdg-open", fname.Replace("\", "/")) '无文件关联处由 xdg-open 打开
         Catch ex As Exception
@@ -199,7 +199,7 @@ Partial Public Class FormNet
 
     End Sub
 
-    Private Sub FLPJ_Click(sender As System.Object, e As System.EventArgs) Handles mnuPj.Click
+    Private Sub mnuPj_Click(sender As System.Object, e As System.EventArgs) Handles mnuPj.Click
         If CxFs = "英语" Then Exit Sub
         If Not pjMs Then
             pjMs = True
