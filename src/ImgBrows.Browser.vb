@@ -104,7 +104,7 @@ Partial Public Class ImgBrows
     End Sub
 
     Private Sub WebBrowser1_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
-        Dim i, j, k, curPage As Integer
+        Dim i, j, k, pngPos As Integer
         Dim s As StreamReader
 
         ' DocumentCompleted also fires for each frame; only the event for the top-level document
@@ -148,7 +148,7 @@ Partial Public Class ImgBrows
             Exit Sub
         End If
 
-        Dim myStr2, myUrl, myStr_3 As String
+        Dim myStr2, myStem As String
         Dim myList As ArrayList
 
         If CxFs = "开始" Then ' 将搜出的词句插入列表框
@@ -216,7 +216,7 @@ Partial Public Class ImgBrows
             Dim myCount As Integer = myArr.Length - 1
             If myCount > 49 Then myCount = 49
             '以下为搜出试题处理之一
-            ReDim FormGame.jlMj(myCount, 5) : Dim myIndex_2() As Short : Dim myCol As Collection
+            ReDim FormGame.jlMj(myCount, 5) : Dim myOrder() As Short : Dim myCol As Collection
             Dim myTmCount, myPosition As Integer : Dim blnSjs As Boolean
             Dim myArr2() As String : myCol = New Collection : Randomize()
 ' Picks lines at random without repeats, since the collection keyed by position rejects
@@ -231,37 +231,28 @@ NGHCYS:     myPosition = Int(Rnd() * myArr.Length)
             ' The stem runs up to and including the full-width colon. A line with no "：" gives an
             ' empty stem and is split whole into fields.
             k = InStr(myStr, "：")
-            myUrl = Mid(myStr, 1, k)
+            myStem = Mid(myStr, 1, k)
             ' Stems of up to 18 characters get a line break on both sides, and those under 36 get
             ' one after. Longer stems stay as they are.
-            If myUrl.Length <= 18 Then
-                myUrl = vbCrLf + myUrl + vbCrLf
-            ElseIf myUrl.Length < 36 Then
-                myUrl = myUrl + vbCrLf
+            If myStem.Length <= 18 Then
+                myStem = vbCrLf + myStem + vbCrLf
+            ElseIf myStem.Length < 36 Then
+                myStem = myStem + vbCrLf
             End If
-            FormGame.jlMj(myTmCount, 0) = myUrl
-            myStr_3 = Mid(myStr, k + 1)
+            FormGame.jlMj(myTmCount, 0) = myStem
             ' Field 0 goes to column 5. Columns 1 to 4 take the fields at the indices GetSjs
             ' returns for the range 0 to 3, so a line needs at least four "-" fields.
-            myArr2 = myStr_3.Split("-")
+            myArr2 = Mid(myStr, k + 1).Split("-")
             FormGame.jlMj(myTmCount, 5) = myArr2(0)
-            blnSjs = GetSjs(0, 3, myIndex_2)
+            blnSjs = GetSjs(0, 3, myOrder)
 
-            myStr_3 = myArr2(CInt(myIndex_2(0)))
-            myStr_3 = WordToLine(myStr_3, 2, 1000)
-            FormGame.jlMj(myTmCount, 1) = myStr_3
+            FormGame.jlMj(myTmCount, 1) = WordToLine(myArr2(myOrder(0)), 2, 1000)
 
-            myStr_3 = myArr2(CInt(myIndex_2(1)))
-            myStr_3 = WordToLine(myStr_3, 2, 1000)
-            FormGame.jlMj(myTmCount, 2) = myStr_3
+            FormGame.jlMj(myTmCount, 2) = WordToLine(myArr2(myOrder(1)), 2, 1000)
 
-            myStr_3 = myArr2(CInt(myIndex_2(2)))
-            myStr_3 = WordToLine(myStr_3, 2, 1000)
-            FormGame.jlMj(myTmCount, 3) = myStr_3
+            FormGame.jlMj(myTmCount, 3) = WordToLine(myArr2(myOrder(2)), 2, 1000)
 
-            myStr_3 = myArr2(CInt(myIndex_2(3)))
-            myStr_3 = WordToLine(myStr_3, 2, 1000)
-            FormGame.jlMj(myTmCount, 4) = myStr_3
+            FormGame.jlMj(myTmCount, 4) = WordToLine(myArr2(myOrder(3)), 2, 1000)
             myTmCount = myTmCount + 1
             If myTmCount <= myCount Then GoTo NGHCYS
 
@@ -313,13 +304,12 @@ NGHCYS:     myPosition = Int(Rnd() * myArr.Length)
             If Microsoft.VisualBasic.Mid(Text, 2, 7) = "http://" Then
                 j = InStr(Text, ".jpg")
                 k = InStr(Text, ".gif")
-                curPage = InStr(Text, ".png")
+                pngPos = InStr(Text, ".png")
                 ' The first extension found ends the address.
                 If j = 0 OrElse (k > 0 AndAlso k < j) Then j = k
-                If j = 0 OrElse (curPage > 0 AndAlso curPage < j) Then j = curPage
+                If j = 0 OrElse (pngPos > 0 AndAlso pngPos < j) Then j = pngPos
                 If j > 0 Then
-                    myStr_3 = Mid(Text, 2, j + 2)
-                    myList.Add(myStr_3)
+                    myList.Add(Mid(Text, 2, j + 2))
                 End If
             End If
         Next

@@ -233,7 +233,7 @@ Partial Public Class ImgBrows
                         ' Only fully opaque source pixels are written. The new bitmap starts fully
                         ' transparent, so partly transparent source pixels come out fully
                         ' transparent.
-                        If orgColor.A = 255 Then resultImage.SetPixel(i, j, Color.FromArgb(CInt(alpha), CInt(orgColor.R), CInt(orgColor.G), CInt(orgColor.B)))
+                        If orgColor.A = 255 Then resultImage.SetPixel(i, j, Color.FromArgb(CInt(alpha), orgColor.R, orgColor.G, orgColor.B))
                     Next
                 Next
             Case "td"  ' 上下羽化 
@@ -247,7 +247,7 @@ Partial Public Class ImgBrows
                         Else
                             alpha = orgColor.A
                         End If
-                        If orgColor.A = 255 Then resultImage.SetPixel(i, j, Color.FromArgb(CInt(alpha), CInt(orgColor.R), CInt(orgColor.G), CInt(orgColor.B)))
+                        If orgColor.A = 255 Then resultImage.SetPixel(i, j, Color.FromArgb(CInt(alpha), orgColor.R, orgColor.G, orgColor.B))
                     Next
                 Next
             Case "lrtd" ' 四周羽化 
@@ -273,7 +273,7 @@ Partial Public Class ImgBrows
                         a *= a : a = CInt(a / 1000) - 10
                         If a < 0 Then a = 0
                         b = CByte(IIf(a <= 255, a, 255))
-                        If orgColor.A = 255 Then resultImage.SetPixel(i, j, Color.FromArgb(CInt(b), CInt(orgColor.R), CInt(orgColor.G), CInt(orgColor.B)))
+                        If orgColor.A = 255 Then resultImage.SetPixel(i, j, Color.FromArgb(b, orgColor.R, orgColor.G, orgColor.B))
                     Next
                 Next
             Case Else
@@ -293,37 +293,37 @@ Partial Public Class ImgBrows
         ' "原地不动".
         Select Case mnuComb.Text
             Case "原地不动"
-                blhz = 0
+                blhz = BackMoveWayLb.原地不动
             Case "自左向右"
-                blhz = 1
+                blhz = BackMoveWayLb.自左向右
             Case "自右向左"
-                blhz = 2
+                blhz = BackMoveWayLb.自右向左
             Case "自上向下"
-                blhz = 3
+                blhz = BackMoveWayLb.自上向下
             Case "自下向上"
-                blhz = 4
+                blhz = BackMoveWayLb.自下向上
             Case "圆形展开"
-                blhz = 5
+                blhz = BackMoveWayLb.圆形展开
             Case "方形展开"
-                blhz = 6
+                blhz = BackMoveWayLb.方形展开
             Case "左右展开"
-                blhz = 7
+                blhz = BackMoveWayLb.左右展开
             Case "上下展开"
-                blhz = 8
+                blhz = BackMoveWayLb.上下展开
             Case "上下翻转"
-                blhz = 9
+                blhz = BackMoveWayLb.上下翻转
             Case "左右对接"
-                blhz = 10
+                blhz = BackMoveWayLb.左右对接
             Case "站立"
-                blhz = 11
+                blhz = BackMoveWayLb.站立
             Case "开门"
-                blhz = 12
+                blhz = BackMoveWayLb.开门
             Case "淡入"
-                blhz = 13
+                blhz = BackMoveWayLb.淡入
             Case "缓入"
-                blhz = 14
+                blhz = BackMoveWayLb.缓入
             Case "缓降"
-                blhz = 15
+                blhz = BackMoveWayLb.缓降
         End Select
         ' With any other mnuBjQj text, the code is not stored.
         If mnuBjQj.Text = "背景" Then
@@ -464,7 +464,6 @@ Partial Public Class ImgBrows
         ' directly and no padding or feathering is applied.
         If mnuBjQj.Text = "背景" Then
             BackLockYN = True
-            Dim tempLx As String = Strings.Right(openf.FileName, 4)
             BackImgBdPath = openf.FileName
             If mnuDtJt.Text = "动态" Then
                 ' A Bitmap built from a file keeps that file locked until the bitmap is disposed.
@@ -523,7 +522,6 @@ Partial Public Class ImgBrows
         End With
         If openf.ShowDialog = DialogResult.Cancel Then Exit Sub
         If mnuBjQj.Text = "背景" Then
-            Dim tempLx As String = Strings.Right(openf.FileName, 4)
             BackImgBdPath = openf.FileName
             If mnuDtJt.Text = "动态" Then
                 BackLockYN = True
