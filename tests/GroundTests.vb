@@ -14,7 +14,7 @@ Public Class GroundTests
         Assert.Equal(jm(0), jm(2))                       '同一字同样替换
         Assert.Equal("，", jm.Substring(4, 1))
         Assert.Equal(",abc", jm.Substring(9))
-        Assert.Equal(s, ModFunction.DcJmJmZf(jm, "2", YSMM))
+        Assert.Equal(s, ModFunction.DcJmJmZf(jm, 2, YSMM))
         Assert.Equal("", ModFunction.DcJmJmZf(Nothing, 1, YSMM))
     End Sub
 
