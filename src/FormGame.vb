@@ -71,7 +71,7 @@ Partial Public Class FormGame
     ''' Every close request is cancelled, so this shared window is never closed this way. The other
     ''' Closing handler still runs and stops the image search.
     ''' </summary>
-    Friend Sub FormGame_CancelClosing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Friend Sub Telvivik_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         e.Cancel = True
     End Sub
     ''' <summary>

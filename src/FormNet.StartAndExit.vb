@@ -35,7 +35,7 @@ Partial Public Class FormNet
         End If
 
         curePage = 1
-        audoChinaOk = zwyysc()
+        autoChinaOk = zwyysc()
 
         drives = DriveInfo.GetDrives '列出所有的驱动器，drives[i].Name是名称
         ' The root of DirPath, e.g. "D:\" (or "/"), is the same form DriveInfo.Name uses.

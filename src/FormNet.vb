@@ -91,7 +91,7 @@ Partial Public Class FormNet
     Public Shared yyhzcm() As String, yyhzcy() As String
     '定义语音
     '语音转换是否完成
-    Public Shared audoChinaOk As Boolean
+    Public Shared autoChinaOk As Boolean
 
     ''' <summary>
     ''' InitializeComponent must run first because every WithEvents control field is Nothing until

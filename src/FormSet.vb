@@ -452,7 +452,7 @@ Public Class FormSet
                 Call GetSjBackImgName()
             End If
         Else '-------------无网络，取默认图片
-            Call GetDefaltImg()
+            Call GetDefaultImg()
         End If
         TextLockYN = True : BackMoveWay = BackMoveWayLb.原地不动
         MyPlayer.URL = Nothing : MeNet.Panel_up.Height = panelHd.midH

@@ -14,404 +14,404 @@ Partial Public Class ImgBrows
     ''' from the handler name.
     ''' </summary>
     Private Sub mnuQdjk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuQdjk.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDQJK" Else ImgPathBefore = "BJQJK"
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDQJK" Else bj_Code = "BJQJK"
             ' Background selections pass Nothing as the second code. Only foreground selections
             ' pass two codes.
-            ImgPathAfter = Nothing
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODQJK"
-                ImgPathAfter = "QDQJK"
+                bj_Code = "ODQJK"
+                qj_Code = "QDQJK"
             Else
-                ImgPathBefore = "OJQJK"
-                ImgPathAfter = "QJQJK"
+                bj_Code = "OJQJK"
+                qj_Code = "QJQJK"
             End If
         End If
         ' For this item, background animated gives "BDQJK" with Nothing. Foreground static gives
         ' "OJQJK" and "QJQJK".
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with QLM as the last three letters.
     ''' </summary>
     Private Sub mnuQdlm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuQdlm.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDQLM" Else ImgPathBefore = "BJQLM"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDQLM" Else bj_Code = "BJQLM"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODQLM"
-                ImgPathAfter = "QDQLM"
+                bj_Code = "ODQLM"
+                qj_Code = "QDQLM"
             Else
-                ImgPathBefore = "OJQLM"
-                ImgPathAfter = "QJQLM"
+                bj_Code = "OJQLM"
+                qj_Code = "QJQLM"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with QSK as the last three letters.
     ''' </summary>
     Private Sub mnuQdsk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuQdsk.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDQSK" Else ImgPathBefore = "BJQSK"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDQSK" Else bj_Code = "BJQSK"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODQSK"
-                ImgPathAfter = "QDQSK"
+                bj_Code = "ODQSK"
+                qj_Code = "QDQSK"
             Else
-                ImgPathBefore = "OJQSK"
-                ImgPathAfter = "QJQSK"
+                bj_Code = "OJQSK"
+                qj_Code = "QJQSK"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with QXL as the last three letters.
     ''' </summary>
     Private Sub mnuQdxl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuQdxl.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDQXL" Else ImgPathBefore = "BJQXL"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDQXL" Else bj_Code = "BJQXL"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODQXL"
-                ImgPathAfter = "QDQXL"
+                bj_Code = "ODQXL"
+                qj_Code = "QDQXL"
             Else
-                ImgPathBefore = "OJQXL"
-                ImgPathAfter = "QJQXL"
+                bj_Code = "OJQXL"
+                qj_Code = "QJQXL"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with QYC as the last three letters.
     ''' </summary>
     Private Sub mnuQdyc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuQdyc.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDQYC" Else ImgPathBefore = "BJQYC"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDQYC" Else bj_Code = "BJQYC"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODQYC"
-                ImgPathAfter = "QDQYC"
+                bj_Code = "ODQYC"
+                qj_Code = "QDQYC"
             Else
-                ImgPathBefore = "OJQYC"
-                ImgPathAfter = "QJQYC"
+                bj_Code = "OJQYC"
+                qj_Code = "QJQYC"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with QJJ as the last three letters.
     ''' </summary>
     Private Sub mnuQdjj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuQdjj.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDQJJ" Else ImgPathBefore = "BJQJJ"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDQJJ" Else bj_Code = "BJQJJ"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODQJJ"
-                ImgPathAfter = "QDQJJ"
+                bj_Code = "ODQJJ"
+                qj_Code = "QDQJJ"
             Else
-                ImgPathBefore = "OJQJJ"
-                ImgPathAfter = "QJQJJ"
+                bj_Code = "OJQJJ"
+                qj_Code = "QJQJJ"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with QWX as the last three letters.
     ''' </summary>
     Private Sub mnuQdwx_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuQdwx.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDQWX" Else ImgPathBefore = "BJQWX"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDQWX" Else bj_Code = "BJQWX"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODQWX"
-                ImgPathAfter = "QDQWX"
+                bj_Code = "ODQWX"
+                qj_Code = "QDQWX"
             Else
-                ImgPathBefore = "OJQWX"
-                ImgPathAfter = "QJQWX"
+                bj_Code = "OJQWX"
+                qj_Code = "QJQWX"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with QGD as the last three letters.
     ''' </summary>
     Private Sub mnuQdgd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuQdgd.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDQGD" Else ImgPathBefore = "BJQGD"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDQGD" Else bj_Code = "BJQGD"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODQGD"
-                ImgPathAfter = "QDQGD"
+                bj_Code = "ODQGD"
+                qj_Code = "QDQGD"
             Else
-                ImgPathBefore = "OJQGD"
-                ImgPathAfter = "QJQGD"
+                bj_Code = "OJQGD"
+                qj_Code = "QJQGD"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with QQP as the last three letters.
     ''' </summary>
     Private Sub mnuQdqp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuQdqp.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDQQP" Else ImgPathBefore = "BJQQP"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDQQP" Else bj_Code = "BJQQP"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODQQP"
-                ImgPathAfter = "QDQQP"
+                bj_Code = "ODQQP"
+                qj_Code = "QDQQP"
             Else
-                ImgPathBefore = "OJQQP"
-                ImgPathAfter = "QJQQP"
+                bj_Code = "OJQQP"
+                qj_Code = "QJQQP"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with QJP as the last three letters.
     ''' </summary>
     Private Sub mnuQdjp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuQdjp.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDQJP" Else ImgPathBefore = "BJQJP"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDQJP" Else bj_Code = "BJQJP"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODQJP"
-                ImgPathAfter = "QDQJP"
+                bj_Code = "ODQJP"
+                qj_Code = "QDQJP"
             Else
-                ImgPathBefore = "OJQJP"
-                ImgPathAfter = "QJQJP"
+                bj_Code = "OJQJP"
+                qj_Code = "QJQJP"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with QNN as the last three letters.
     ''' </summary>
     Private Sub mnuQdnn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuQdnn.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDQNN" Else ImgPathBefore = "BJQNN"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDQNN" Else bj_Code = "BJQNN"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODQNN"
-                ImgPathAfter = "QDQNN"
+                bj_Code = "ODQNN"
+                qj_Code = "QDQNN"
             Else
-                ImgPathBefore = "OJQNN"
-                ImgPathAfter = "QJQNN"
+                bj_Code = "OJQNN"
+                qj_Code = "QJQNN"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with JTK as the last three letters.
     ''' </summary>
     Private Sub mnuJgtk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuJgtk.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDJTK" Else ImgPathBefore = "BJJTK"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDJTK" Else bj_Code = "BJJTK"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODJTK"
-                ImgPathAfter = "QDJTK"
+                bj_Code = "ODJTK"
+                qj_Code = "QDJTK"
             Else
-                ImgPathBefore = "OJJTK"
-                ImgPathAfter = "QJJTK"
+                bj_Code = "OJJTK"
+                qj_Code = "QJJTK"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with JYY as the last three letters.
     ''' </summary>
     Private Sub mnuJgyy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuJgyy.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDJYY" Else ImgPathBefore = "BJJYY"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDJYY" Else bj_Code = "BJJYY"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODJYY"
-                ImgPathAfter = "QDJYY"
+                bj_Code = "ODJYY"
+                qj_Code = "QDJYY"
             Else
-                ImgPathBefore = "OJJYY"
-                ImgPathAfter = "QJJYY"
+                bj_Code = "OJJYY"
+                qj_Code = "QJJYY"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with JSL as the last three letters.
     ''' </summary>
     Private Sub mnuJgsl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuJgsl.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDJSL" Else ImgPathBefore = "BJJSL"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDJSL" Else bj_Code = "BJJSL"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODJSL"
-                ImgPathAfter = "QDJSL"
+                bj_Code = "ODJSL"
+                qj_Code = "QDJSL"
             Else
-                ImgPathBefore = "OJJSL"
-                ImgPathAfter = "QJJSL"
+                bj_Code = "OJJSL"
+                qj_Code = "QJJSL"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with JHH as the last three letters.
     ''' </summary>
     Private Sub mnuJghh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuJghh.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDJHH" Else ImgPathBefore = "BJJHH"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDJHH" Else bj_Code = "BJJHH"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODJHH"
-                ImgPathAfter = "QDJHH"
+                bj_Code = "ODJHH"
+                qj_Code = "QDJHH"
             Else
-                ImgPathBefore = "OJJHH"
-                ImgPathAfter = "QJJHH"
+                bj_Code = "OJJHH"
+                qj_Code = "QJJHH"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with JJH as the last three letters.
     ''' </summary>
     Private Sub mnuJgjh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuJgjh.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDJJH" Else ImgPathBefore = "BJJJH"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDJJH" Else bj_Code = "BJJJH"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODJJH"
-                ImgPathAfter = "QDJJH"
+                bj_Code = "ODJJH"
+                qj_Code = "QDJJH"
             Else
-                ImgPathBefore = "OJJJH"
-                ImgPathAfter = "QJJJH"
+                bj_Code = "OJJJH"
+                qj_Code = "QJJJH"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with JCX as the last three letters.
     ''' </summary>
-    Private Sub mnjJgcx_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnjJgcx.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+    Private Sub mnjJgcx_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuJgcx.Click
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDJCX" Else ImgPathBefore = "BJJCX"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDJCX" Else bj_Code = "BJJCX"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODJCX"
-                ImgPathAfter = "QDJCX"
+                bj_Code = "ODJCX"
+                qj_Code = "QDJCX"
             Else
-                ImgPathBefore = "OJJCX"
-                ImgPathAfter = "QJJCX"
+                bj_Code = "OJJCX"
+                qj_Code = "QJJCX"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with JDD as the last three letters.
     ''' </summary>
     Private Sub mnuJgdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuJgdd.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDJDD" Else ImgPathBefore = "BJJDD"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDJDD" Else bj_Code = "BJJDD"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODJDD"
-                ImgPathAfter = "QDJDD"
+                bj_Code = "ODJDD"
+                qj_Code = "QDJDD"
             Else
-                ImgPathBefore = "OJJDD"
-                ImgPathAfter = "QJJDD"
+                bj_Code = "OJJDD"
+                qj_Code = "QJJDD"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with JDG as the last three letters.
     ''' </summary>
     Private Sub mnuJgdg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuJgdg.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDJDG" Else ImgPathBefore = "BJJDG"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDJDG" Else bj_Code = "BJJDG"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODJDG"
-                ImgPathAfter = "QDJDG"
+                bj_Code = "ODJDG"
+                qj_Code = "QDJDG"
             Else
-                ImgPathBefore = "OJJDG"
-                ImgPathAfter = "QJJDG"
+                bj_Code = "OJJDG"
+                qj_Code = "QJJDG"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with JQX as the last three letters.
     ''' </summary>
     Private Sub mnuJgqx_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuJgqx.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDJQX" Else ImgPathBefore = "BJJQX"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDJQX" Else bj_Code = "BJJQX"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODJQX"
-                ImgPathAfter = "QDJQX"
+                bj_Code = "ODJQX"
+                qj_Code = "QDJQX"
             Else
-                ImgPathBefore = "OJJQX"
-                ImgPathAfter = "QJJQX"
+                bj_Code = "OJJQX"
+                qj_Code = "QJJQX"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
@@ -419,360 +419,360 @@ Partial Public Class ImgBrows
     ''' not change the page opened.
     ''' </summary>
     Private Sub mnuWjbg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWjbg.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDWBQ" Else ImgPathBefore = "BJWBQ"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDWBQ" Else bj_Code = "BJWBQ"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODWBQ"
-                ImgPathAfter = "QDWBQ"
+                bj_Code = "ODWBQ"
+                qj_Code = "QDWBQ"
             Else
-                ImgPathBefore = "OJWBQ"
-                ImgPathAfter = "QJWBQ"
+                bj_Code = "OJWBQ"
+                qj_Code = "QJWBQ"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with WCJ as the last three letters.
     ''' </summary>
     Private Sub mnuWjcy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWjcy.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDWCJ" Else ImgPathBefore = "BJWCJ"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDWCJ" Else bj_Code = "BJWCJ"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODWCJ"
-                ImgPathAfter = "QDWCJ"
+                bj_Code = "ODWCJ"
+                qj_Code = "QDWCJ"
             Else
-                ImgPathBefore = "OJWCJ"
-                ImgPathAfter = "QJWCJ"
+                bj_Code = "OJWCJ"
+                qj_Code = "QJWCJ"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with WSW as the last three letters.
     ''' </summary>
     Private Sub mnuWjsw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWjsw.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDWSW" Else ImgPathBefore = "BJWSW"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDWSW" Else bj_Code = "BJWSW"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODWSW"
-                ImgPathAfter = "QDWSW"
+                bj_Code = "ODWSW"
+                qj_Code = "QDWSW"
             Else
-                ImgPathBefore = "OJWSW"
-                ImgPathAfter = "QJWSW"
+                bj_Code = "OJWSW"
+                qj_Code = "QJWSW"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with WDQ as the last three letters.
     ''' </summary>
     Private Sub mnuWjdq_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWjdq.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDWDQ" Else ImgPathBefore = "BJWDQ"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDWDQ" Else bj_Code = "BJWDQ"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODWDQ"
-                ImgPathAfter = "QDWDQ"
+                bj_Code = "ODWDQ"
+                qj_Code = "QDWDQ"
             Else
-                ImgPathBefore = "OJWDQ"
-                ImgPathAfter = "QJWDQ"
+                bj_Code = "OJWDQ"
+                qj_Code = "QJWDQ"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with WFS as the last three letters.
     ''' </summary>
     Private Sub mnuWjfz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWjfz.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDWFS" Else ImgPathBefore = "BJWFS"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDWFS" Else bj_Code = "BJWFS"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODWFS"
-                ImgPathAfter = "QDWFS"
+                bj_Code = "ODWFS"
+                qj_Code = "QDWFS"
             Else
-                ImgPathBefore = "OJWFS"
-                ImgPathAfter = "QJWFS"
+                bj_Code = "OJWFS"
+                qj_Code = "QJWFS"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with WXD as the last three letters.
     ''' </summary>
     Private Sub mnuWjrh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWjrh.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDWXD" Else ImgPathBefore = "BJWXD"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDWXD" Else bj_Code = "BJWXD"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODWXD"
-                ImgPathAfter = "QDWXD"
+                bj_Code = "ODWXD"
+                qj_Code = "QDWXD"
             Else
-                ImgPathBefore = "OJWXD"
-                ImgPathAfter = "QJWXD"
+                bj_Code = "OJWXD"
+                qj_Code = "QJWXD"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with WGJ as the last three letters.
     ''' </summary>
     Private Sub mnuWjwj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWjwj.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDWGJ" Else ImgPathBefore = "BJWGJ"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDWGJ" Else bj_Code = "BJWGJ"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODWGJ"
-                ImgPathAfter = "QDWGJ"
+                bj_Code = "ODWGJ"
+                qj_Code = "QDWGJ"
             Else
-                ImgPathBefore = "OJWGJ"
-                ImgPathAfter = "QJWGJ"
+                bj_Code = "OJWGJ"
+                qj_Code = "QJWGJ"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with WJS as the last three letters.
     ''' </summary>
     Private Sub mnuWjjz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWjjz.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDWJS" Else ImgPathBefore = "BJWJS"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDWJS" Else bj_Code = "BJWJS"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODWJS"
-                ImgPathAfter = "QDWJS"
+                bj_Code = "ODWJS"
+                qj_Code = "QDWJS"
             Else
-                ImgPathBefore = "OJWJS"
-                ImgPathAfter = "QJWJS"
+                bj_Code = "OJWJS"
+                qj_Code = "QJWJS"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with WJJ as the last three letters.
     ''' </summary>
     Private Sub mnuWjjj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWjjj.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDWJJ" Else ImgPathBefore = "BJWJJ"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDWJJ" Else bj_Code = "BJWJJ"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODWJJ"
-                ImgPathAfter = "QDWJJ"
+                bj_Code = "ODWJJ"
+                qj_Code = "QDWJJ"
             Else
-                ImgPathBefore = "OJWJJ"
-                ImgPathAfter = "QJWJJ"
+                bj_Code = "OJWJJ"
+                qj_Code = "QJWJJ"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with WJT as the last three letters.
     ''' </summary>
     Private Sub mnuWjjt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWjjt.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDWJT" Else ImgPathBefore = "BJWJT"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDWJT" Else bj_Code = "BJWJT"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODWJT"
-                ImgPathAfter = "QDWJT"
+                bj_Code = "ODWJT"
+                qj_Code = "QDWJT"
             Else
-                ImgPathBefore = "OJWJT"
-                ImgPathAfter = "QJWJT"
+                bj_Code = "OJWJT"
+                qj_Code = "QJWJT"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with WWJ as the last three letters.
     ''' </summary>
     Private Sub mnuWjwy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWjwy.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDWWJ" Else ImgPathBefore = "BJWWJ"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDWWJ" Else bj_Code = "BJWWJ"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODWWJ"
-                ImgPathAfter = "QDWWJ"
+                bj_Code = "ODWWJ"
+                qj_Code = "QDWWJ"
             Else
-                ImgPathBefore = "OJWWJ"
-                ImgPathAfter = "QJWWJ"
+                bj_Code = "OJWWJ"
+                qj_Code = "QJWWJ"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with WTY as the last three letters.
     ''' </summary>
     Private Sub mnuWjtw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWjtw.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDWTY" Else ImgPathBefore = "BJWTY"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDWTY" Else bj_Code = "BJWTY"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODWTY"
-                ImgPathAfter = "QDWTY"
+                bj_Code = "ODWTY"
+                qj_Code = "QDWTY"
             Else
-                ImgPathBefore = "OJWTY"
-                ImgPathAfter = "QJWTY"
+                bj_Code = "OJWTY"
+                qj_Code = "QJWTY"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with WQC as the last three letters.
     ''' </summary>
     Private Sub mnuWjqc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWjqc.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDWQC" Else ImgPathBefore = "BJWQC"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDWQC" Else bj_Code = "BJWQC"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODWQC"
-                ImgPathAfter = "QDWQC"
+                bj_Code = "ODWQC"
+                qj_Code = "QDWQC"
             Else
-                ImgPathBefore = "OJWQC"
-                ImgPathAfter = "QJWQC"
+                bj_Code = "OJWQC"
+                qj_Code = "QJWQC"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with TBZ as the last three letters.
     ''' </summary>
     Private Sub mnuTabz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTabz.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDTBZ" Else ImgPathBefore = "BJTBZ"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDTBZ" Else bj_Code = "BJTBZ"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODTBZ"
-                ImgPathAfter = "QDTBZ"
+                bj_Code = "ODTBZ"
+                qj_Code = "QDTBZ"
             Else
-                ImgPathBefore = "OJTBZ"
-                ImgPathAfter = "QJTBZ"
+                bj_Code = "OJTBZ"
+                qj_Code = "QJTBZ"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with TFH as the last three letters.
     ''' </summary>
     Private Sub mnuTafh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTafh.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDTFH" Else ImgPathBefore = "BJTFH"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDTFH" Else bj_Code = "BJTFH"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODTFH"
-                ImgPathAfter = "QDTFH"
+                bj_Code = "ODTFH"
+                qj_Code = "QDTFH"
             Else
-                ImgPathBefore = "OJTFH"
-                ImgPathAfter = "QJTFH"
+                bj_Code = "OJTFH"
+                qj_Code = "QJTFH"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with THW as the last three letters.
     ''' </summary>
     Private Sub mnuTacz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTacz.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDTHW" Else ImgPathBefore = "BJTHW"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDTHW" Else bj_Code = "BJTHW"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODTHW"
-                ImgPathAfter = "QDTHW"
+                bj_Code = "ODTHW"
+                qj_Code = "QDTHW"
             Else
-                ImgPathBefore = "OJTHW"
-                ImgPathAfter = "QJTHW"
+                bj_Code = "OJTHW"
+                qj_Code = "QJTHW"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with TBK as the last three letters.
     ''' </summary>
     Private Sub mnuTabk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTabk.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDTBK" Else ImgPathBefore = "BJTBK"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDTBK" Else bj_Code = "BJTBK"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODTBK"
-                ImgPathAfter = "QDTBK"
+                bj_Code = "ODTBK"
+                qj_Code = "QDTBK"
             Else
-                ImgPathBefore = "OJTBK"
-                ImgPathAfter = "QJTBK"
+                bj_Code = "OJTBK"
+                qj_Code = "QJTBK"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>
     ''' Same rule as mnuQdjk_Click, with TXT as the last three letters.
     ''' </summary>
     Private Sub mnuTaxt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTaxt.Click
-        Dim ImgPathBefore, ImgPathAfter As String
+        Dim bj_Code, qj_Code As String
         If mnuBjQj.Text = "背景" Then
-            If mnuDtJt.Text = "动态" Then ImgPathBefore = "BDTXT" Else ImgPathBefore = "BJTXT"
-            ImgPathAfter = Nothing
+            If mnuDtJt.Text = "动态" Then bj_Code = "BDTXT" Else bj_Code = "BJTXT"
+            qj_Code = Nothing
         Else
             If mnuDtJt.Text = "动态" Then
-                ImgPathBefore = "ODTXT"
-                ImgPathAfter = "QDTXT"
+                bj_Code = "ODTXT"
+                qj_Code = "QDTXT"
             Else
-                ImgPathBefore = "OJTXT"
-                ImgPathAfter = "QJTXT"
+                bj_Code = "OJTXT"
+                qj_Code = "QJTXT"
             End If
         End If
-        GetPicPage(ImgPathBefore, ImgPathAfter)
+        GetPicPage(bj_Code, qj_Code)
     End Sub
 
     ''' <summary>

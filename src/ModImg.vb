@@ -588,13 +588,13 @@ Module ModImg
                     imgOK = True
                 End If
             End If
-            If Not imgOK Then GetDefaltImg()
+            If Not imgOK Then GetDefaultImg()
         End If
         If Not SjBackImg Is Nothing Then
             BackImg = SjBackImg.Clone
         Else
-            ' GetDefaltImg always assigns SjBackImg, so the Clone below has a source.
-            GetDefaltImg()
+            ' GetDefaultImg always assigns SjBackImg, so the Clone below has a source.
+            GetDefaultImg()
             BackImg = SjBackImg.Clone
         End If
         BackLockYN = False
@@ -603,7 +603,7 @@ Module ModImg
     ''' 获取默认界面背景存图
     ''' </summary>
     ''' <remarks></remarks>
-    Friend Sub GetDefaltImg()
+    Friend Sub GetDefaultImg()
         ' Falls back to a blank 800x500 bitmap when pic\telvivikFm0.jpg is missing, so SjBackImg is
         ' never Nothing after this call.
         Dim xxtp$
@@ -1751,7 +1751,7 @@ getimgnew:
                     If tf4.Length > 100 Then
                         SjBackImg = New Bitmap(bmPath)
                     Else
-                        GetDefaltImg()
+                        GetDefaultImg()
                     End If
                 End If
                 BackLockYN = True    '   锁住背景

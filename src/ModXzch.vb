@@ -1788,7 +1788,7 @@ CxAzjg:
     End Sub
 
 
-    Friend Sub hkjhSeekChToList(ByVal strSql As String, ByVal strDictBook As String)
+    Friend Sub SeekChToList(ByVal strSql As String, ByVal strDictBook As String)
         Dim seekResult() As String, bzc As Boolean, indexZj As Short, strTable As String = Nothing
         If Sub_Main.MeNet.mnuTCBox.Text = "原库" Then
             strTable = "CM"
