@@ -954,7 +954,7 @@ Partial Public Class FormGame
         Application.DoEvents()
         MeGame.Cursor = New Cursor(DhGb)
         Dim picPath As String
-        Dim cmStr As String = CType(MeNet.DataGridView1.CurrentCell.Value, String)
+        Dim cmStr As String = MeNet.DataGridView1.CurrentCell.Value
         picPath = DirPath & "tempImg\" & cmStr & ".jpg"
         Dim gifUrl As String = "http://www.scores.example/AutoMv/yp/" & cmStr & ".gif"
         Dim gifImg As Bitmap   '教材图

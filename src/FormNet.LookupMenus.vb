@@ -18,7 +18,7 @@ Partial Public Class FormNet
                 ' An exact match of the selected cell against this fixed list blocks the web image
                 ' search and shows a message.
                 Dim bb() As String = {"开膛破肚", "男欢女爱", "丰乳肥臀", "暧昧之情", "宽衣解带", "男盗女娼", "肉体", "欲望", "性", "色情", "色", "一丝不挂"}
-                Dim s0 As String = CType(MeNet.DataGridView1.CurrentCell.Value, String)
+                Dim s0 As String = MeNet.DataGridView1.CurrentCell.Value
                 For i As Integer = 0 To UBound(bb)
                     If s0 = bb(i) Then
                         RichTextBox1.Text = "不雅词汇不要搜索图片！"
@@ -156,7 +156,7 @@ Partial Public Class FormNet
                 ' Int(Rnd() * Count) is 0 to Count - 1. For example, with 5 candidates Rnd() =
                 ' 0.99 gives index 4.
                 Dim iPaiHao As Integer = CInt(Int(Rnd() * bb1.Count))
-                BackImgWebPath = CType(bb1(iPaiHao), String)
+                BackImgWebPath = bb1(iPaiHao)
 
                 Try
                     Dim myRequest As HttpWebRequest = WebRequest.Create(BackImgWebPath)
